@@ -1,0 +1,197 @@
+Imports Microsoft.Win32
+Imports Microsoft.Office.Tools.Ribbon
+Partial Public Class Ribbon1
+    Inherits RibbonBase
+
+    Private Sub Ribbon1_Load(ByVal sender As Object, ByVal e As RibbonUIEventArgs)
+        ' Each step sits in its own Try so a failing registry read or call does not stop the rest
+        ' of the ribbon from loading. Errors are ignored, and any variable the step would set
+        ' keeps its earlier value.
+        Try
+            Dim folder As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Dose", False)
+            If folder Is Nothing Then
+                Dim newFolder As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Dose")
+            End If
+        Catch ex As Exception
+        End Try
+        Dim key As RegistryKey
+        Try
+            key = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Excel\Security", False)
+        Catch ex As Exception
+        End Try
+        Try
+            If Not key Is Nothing Then
+                ' The default of 1 means a missing VBAWarnings value leaves vbaWarningsDisabled
+                ' unchanged. Only a stored 0 sets it.
+                If Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Excel\Security", "VBAWarnings", 1) = 0 Then vbaWarningsDisabled = True
+            End If
+        Catch
+        End Try
+        Try
+            load_settings()
+        Catch ex As Exception
+        End Try
+        Try
+            frmbackup.show_hide_tabs()
+        Catch ex As Exception
+        End Try
+        screenHeight = Screen.PrimaryScreen.WorkingArea.Height
+        screenWidth = Screen.PrimaryScreen.WorkingArea.Width
+        thisRibbon = Me
+        Try
+            compSetting = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\Fabrikam", "Comp25", Nothing))
+        Catch ex As Exception
+        End Try
+        ' A Nothing from the read compares equal to "" in Visual Basic, so a missing Comp25 value
+        ' skips ApplyValue.
+        If compSetting <> "" Then
+            Try
+                Tools.ApplyValue("Comp", compSetting)
+            Catch
+            End Try
+        End If
+        ' These are reset before check_reg runs.
+        reg_count_finished = 0
+        isLoadingFinished = False
+        Try
+            check_reg()
+        Catch ex As Exception
+        End Try
+        Dim key1 As RegistryKey
+        Try
+            key1 = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Resiliency\DocumentRecovery", False)
+        Catch ex As Exception
+        End Try
+        Try
+            ' If the DocumentRecovery key exists, the three options below are read. If it does
+            ' not, defaults are written and the groups are shown.
+            If Not key1 Is Nothing Then
+                ' Registry.SetValue stores a Boolean as the text "True" or "False". The comparison
+                ' depends on late-bound conversion of that text back to Boolean. A missing value
+                ' falls back to False.
+                If Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "EnableRibbonCustomizationUI", False) = True Then
+                    ribbonCustomizationEnabled = True
+                Else
+                    ribbonCustomizationEnabled = False
+                End If
+                If Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "ViewDoseRibbon", False) = True Then
+                    viewRibbon = True
+                    mnuFavorites.Visible = True
+                    Group3.Visible = True
+                Else
+                    viewRibbon = False
+                    mnuFavorites.Visible = False
+                    Group3.Visible = False
+                End If
+                If Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "DoseReporterTab", False) = True Then
+                    reporterTab = True
+                    Group2.Visible = True
+                Else
+                    reporterTab = False
+                    Group2.Visible = False
+                End If
+            Else
+                ' Defaults turn both the Dose ribbon and the reporter tab on. The next load reads
+                ' these same values back.
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "EnableRibbonCustomizationUI", CBool(False))
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "MrgVewBar", CBool(True))
+                ribbonCustomizationEnabled = False
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "ViewDoseRibbon", CBool(True))
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "DoseReporterTab", CBool(True))
+                viewRibbon = True
+                Group3.Visible = True
+                reporterTab = True
+            End If
+        Catch
+        End Try
+        Try
+            If Not Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Common\General", False) Is Nothing Then
+                ' An empty or missing ShownFileFmtPrompt falls back to the fixed binary-workbook
+                ' format name.
+                If Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Common\General", "ShownFileFmtPrompt", False) <> "" Then
+                    fileFormatPrompt = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Common\General", "ShownFileFmtPrompt", False))
+                Else
+                    fileFormatPrompt = "Microsoft Office Excel 2007 Binary Workbook"
+                End If
+            Else
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Common\General", "ShownFileFmtPrompt", "Microsoft Office Excel 2007 Binary Workbook")
+            End If
+        Catch
+        End Try
+        Dim folder1 As RegistryKey
+        Dim key2 As String()
+        Dim i As Integer
+        Dim mnuTmp As RibbonButton
+        Try
+            folder1 = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Excel\recent files", False)
+            If folder1 IsNot Nothing Then
+                key2 = folder1.GetValueNames
+                ' Each value name under "recent files" becomes one button. Name and Tag hold the
+                ' value name, and Label holds the value's data. RecentFile_Click can use Tag to
+                ' find which entry was clicked.
+                For i = 0 To key2.Length - 1
+                    Dim item As String = key2(i)
+                    Dim RecentList() As String = Split("item1|item2|item3", item)
+                    mnuTmp = Me.Factory.CreateRibbonButton
+                    mnuTmp.Name = item
+                    mnuTmp.Label = CStr(Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Excel\recent files", item, Nothing))
+                    mnuTmp.Tag = item
+                    Me.Menu4.Items.Add(mnuTmp)
+                    AddHandler mnuTmp.Click, AddressOf Me.RecentFile_Click
+                Next
+            End If
+        Catch ex As Exception
+        End Try
+        Try
+            ' ToList takes a copy, so items can be removed while looping. Items named ":" are
+            ' kept, and every other item is cleared before Favorites rebuilds the menu.
+            For Each item As RibbonButton In Me.mnuFavorites.Items.ToList()
+                If item.Name <> ":" Then Me.mnuFavorites.Items.Remove(item)
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Me.Favorites()
+        Catch ex As Exception
+        End Try
+        Try
+            ' The same clearing is done for the second favorites menu before Favorites1 rebuilds
+            ' it.
+            For Each bttn1 As RibbonButton In Me.mnuFavorites1.Items.ToList()
+                If bttn1.Name <> ":" Then Me.mnuFavorites1.Items.Remove(bttn1)
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            Me.Favorites1()
+        Catch ex As Exception
+        End Try
+        Try
+            ' CreateSubKey opens the key or creates it, so it exists before the check below.
+            Dim folder2 As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\CommandBlock")
+            If Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Explorer\CommandBlock", False) IsNot Nothing Then
+                ' When a value is missing, the first four variables get the number 0 rather than a
+                ' path.
+                path__ = Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\user shell folders", "AppData", 0)
+                temp_drive = Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\user shell folders", "LOCALAPPDATA", 0)
+                temp_drive1 = Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\user shell folders", "Cache", 0)
+                temp_drive2 = Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\user shell folders", "Cookies", 0)
+                programsPath = Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\user shell folders", "Programs", "C:\Users\Public\Desktop\Microsoft Office\")
+                ' The fallback paths are fixed text. %UserName% in them is left unexpanded.
+                startMenuPath = Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\user shell folders", "StartMenu", "C:\Users\%UserName%\AppData\Roaming\Microsoft\Windows\Start Menu\")
+                startupPath = Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\user shell folders", "Startup", "C:\Users\%UserName%\AppData\Roaming\Microsoft\Windows\Start Menu\Programs\Startup\")
+                programfiles___ = Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\user shell folders", "ProgramFilesPath", "C:\Program Files\")
+            Else
+                path__ = 0
+                temp_drive = 0
+                temp_drive1 = 0
+                temp_drive2 = 0
+                programsPath = "C:\Users\Public\Desktop\Microsoft Office\"
+                startMenuPath = "C:\Users\%UserName%\AppData\Roaming\Microsoft\Windows\Start Menu\"
+                startupPath = "C:\Users\%UserName%\AppData\Roaming\Microsoft\Windows\Start Menu\Programs\Startup\"
+                programfiles___ = "C:\Program Files\"
+            End If
+        Catch
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class Ribbon1
+
+End Class

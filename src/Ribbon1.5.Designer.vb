@@ -1,0 +1,4 @@
+Partial Class Ribbon1
+    Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
+
+End Class
