@@ -28,3 +28,6 @@ Friend Class CellContext
     End Function
 
 End Class
+
+' The per-cell logic SafeCellWriter runs: True with the new value in result when the cell changes.
+Friend Delegate Function CellRule(ctx As CellContext, ByRef result As Object) As Boolean

@@ -30,8 +30,6 @@ Partial Class Ribbon1
         MyBase.Dispose(disposing)
     End Sub
 
-    'Required by the Component Designer.
-    Private components As System.ComponentModel.IContainer
 
     'Required by the Component Designer.
     'NOTE: The following procedure is required by the Component Designer.
@@ -380,46 +378,6 @@ Partial Class Ribbon1
 
     End Sub
 
-    Friend WithEvents Group1 As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents Group10 As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents btnexportsheets5 As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents Group4 As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents btnrowtocolumn As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnworkarea As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Public WithEvents btnreadinglayout As Microsoft.Office.Tools.Ribbon.RibbonToggleButton
-    Friend WithEvents btnexportsheets As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents Group6 As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents btnbackup As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btndeleteblanksheets As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnsortsheets As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnnavigation As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnsettings As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents Group9 As Microsoft.Office.Tools.Ribbon.RibbonGroup
-    Friend WithEvents btncountsheets As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btncountwords As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btncountchars As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents Separator1 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
-    Friend WithEvents btncommentsassistant As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnimportfilesnames As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnfilter As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnclear As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnselectrange As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents PELRITO As Microsoft.Office.Tools.Ribbon.RibbonTab
-    Friend WithEvents mnuselect As Microsoft.Office.Tools.Ribbon.RibbonMenu
-    Friend WithEvents btnselectmerge As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnSelectInterval As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnSelectSpecificCells As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents Separator3 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
-    Friend WithEvents btnselectlastrow As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnselectlastcolumn As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents mnuinsert As Microsoft.Office.Tools.Ribbon.RibbonMenu
-    Friend WithEvents btninsertempty As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnrandomgenerator As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btncalendarshow As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents Separator4 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
-    Friend WithEvents btnInsertTitleRows As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnFillBlankCells As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnInsertCheckBoxes As Microsoft.Office.Tools.Ribbon.RibbonButton
 End Class
 
 Partial Class ThisRibbonCollection

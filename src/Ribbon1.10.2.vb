@@ -49,25 +49,6 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
 
     End Sub
-    Private Sub btnfillbeforeafter_Click(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
-        On Error Resume Next
-        If Not reading_layout Then
-            Dim frm As New frmregister
-            frm.ShowDialog()
-            Exit Sub
-        End If
-        Dim width As Integer
-        width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertbeforeafter", Nothing)
-        Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-        CTP_insertbeforeafter = Globals.ThisAddIn.CustomTaskPanes.Add _
-               (New UCinsertbeforeafter(), " ")
-        CTP_insertbeforeafter.Visible = False
-        CTP_insertbeforeafter.Width = IIf(width > 0, width, UCinsertbeforeafter.f.Label3.Width + UCinsertbeforeafter.f.Label3.Width / 23)
-        CTP_insertbeforeafter.DockPosition = CTP_dock_position
-        CTP_insertbeforeafter.Visible = True
-        Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
-
-    End Sub
 #End Region
 
 End Class

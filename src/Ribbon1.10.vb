@@ -223,7 +223,7 @@ Partial Public Class Ribbon1
 
         Dim xlSheet As Worksheet = Globals.ThisAddIn.Application.ActiveSheet
 
-        bc = True
+        Dim bc As Boolean = True
 
         Dim lastRow As Long = xlSheet.Cells(xlSheet.Rows.Count, 1).End(XlDirection.xlUp).Row
         Dim lastColumn As Long = xlSheet.Cells(1, xlSheet.Columns.Count).End(XlDirection.xlToLeft).Column

@@ -6,7 +6,7 @@ Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Core
 Imports System
 
-Public Class Ribbon1
+Partial Public Class Ribbon1
     Inherits RibbonBase
 
     ''' <summary>

@@ -15,6 +15,7 @@ Partial Public Class Ribbon1
         Dim ws As Excel.Worksheet
         Dim totalcellsnr As Long = 0
         Dim progress As Long = 0
+        Dim merged_cells_nr As Long
 
 
         ' When reading_layout is False the user is unregistered: the registration form is shown

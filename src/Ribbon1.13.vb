@@ -7,7 +7,7 @@ Imports Microsoft.Office.Interop
 ''' the modal frmregister dialog is shown and nothing else runs. Otherwise the pane buttons open a
 ''' docked task pane, and the macro button strips the active workbook.
 ''' </summary>
-Public Class Ribbon1
+Partial Public Class Ribbon1
     Inherits RibbonBase
 
 
@@ -293,6 +293,369 @@ Public Class Ribbon1
         End If
     End Sub
 
+    ''' <summary>
+    ''' Same steps as the delete-rows handler, using registry value UCremovebyposition.
+    ''' </summary>
+    Private Sub btnremovebyposition_Click(sender As Object, e As RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim i As New frmregister
+            i.ShowDialog()
+        Else
+            Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCremovebyposition", nothing) 'Width
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            CTP_remove_by_position = Globals.ThisAddIn.CustomTaskPanes.Add(New UCremovebyposition, " ")
+            CTP_remove_by_position.Visible = False
+            CTP_remove_by_position.Width = IIf(w>0, w, UCremovebyposition.f.Label1.Width+UCremovebyposition.f.Label1.Width/23)
+            CTP_remove_by_position.DockPosition = CTP_dock_position
+            CTP_remove_by_position.Visible = True
+            PaneChrome.Attach(CTP_remove_by_position)
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+        End If
+    End Sub
 
+    ''' <summary>
+    ''' Same steps as the delete-rows handler, using registry value UCreversetextorder.
+    ''' </summary>
+    Private Sub btnreversetextorder_Click(sender As Object, e As RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim i As New frmregister
+            i.ShowDialog()
+        Else
+            Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCreversetextorder", nothing) 'Width
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            CTP_reverse_text_order = Globals.ThisAddIn.CustomTaskPanes.Add(New UCreversetextorder, " ")
+            CTP_reverse_text_order.Visible = False
+            CTP_reverse_text_order.Width = IIf(w>0, w, UCreversetextorder.f.Label1.Width+UCreversetextorder.f.Label1.Width/23)
+            CTP_reverse_text_order.DockPosition = CTP_dock_position
+            CTP_reverse_text_order.Visible = True
+            PaneChrome.Attach(CTP_reverse_text_order)
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+        End If
+    End Sub
 
+    ''' <summary>
+    ''' Same steps as the delete-rows handler, using registry value UCshadeeveryotherrow.
+    ''' </summary>
+    Private Sub btnShadeRowColumn_Click(sender As Object, e As RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim i As New frmregister
+            i.ShowDialog()
+        Else
+            Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCshadeeveryotherrow", nothing) 'Width
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            CTP_shadeeveryotherrow = Globals.ThisAddIn.CustomTaskPanes.Add(New UCshadeeveryotherrow, " ")
+            CTP_shadeeveryotherrow.Visible = False
+            CTP_shadeeveryotherrow.Width = IIf(w>0, w, UCshadeeveryotherrow.f.Label1.Width+UCshadeeveryotherrow.f.Label1.Width/23)
+            CTP_shadeeveryotherrow.DockPosition = CTP_dock_position
+            CTP_shadeeveryotherrow.Visible = True
+            PaneChrome.Attach(CTP_shadeeveryotherrow)
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Same steps as the fill-blank-cells handler, using registry value UCconverthyperlinks.
+    ''' </summary>
+    Private Sub btnConvertHyperlinks_Click(sender As Object, e As RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim i As New frmregister
+            i.ShowDialog()
+        Else
+            Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCconverthyperlinks", nothing) 'Width
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            CTP_converthyperlinks = Globals.ThisAddIn.CustomTaskPanes.Add(New UCconverthyperlinks, " ")
+            CTP_converthyperlinks.Visible = False
+            CTP_converthyperlinks.Width = IIf(w>0, w, UCconverthyperlinks.f.Label3.Width+UCconverthyperlinks.f.Label3.Width/23)
+            CTP_converthyperlinks.DockPosition = CTP_dock_position
+            CTP_converthyperlinks.Visible = True
+            PaneChrome.Attach(CTP_converthyperlinks)
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes the workbook's sheet names on a new first sheet, one a row, each a hyperlink to cell
+    ''' A1 of its sheet.
+    ''' </summary>
+    Private Sub btnsheetsname_Click(sender As Object, e As RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim i As New frmregister
+            i.ShowDialog()
+        Else
+            Dim wb As Excel.Workbook = Globals.ThisAddIn.Application.ActiveWorkbook
+            Dim list As Excel.Worksheet = wb.Worksheets.Add(wb.Worksheets(1))
+            Dim r As Integer = 1
+            For Each sh As Excel.Worksheet In wb.Worksheets
+                If sh IsNot list Then
+                    Dim c As Excel.Range = list.Cells(r, 1)
+                    c.Hyperlinks.Add(c, "", "'" & sh.Name & "'!A1", , sh.Name)
+                    r += 1
+                End If
+            Next
+        End If
+    End Sub
+
+    Private Sub btnfillbeforeafter_Click(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs)
+        On Error Resume Next
+        If Not reading_layout Then
+            Dim frm As New frmregister
+            frm.ShowDialog()
+            Exit Sub
+        End If
+        Dim width As Integer
+        width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertbeforeafter", Nothing)
+        Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        CTP_insertbeforeafter = Globals.ThisAddIn.CustomTaskPanes.Add _
+               (New UCinsertbeforeafter(), " ")
+        CTP_insertbeforeafter.Visible = False
+        CTP_insertbeforeafter.Width = IIf(width > 0, width, UCinsertbeforeafter.f.Label3.Width + UCinsertbeforeafter.f.Label3.Width / 23)
+        CTP_insertbeforeafter.DockPosition = CTP_dock_position
+        CTP_insertbeforeafter.Visible = True
+        Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+
+    End Sub
+
+    Private Sub btnDeleteCheckBoxes_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+        On Error Resume Next
+        ' Until registration, the register form is shown and nothing else in the command runs.
+        If reading_layout = False Then
+            Dim form As New frmregister
+            form.ShowDialog()
+            Exit Sub
+        End If
+        ' A missing registry value returns Nothing, which compares equal to "" in VB, so the
+        ' English message is used.
+        readValue2 = My.Computer.Registry.GetValue( _
+    "HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", _
+    "lang", Nothing)
+        ' CLng keeps the rows-times-columns product from overflowing Integer. The cell count is
+        ' read only when that product exceeds 50,000. For example, 300 rows × 200 columns = 60,000
+        ' goes on to the second check.
+        If CLng(Globals.ThisAddIn.Application.Selection.Rows.Count) * CLng(Globals.ThisAddIn.Application.Selection.Columns.Count) > 50000 Then
+            If CLng(Globals.ThisAddIn.Application.Selection.cells.Count) > 50000 Then
+                Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+                If readValue2 = "english" Or readValue2 = "" Then
+                    MsgBox("Please select less than 50,000 cells.", MsgBoxStyle.Critical, "Dose for Excel")
+                    Exit Sub
+                ElseIf readValue2 = "arabic" Then
+                    MsgBox("يرجى تحديد أقل من 50,000 خلية.", MsgBoxStyle.Critical, "جرعة للإكسل")
+                    Exit Sub
+                ElseIf readValue2 = "german" Then
+                    MsgBox("Bitte wählen Sie weniger als 50,000 Zellen.", MsgBoxStyle.Critical, "Dosis für Excel")
+                    Exit Sub
+                ElseIf readValue2 = "italian" Then
+                    MsgBox("Si prega di selezionare meno di 50,000 cellule.", MsgBoxStyle.Critical, "Dose per Excel")
+                    Exit Sub
+                ElseIf readValue2 = "spanish" Then
+                    MsgBox("Por favor seleccione menos de 50,000 Células.", MsgBoxStyle.Critical, "Dosis para Excel")
+                    Exit Sub
+                End If
+            End If
+        End If
+        Dim sh As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
+        Dim cb As Excel.CheckBox
+        Dim u As Excel.Range = Globals.ThisAddIn.Application.Selection
+        wnd.Show()
+        ' The maximum is every check box on the sheet, not just those in the selection, because
+        ' the loop visits them all.
+        wnd.ProgressBar1.Maximum = sh.CheckBoxes.count
+        For Each cb In sh.CheckBoxes
+            ScanKeyboard(readValue2)
+            ' Stopping early keeps any deletions already made. The bar is then hidden and reset as
+            ' usual.
+            If get_out = True Then
+                Exit For
+            End If
+            ' Only the top-left cell decides. A box that overlaps the selection but starts outside
+            ' it is kept.
+            If Globals.ThisAddIn.Application.Intersect(cb.TopLeftCell, u) IsNot Nothing Then
+                cb.Delete()
+            End If
+            wnd.ProgressBar1.Value += 1
+            UpdatePBar()
+        Next cb
+        ' wnd is a shared field, so the bar is reset to zero for the next command.
+        wnd.Visible = False
+        wnd.ProgressBar1.Value = 0
+    End Sub
+
+    Private Sub btnDeleteOptionButtons_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim form As New frmregister
+            form.ShowDialog()
+            Exit Sub
+        End If
+        readValue2 = My.Computer.Registry.GetValue( _
+    "HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", _
+    "lang", Nothing)
+        If CLng(Globals.ThisAddIn.Application.Selection.Rows.Count) * CLng(Globals.ThisAddIn.Application.Selection.Columns.Count) > 50000 Then
+            If CLng(Globals.ThisAddIn.Application.Selection.cells.Count) > 50000 Then
+                Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+                If readValue2 = "english" Or readValue2 = "" Then
+                    MsgBox("Please select less than 50,000 cells.", MsgBoxStyle.Critical, "Dose for Excel")
+                    Exit Sub
+                ElseIf readValue2 = "arabic" Then
+                    MsgBox("يرجى تحديد أقل من 50,000 خلية.", MsgBoxStyle.Critical, "جرعة للإكسل")
+                    Exit Sub
+                ElseIf readValue2 = "german" Then
+                    MsgBox("Bitte wählen Sie weniger als 50,000 Zellen.", MsgBoxStyle.Critical, "Dosis für Excel")
+                    Exit Sub
+                ElseIf readValue2 = "italian" Then
+                    MsgBox("Si prega di selezionare meno di 50,000 cellule.", MsgBoxStyle.Critical, "Dose per Excel")
+                    Exit Sub
+                ElseIf readValue2 = "spanish" Then
+                    MsgBox("Por favor seleccione menos de 50,000 Células.", MsgBoxStyle.Critical, "Dosis para Excel")
+                    Exit Sub
+                End If
+            End If
+        End If
+        Dim sh As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
+        Dim cb As Excel.OptionButton
+        Dim u As Excel.Range = Globals.ThisAddIn.Application.Selection
+        wnd.Show()
+        ' The maximum counts every option button on the sheet, matching the loop below.
+        wnd.ProgressBar1.Maximum = sh.OptionButtons.count
+        For Each cb In sh.OptionButtons
+            ScanKeyboard(readValue2)
+            If get_out = True Then
+                Exit For
+            End If
+            ' As with check boxes, only the top-left cell decides whether a button is deleted.
+            If Globals.ThisAddIn.Application.Intersect(cb.TopLeftCell, u) IsNot Nothing Then
+                cb.Delete()
+            End If
+            wnd.ProgressBar1.Value += 1
+            UpdatePBar()
+        Next cb
+        wnd.Visible = False
+        wnd.ProgressBar1.Value = 0
+    End Sub
+
+    ''' <summary>
+    ''' Same steps as the merge handler, with the width stored under UCcountbycolor.
+    ''' </summary>
+    Private Sub btncountbycolor_Click(sender As Object, e As RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim f As New frmregister
+            f.ShowDialog()
+        Else
+            Dim v As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcountbycolor", vbNullString)
+            '  _____________________________________________________________________________________________________________________________
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            '  _____________________________________________________________________________________________________________________________
+            CTP_countbycolor = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcountbycolor, " ")
+            CTP_countbycolor.Visible = False
+            CTP_countbycolor.Width = IIf(v > 0, v, UCcountbycolor.f.Label3.Width + (UCcountbycolor.f.Label3.Width / 23))
+            CTP_countbycolor.DockPosition = CTP_dock_position
+            CTP_countbycolor.Visible = True
+            '  _____________________________________________________________________________________________________________________________
+            Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+            '  _____________________________________________________________________________________________________________________________
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Same steps as the merge handler, with the width stored under UCwrite_out_amounts.
+    ''' </summary>
+    Private Sub btnwriteoutamounts_Click(sender As Object, e As RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim f As New frmregister
+            f.ShowDialog()
+        Else
+            Dim v As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCwrite_out_amounts", vbNullString)
+            '  _____________________________________________________________________________________________________________________________
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            '  _____________________________________________________________________________________________________________________________
+            CTP_write_out_amounts = Globals.ThisAddIn.CustomTaskPanes.Add(New UCwrite_out_amounts, " ")
+            CTP_write_out_amounts.Visible = False
+            CTP_write_out_amounts.Width = IIf(v > 0, v, UCwrite_out_amounts.f.Label3.Width + (UCwrite_out_amounts.f.Label3.Width / 23))
+            CTP_write_out_amounts.DockPosition = CTP_dock_position
+            CTP_write_out_amounts.Visible = True
+            '  _____________________________________________________________________________________________________________________________
+            Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+            '  _____________________________________________________________________________________________________________________________
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens the merge pane for registered users. The other pane handlers repeat these steps, each
+    ''' with its own registry value name and CTP_ field.
+    ''' </summary>
+    Private Sub btnmerge_Click(sender As Object, e As RibbonControlEventArgs)
+        ' Any error moves on to the next statement. This is why the cursor is still reset to
+        ' xlDefault at the end even if reading the width or adding the pane fails.
+        On Error Resume Next
+        ' With reading_layout False the registration dialog is shown modally and no pane is
+        ' created.
+        If reading_layout = False Then
+            ' This local f hides the shared field Ribbon1.f for the rest of the block.
+            Dim f As New frmregister
+            f.ShowDialog()
+        Else
+            ' A missing value comes back as Nothing and converts to 0. A non-numeric value raises,
+            ' the error is skipped, and v stays 0. Either way 0 selects the computed default width
+            ' below.
+            Dim v As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCmerge", vbNullString)
+            '  _____________________________________________________________________________________________________________________________
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            '  _____________________________________________________________________________________________________________________________
+            CTP_merge = Globals.ThisAddIn.CustomTaskPanes.Add(New UCmerge, " ")
+            ' The pane is kept hidden while its width and dock position are set, so it first
+            ' appears already sized and docked.
+            CTP_merge.Visible = False
+            ' A saved width above zero wins. Otherwise the width is Label3's width plus one
+            ' twenty-third of it, e.g. 230 + 230 / 23 = 240. IIf evaluates both arms, so Label3 is
+            ' read even when v is used.
+            CTP_merge.Width = IIf(v > 0, v, UCmerge.f.Label3.Width + (UCmerge.f.Label3.Width / 23))
+            ' All panes share CTP_dock_position, so they dock on the same side.
+            CTP_merge.DockPosition = CTP_dock_position
+            ' Each click adds a new pane to CustomTaskPanes and replaces the reference held in
+            ' CTP_merge. Panes from earlier clicks are not removed here.
+            CTP_merge.Visible = True
+            '  _____________________________________________________________________________________________________________________________
+            Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+            '  _____________________________________________________________________________________________________________________________
+        End If
+    End Sub
+
+    Private Sub btncellcolorsadd_Click(sender As Object, e As RibbonControlEventArgs)
+        ' With Resume Next, a failed registry read or pane creation is skipped, and the cursor
+        ' reset at the end of the block still runs.
+        On Error Resume Next
+        ' While reading_layout is False, every feature shows the registration dialog modally and
+        ' then stops.
+        If reading_layout = False Then
+            Dim myform As New frmregister
+            myform.ShowDialog()
+            Exit Sub
+        End If
+
+        ' If the saved width is missing, GetValue returns Nothing, which converts to 0, so the
+        ' computed fallback width is used.
+        Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcellformat", Nothing)
+        With Globals.ThisAddIn.Application
+            ' The cursor value set here is put back at the end of the block.
+            .Cursor = 2
+            ' Each click adds a new pane and replaces the reference held in CTP_cellformat.
+            CTP_cellformat = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcellformat(), " ")
+            ' The pane stays hidden while it is sized and docked, so it first appears at its final
+            ' width and position.
+            CTP_cellformat.Visible = False
+            ' IIf evaluates both branches, so the Label3 expression is always read. The fallback
+            ' is the label width plus 1/23 of it: a width of 230 gives 230 + 10 = 240.
+            CTP_cellformat.Width = IIf(winDimension > 0, winDimension, UCcellformat.f.Label3.Width + UCcellformat.f.Label3.Width / 23)
+            ' All panes share one dock position, CTP_dock_position.
+            CTP_cellformat.DockPosition = CTP_dock_position
+            CTP_cellformat.Visible = True
+            .Cursor = -4143
+        End With
+    End Sub
 End Class

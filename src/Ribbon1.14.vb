@@ -117,7 +117,7 @@ Partial Public Class Ribbon1
         Return arrString
     End Function
 
-    Public Sub btnFavorites1_Click(sender As Object, e As RibbonControlEventArgs)
+    Public Sub btnFavorites1_Click(sender As Object, e As RibbonControlEventArgs) Handles btnFavorites1.Click
         On Error Resume Next
         If reading_layout = False Then
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
@@ -125,7 +125,7 @@ Partial Public Class Ribbon1
         Dim f1 As New frmFavorites : f1.ShowDialog()
     End Sub
 
-    Public Sub btnFavorites_Click(sender As Object, e As RibbonControlEventArgs)
+    Public Sub btnFavorites_Click(sender As Object, e As RibbonControlEventArgs) Handles btnFavorites.Click
         On Error Resume Next
         If reading_layout = False Then
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
@@ -161,5 +161,241 @@ Partial Public Class Ribbon1
         CTP_barcode.DockPosition = CTP_dock_position : CTP_barcode.Visible = True
         PaneChrome.Attach(CTP_barcode)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+    End Sub
+
+    ''' <summary>
+    ''' Each language handler follows the same steps: it saves the code under HKCU, relabels the
+    ''' ribbon, then rebuilds the favorites menu with a translated first button. The registry write
+    ''' and the relabelling run before On Error Resume Next, so an error there leaves the handler before the
+    ''' menu is touched.
+    ''' </summary>
+    Private Sub btnarabic_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnarabic.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "ar")
+        LocalizationService.Instance.SetLanguage("ar") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        ' Clearing first lets the fixed button reuse the name btnFavorites and the separator reuse
+        ' Separator15 without duplicates.
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "أضف إلى المفضلة..."
+                btn.Tag = "أضف إلى المفضلة..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                ' The button is a new object, so the click handler has to be attached again;
+                ' handlers on the cleared button do not carry over.
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            ' Favorites() runs only after the fixed button and separator are in the menu, so those
+            ' two stay first.
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnenglish_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnenglish.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "en")
+        LocalizationService.Instance.SetLanguage("en") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "Add Favorites..."
+                btn.Tag = "Add Favorites..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btngerman_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btngerman.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "de")
+        LocalizationService.Instance.SetLanguage("de") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "Füge Favoriten hinzu..."
+                btn.Tag = "Füge Favoriten hinzu..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnitalian_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnitalian.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "it")
+        LocalizationService.Instance.SetLanguage("it") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "Aggiungi preferiti..."
+                btn.Tag = "Aggiungi preferiti..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnspanish_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnspanish.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "es")
+        LocalizationService.Instance.SetLanguage("es") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "Agregar favoritos..."
+                btn.Tag = "Agregar favoritos..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnfrench_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnfrench.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "fr")
+        LocalizationService.Instance.SetLanguage("fr") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "Ajouter des favoris..."
+                btn.Tag = "Ajouter des favoris..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnportuguese_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnportuguese.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "pt")
+        LocalizationService.Instance.SetLanguage("pt") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "Adicionar favoritos..."
+                btn.Tag = "Adicionar favoritos..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnchinese_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnchinese.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "zh-Hans")
+        LocalizationService.Instance.SetLanguage("zh-Hans") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "添加收藏..."
+                btn.Tag = "添加收藏..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnjapanese_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnjapanese.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "ja")
+        LocalizationService.Instance.SetLanguage("ja") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "お気に入りに追加..."
+                btn.Tag = "お気に入りに追加..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnrussian_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnrussian.Click
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DCMT", "lang", "ru")
+        LocalizationService.Instance.SetLanguage("ru") : LocalizationService.Instance.ApplyToRibbon(Me)
+        On Error Resume Next
+        Globals.Ribbons.Ribbon1.mnuFavorites.Items.Clear()
+                Dim btn As Microsoft.Office.Tools.Ribbon.RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton()
+                btn.Label = "Добавить в избранное..."
+                btn.Tag = "Добавить в избранное..."
+                btn.Name = "btnFavorites"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btn)
+                AddHandler btn.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites_Click
+                Dim btnsep15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator = Globals.Ribbons.Ribbon1.Factory.CreateRibbonSeparator()
+                btnsep15.Name = "Separator15"
+                Globals.Ribbons.Ribbon1.mnuFavorites.Items.Add(btnsep15)
+            Globals.Ribbons.Ribbon1.Favorites()
+
+    End Sub
+
+    Private Sub btnregister_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnregister.Click
+        ' Any error from creating or showing the dialog is ignored, and the click does nothing.
+        On Error Resume Next
+        Dim frm As New frmregister
+        frm.ShowDialog()
+    End Sub
+
+    Private Sub btnabout_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnabout.Click
+        On Error Resume Next
+        Dim frm As New frmabout
+        frm.ShowDialog()
+    End Sub
+
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
+        ' Any nonzero result counts as pressed. Nothing here sets get_out back to False.
+        If GetAsyncKeyState(Keys.Escape) Then
+            get_out = True
+        End If
+    End Sub
+
+    Private Sub btnshareFB_Click(sender As Object, e As RibbonControlEventArgs) Handles btnshareFB.Click
+        Me.Navigate("https://www.facebook.com/sharer.php?u=http://www.symetra.com")
+    End Sub
+
+    Private Sub btnsharegoogle_Click(sender As Object, e As RibbonControlEventArgs) Handles btnsharegoogle.Click
+        Me.Navigate("https://plus.google.com/share?url=http://www.symetra.com")
+    End Sub
+
+    Private Sub btnsharetwitter_Click(sender As Object, e As RibbonControlEventArgs) Handles btnsharetwitter.Click
+        Me.Navigate("http://twitter.com/share?text=Dose%20for%20Excel%20Add-In&url=http://www.symetra.com")
+    End Sub
+
+    Private Sub btnonlinehelp_Click(sender As Object, e As RibbonControlEventArgs) Handles btnonlinehelp.Click
+        Navigate("https://www.addinvendor.example/features")
+    End Sub
+
+
+    Private Sub btnYTtutorials_Click(sender As Object, e As RibbonControlEventArgs) Handles btnYTtutorials.Click
+        Navigate("https://www.youtube.com/watch?v=p-FdnfsZ3nE")
+    End Sub
+
+    Private Sub btnundo_Click(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
     End Sub
 End Class

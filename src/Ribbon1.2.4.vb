@@ -3,7 +3,17 @@ Imports Microsoft.Office.Tools.Ribbon
 Partial Public Class Ribbon1
     Inherits RibbonBase
 
-    Private Sub Ribbon1_Load(ByVal sender As Object, ByVal e As RibbonUIEventArgs)
+    Dim vbaWarningsDisabled As Boolean
+    Dim screenHeight, screenWidth As Integer
+    Dim thisRibbon As Ribbon1
+    Dim compSetting As String
+    Dim isLoadingFinished As Boolean
+    Dim ribbonCustomizationEnabled, viewRibbon, reporterTab As Boolean
+    Dim fileFormatPrompt As String
+    Dim path__, temp_drive, temp_drive1, temp_drive2 As Object
+    Dim programsPath, startMenuPath, startupPath, programfiles___ As String
+
+    Private Sub Ribbon1_Load(ByVal sender As Object, ByVal e As RibbonUIEventArgs) Handles Me.Load
         ' Each step sits in its own Try so a failing registry read or call does not stop the rest
         ' of the ribbon from loading. Errors are ignored, and any variable the step would set
         ' keeps its earlier value.
@@ -193,5 +203,47 @@ Partial Public Class Ribbon1
             End If
         Catch
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Reads back what the settings dialog stores (frmbackup's OK): the reading-layout colours and
+    ''' the side the panes dock on, with the same defaults.
+    ''' </summary>
+    Private Sub load_settings()
+        cHighlightCellBackcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "cHighlightCellBackcolor", 1)
+        cHighlightCellFontcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "cHighlightCellFontcolor", 1)
+        cHighlightCrossBackcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "cHighlightCrossBackcolor", 1)
+        cHighlightCrossFontcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "cHighlightCrossFontcolor", 0)
+        txtHighlightCrossBackcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "txtHighlightCrossBackcolor", "#ffefe6")
+        txtHighlightCellBackcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "txtHighlightCellBackcolor", "LightSkyBlue")
+        txtHighlightCellFontcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "txtHighlightCellFontcolor", "Red")
+        txtHighlightCrossFontcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "txtHighlightCrossFontcolor", "Red")
+        ' Right (2) unless the dialog saved Left, as frmbackup shows it by default.
+        If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTPright", True) = True Then
+            CTP_dock_position = 2
+        Else
+            CTP_dock_position = 0
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Opens the workbook of a recent-files button; its Tag names the value under "recent files"
+    ''' that holds the path.
+    ''' </summary>
+    Private Sub RecentFile_Click(ByVal sender As Object, ByVal e As RibbonControlEventArgs)
+        On Error Resume Next
+        Dim path As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Excel\recent files", CStr(CType(sender, RibbonButton).Tag), Nothing))
+        If path <> "" Then Globals.ThisAddIn.Application.Workbooks.Open(path)
+    End Sub
+End Class
+
+''' <summary>
+''' Values that the ribbon takes at load from outside settings, kept by name.
+''' </summary>
+Friend NotInheritable Class Tools
+    Friend Shared ReadOnly Values As New Dictionary(Of String, String)
+
+    Friend Shared Sub ApplyValue(ByVal name As String, ByVal value As String)
+        Values(name) = value
     End Sub
 End Class

@@ -1,6 +1,8 @@
 Public Partial Class Ribbon1
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
+    'Required by the Component Designer.
+    Private components As System.ComponentModel.IContainer
     Friend WithEvents btnInsertOptionButtons As Microsoft.Office.Tools.Ribbon.RibbonButton
     Friend WithEvents Separator7 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
     Friend WithEvents btnBarcode As Microsoft.Office.Tools.Ribbon.RibbonButton
@@ -42,4 +44,85 @@ Public Partial Class Ribbon1
     Friend WithEvents btnabout As Microsoft.Office.Tools.Ribbon.RibbonButton
     Friend WithEvents Menu1 As Microsoft.Office.Tools.Ribbon.RibbonMenu
     Friend WithEvents btnarabic As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group11 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents TDE As Microsoft.Office.Tools.Ribbon.RibbonTab
+    Friend WithEvents Menu2 As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnsharegoogle As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnDeleteOptionButtons As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnDeleteCheckBoxes As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Public WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents TDH As Microsoft.Office.Tools.Ribbon.RibbonTab
+    Friend WithEvents Group1 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents Group10 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnexportsheets5 As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group4 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnrowtocolumn As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnworkarea As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Public WithEvents btnreadinglayout As Microsoft.Office.Tools.Ribbon.RibbonToggleButton
+    Friend WithEvents btnexportsheets As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group6 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnbackup As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btndeleteblanksheets As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsortsheets As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnnavigation As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsettings As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group9 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btncountsheets As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btncountwords As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btncountchars As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Separator1 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
+    Friend WithEvents btncommentsassistant As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnimportfilesnames As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnfilter As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnclear As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnselectrange As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents PELRITO As Microsoft.Office.Tools.Ribbon.RibbonTab
+    Friend WithEvents mnuselect As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnselectmerge As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnSelectInterval As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnSelectSpecificCells As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Separator3 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
+    Friend WithEvents btnselectlastrow As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnselectlastcolumn As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents mnuinsert As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btninsertempty As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnrandomgenerator As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btncalendarshow As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Separator4 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
+    Friend WithEvents btnInsertTitleRows As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnFillBlankCells As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnInsertCheckBoxes As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnenglish As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btngerman As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnitalian As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnspanish As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnfrench As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnportuguese As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnchinese As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnjapanese As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnrussian As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Separator13 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
+    Friend WithEvents Separator14 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
+    Friend WithEvents Group5 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnfunctions As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Separator6 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
+    Friend WithEvents btnformulahelper As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group7 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btndatacleaning As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Group8 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents btnworksheetscompare As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents mnuLinks As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnConvertHyperlinks As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnsheetsname As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Tab1 As Microsoft.Office.Tools.Ribbon.RibbonTab
+    Friend WithEvents Group2 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents mnuFavorites1 As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnFavorites1 As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Separator16 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
+    Friend WithEvents Group3 As Microsoft.Office.Tools.Ribbon.RibbonGroup
+    Friend WithEvents mnuFavorites As Microsoft.Office.Tools.Ribbon.RibbonMenu
+    Friend WithEvents btnFavorites As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents Separator15 As Microsoft.Office.Tools.Ribbon.RibbonSeparator
+    Friend WithEvents btnExtractText As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnlistscompare As Microsoft.Office.Tools.Ribbon.RibbonButton
 End Class

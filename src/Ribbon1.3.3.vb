@@ -283,8 +283,6 @@ Partial Public Class Ribbon1
         csFenster.ShowDialog()
     End Sub
 
-    Private Sub btnundo_Click(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
-    End Sub
 
     ''' <summary>
     ''' Splits on commas only and does not trim. For example, "a, ,b" gives three items with " " in

@@ -73,38 +73,6 @@ Partial Public Class Ribbon1
 
     End Sub
 
-    Private Sub btncellcolorsadd_Click(sender As Object, e As RibbonControlEventArgs)
-        ' With Resume Next, a failed registry read or pane creation is skipped, and the cursor
-        ' reset at the end of the block still runs.
-        On Error Resume Next
-        ' While reading_layout is False, every feature shows the registration dialog modally and
-        ' then stops.
-        If reading_layout = False Then
-            Dim myform As New frmregister
-            myform.ShowDialog()
-            Exit Sub
-        End If
-
-        ' If the saved width is missing, GetValue returns Nothing, which converts to 0, so the
-        ' computed fallback width is used.
-        Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcellformat", Nothing)
-        With Globals.ThisAddIn.Application
-            ' The cursor value set here is put back at the end of the block.
-            .Cursor = 2
-            ' Each click adds a new pane and replaces the reference held in CTP_cellformat.
-            CTP_cellformat = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcellformat(), " ")
-            ' The pane stays hidden while it is sized and docked, so it first appears at its final
-            ' width and position.
-            CTP_cellformat.Visible = False
-            ' IIf evaluates both branches, so the Label3 expression is always read. The fallback
-            ' is the label width plus 1/23 of it: a width of 230 gives 230 + 10 = 240.
-            CTP_cellformat.Width = IIf(winDimension > 0, winDimension, UCcellformat.f.Label3.Width + UCcellformat.f.Label3.Width / 23)
-            ' All panes share one dock position, CTP_dock_position.
-            CTP_cellformat.DockPosition = CTP_dock_position
-            CTP_cellformat.Visible = True
-            .Cursor = -4143
-        End With
-    End Sub
 
     Private Sub btnrowtocolumn_Click(sender As Object, e As RibbonControlEventArgs)
         On Error Resume Next
@@ -285,7 +253,6 @@ Partial Public Class Ribbon1
         myform2.ShowDialog()
     End Sub
 
-    Dim g As String
     Private Sub btncountsheets_Click(sender As Object, e As RibbonControlEventArgs)
         On Error Resume Next
         If reading_layout = False Then

@@ -225,14 +225,6 @@ Partial Public Class Ribbon1
 
     End Sub
 
-    Private Sub btnonlinehelp_Click(sender As Object, e As RibbonControlEventArgs)
-        Navigate("https://www.addinvendor.example/features")
-    End Sub
-
-
-    Private Sub btnYTtutorials_Click(sender As Object, e As RibbonControlEventArgs)
-        Navigate("https://www.youtube.com/watch?v=p-FdnfsZ3nE")
-    End Sub
 
     Private Sub btnregister_Click(sender As Object, e As RibbonControlEventArgs)
         On Error Resume Next

@@ -1,11 +1,6 @@
 Partial Class Ribbon1
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
-    Friend WithEvents btnsharegoogle As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnDeleteOptionButtons As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Friend WithEvents btnDeleteCheckBoxes As Microsoft.Office.Tools.Ribbon.RibbonButton
-    Public WithEvents Timer1 As System.Windows.Forms.Timer
-    Friend WithEvents TDH As Microsoft.Office.Tools.Ribbon.RibbonTab
 
     'NOTE: The following procedure is required by the Component Designer
     'It can be modified using the Component Designer.  

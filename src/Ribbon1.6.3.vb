@@ -6,46 +6,6 @@ Imports MySql.Data.MySqlClient
 Partial Public Class Ribbon1
     Inherits RibbonBase
 
-    ''' <summary>
-    ''' Opens the merge pane for registered users. The other pane handlers repeat these steps, each
-    ''' with its own registry value name and CTP_ field.
-    ''' </summary>
-    Private Sub btnmerge_Click(sender As Object, e As RibbonControlEventArgs)
-        ' Any error moves on to the next statement. This is why the cursor is still reset to
-        ' xlDefault at the end even if reading the width or adding the pane fails.
-        On Error Resume Next
-        ' With reading_layout False the registration dialog is shown modally and no pane is
-        ' created.
-        If reading_layout = False Then
-            ' This local f hides the shared field Ribbon1.f for the rest of the block.
-            Dim f As New frmregister
-            f.ShowDialog()
-        Else
-            ' A missing value comes back as Nothing and converts to 0. A non-numeric value raises,
-            ' the error is skipped, and v stays 0. Either way 0 selects the computed default width
-            ' below.
-            Dim v As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCmerge", vbNullString)
-            '  _____________________________________________________________________________________________________________________________
-            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-            '  _____________________________________________________________________________________________________________________________
-            CTP_merge = Globals.ThisAddIn.CustomTaskPanes.Add(New UCmerge, " ")
-            ' The pane is kept hidden while its width and dock position are set, so it first
-            ' appears already sized and docked.
-            CTP_merge.Visible = False
-            ' A saved width above zero wins. Otherwise the width is Label3's width plus one
-            ' twenty-third of it, e.g. 230 + 230 / 23 = 240. IIf evaluates both arms, so Label3 is
-            ' read even when v is used.
-            CTP_merge.Width = IIf(v > 0, v, UCmerge.f.Label3.Width + (UCmerge.f.Label3.Width / 23))
-            ' All panes share CTP_dock_position, so they dock on the same side.
-            CTP_merge.DockPosition = CTP_dock_position
-            ' Each click adds a new pane to CustomTaskPanes and replaces the reference held in
-            ' CTP_merge. Panes from earlier clicks are not removed here.
-            CTP_merge.Visible = True
-            '  _____________________________________________________________________________________________________________________________
-            Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
-            '  _____________________________________________________________________________________________________________________________
-        End If
-    End Sub
 
     ''' <summary>
     ''' Same steps as the merge handler, with the width stored under UCcomments.
@@ -71,29 +31,6 @@ Partial Public Class Ribbon1
         End If
     End Sub
 
-    ''' <summary>
-    ''' Same steps as the merge handler, with the width stored under UCwrite_out_amounts.
-    ''' </summary>
-    Private Sub btnwriteoutamounts_Click(sender As Object, e As RibbonControlEventArgs)
-        On Error Resume Next
-        If reading_layout = False Then
-            Dim f As New frmregister
-            f.ShowDialog()
-        Else
-            Dim v As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCwrite_out_amounts", vbNullString)
-            '  _____________________________________________________________________________________________________________________________
-            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-            '  _____________________________________________________________________________________________________________________________
-            CTP_write_out_amounts = Globals.ThisAddIn.CustomTaskPanes.Add(New UCwrite_out_amounts, " ")
-            CTP_write_out_amounts.Visible = False
-            CTP_write_out_amounts.Width = IIf(v > 0, v, UCwrite_out_amounts.f.Label3.Width + (UCwrite_out_amounts.f.Label3.Width / 23))
-            CTP_write_out_amounts.DockPosition = CTP_dock_position
-            CTP_write_out_amounts.Visible = True
-            '  _____________________________________________________________________________________________________________________________
-            Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
-            '  _____________________________________________________________________________________________________________________________
-        End If
-    End Sub
 
     ''' <summary>
     ''' Filters the active sheet on the selection's displayed value for registered users.
@@ -156,29 +93,6 @@ Partial Public Class Ribbon1
         End If
     End Sub
 
-    ''' <summary>
-    ''' Same steps as the merge handler, with the width stored under UCcountbycolor.
-    ''' </summary>
-    Private Sub btncountbycolor_Click(sender As Object, e As RibbonControlEventArgs)
-        On Error Resume Next
-        If reading_layout = False Then
-            Dim f As New frmregister
-            f.ShowDialog()
-        Else
-            Dim v As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcountbycolor", vbNullString)
-            '  _____________________________________________________________________________________________________________________________
-            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-            '  _____________________________________________________________________________________________________________________________
-            CTP_countbycolor = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcountbycolor, " ")
-            CTP_countbycolor.Visible = False
-            CTP_countbycolor.Width = IIf(v > 0, v, UCcountbycolor.f.Label3.Width + (UCcountbycolor.f.Label3.Width / 23))
-            CTP_countbycolor.DockPosition = CTP_dock_position
-            CTP_countbycolor.Visible = True
-            '  _____________________________________________________________________________________________________________________________
-            Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
-            '  _____________________________________________________________________________________________________________________________
-        End If
-    End Sub
 
     ''' <summary>
     ''' Same steps as the merge handler, with the width stored under UCformulahelper.

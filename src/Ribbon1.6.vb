@@ -326,4 +326,70 @@ err2:
         My.Computer.FileSystem.WriteAllText(FileName, String.Join(vbCrLf, sFileContents), False)
     End Sub
 
+    Friend Function GetCPU() As String
+        Dim cpuInfo As String = String.Empty
+        Dim q As New SelectQuery("Win32_Processor")
+        Dim s As New ManagementObjectSearcher(q)
+        ' With several processors only the last ProcessorId is kept; with none the result stays
+        ' empty.
+        For Each oReturn As ManagementObject In s.Get()
+            cpuInfo = oReturn("ProcessorId").ToString
+        Next
+        Return cpuInfo
+    End Function
+
+    Friend Function GetMB() As String
+        Dim MBInfo As String = String.Empty
+        Dim q As New SelectQuery("Win32_BaseBoard")
+        Dim s As New ManagementObjectSearcher(q)
+        ' Only the last board's serial survives the loop.
+        For Each oReturn As ManagementObject In s.Get()
+            MBInfo = oReturn("SerialNumber").ToString
+        Next
+        Return MBInfo
+    End Function
+
+    Private Function GetDriveSerialNumbers() As String
+        Dim strComputer As String = "."
+        Dim objWMIService As Object = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & strComputer & "\root\cimv2")
+        Dim colItems As Object = objWMIService.ExecQuery("SELECT * FROM Win32_DiskDrive")
+        Dim serials As String = ""
+
+        For Each objItem As Object In colItems
+            ' Each serial is prefixed with a two-character line break, so "A" and "B" build CR LF
+            ' A CR LF B.
+            serials = serials & vbNewLine & objItem.SerialNumber
+        Next
+
+        If (serials.Length > 2) Then
+            ' Dropping the first two characters removes the leading break, leaving one serial per
+            ' line, e.g. "A" CR LF "B".
+            serials = serials.Substring(2)
+        End If
+        Return serials
+    End Function
+
+    Friend Function GetDiskSerialNumber(Optional ByVal drive As String = "C") As String
+        ' The drive is a bare letter; the colon is added here, so "C" queries device "C:".
+        Dim drvClass As New ManagementObject(String.Format("win32_logicaldisk.deviceid=""{0}:""", drive))
+        drvClass.Get()
+        Return drvClass("VolumeSerialNumber").ToString
+    End Function
+
+    Private Function GetIPs() As String
+        Dim strComputer As String = "."
+        Dim objWMIService As Object = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & strComputer & "\root\cimv2")
+        Dim colItems As Object = objWMIService.ExecQuery("SELECT * FROM Win32_NetworkAdapterConfiguration")
+        Dim ip As String = ""
+
+        For Each objItem As Object In colItems
+            ip = ip & vbNewLine & objItem.IPAddress
+        Next
+        ' As with drive serials, this strips the leading two-character line break.
+        If (ip.Length > 2) Then
+            ip = ip.Substring(2)
+        End If
+
+        Return ip
+    End Function
 End Class

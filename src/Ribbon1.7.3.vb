@@ -13,7 +13,6 @@ Imports System.Windows.Forms
 Partial Public Class Ribbon1
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
-    Private h As Integer
 
     Private Sub btndatacleaning_Click(sender As Object, e As RibbonControlEventArgs)
         ' With Resume Next a failing step is skipped and the rest still runs, so the cursor is
@@ -45,17 +44,6 @@ Partial Public Class Ribbon1
         Process.Start(NavTo)
     End Sub
 
-    Private Sub btnshareFB_Click(sender As Object, e As RibbonControlEventArgs)
-        Me.Navigate("https://www.facebook.com/sharer.php?u=http://www.symetra.com")
-    End Sub
-
-    Private Sub btnsharegoogle_Click(sender As Object, e As RibbonControlEventArgs)
-        Me.Navigate("https://plus.google.com/share?url=http://www.symetra.com")
-    End Sub
-
-    Private Sub btnsharetwitter_Click(sender As Object, e As RibbonControlEventArgs)
-        Me.Navigate("http://twitter.com/share?text=Dose%20for%20Excel%20Add-In&url=http://www.symetra.com")
-    End Sub
 
     Private Sub btnspanish_Click(sender As Object, e As RibbonControlEventArgs)
         ' The language is saved before langs runs, so code that reads "lang" from the registry
@@ -82,12 +70,6 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlDefault
     End Sub
 
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
-        ' Any nonzero result counts as pressed. Nothing here sets get_out back to False.
-        If GetAsyncKeyState(Keys.Escape) Then
-            get_out = True
-        End If
-    End Sub
 
     Private Sub btnselectrange_Click(sender As Object, e As RibbonControlEventArgs)
         On Error Resume Next

@@ -6,6 +6,9 @@ Imports Microsoft.Office.Tools.Ribbon
 Imports System.Text.RegularExpressions
 Partial Public Class Ribbon1
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
+    Dim FILE_NAME As String
+    Dim lines1() As String
+    Dim readValue_d3 As String
     Public Sub check_reg()
         On Error Resume Next
         version = VersionNo.Major.ToString & "." & VersionNo.Minor.ToString & "." & VersionNo.Build.ToString

@@ -383,6 +383,8 @@ Partial Public Class Ribbon1
         Dim p As New frmbackup : p.ShowDialog()
     End Sub
 
+    Dim msg As String
+
     Private Sub btncountsheets_Click(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
         On Error Resume Next
         If reading_layout = False Then

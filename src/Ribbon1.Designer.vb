@@ -44,6 +44,8 @@ Partial Public Class Ribbon1
         Me.btncolumns = Me.Factory.CreateRibbonButton()
         Me.Separator8 = Me.Factory.CreateRibbonSeparator()
         Me.btndeleteillustrations = Me.Factory.CreateRibbonButton()
+        Me.btnDeleteCheckBoxes = Me.Factory.CreateRibbonButton()
+        Me.btnDeleteOptionButtons = Me.Factory.CreateRibbonButton()
         Me.Separator9 = Me.Factory.CreateRibbonSeparator()
         Me.btnRemoveallMacro = Me.Factory.CreateRibbonButton()
         Me.Separator14 = Me.Factory.CreateRibbonSeparator()
@@ -112,6 +114,7 @@ Partial Public Class Ribbon1
         Me.btnYTtutorials = Me.Factory.CreateRibbonButton()
         Me.btnshareFB = Me.Factory.CreateRibbonButton()
         Me.btnsharetwitter = Me.Factory.CreateRibbonButton()
+        Me.btnsharegoogle = Me.Factory.CreateRibbonButton()
         Me.Separator2 = Me.Factory.CreateRibbonSeparator()
         Me.btnCheckUpdate = Me.Factory.CreateRibbonButton()
         Me.btnregister = Me.Factory.CreateRibbonButton()
@@ -122,6 +125,7 @@ Partial Public Class Ribbon1
         Me.btnFavorites1 = Me.Factory.CreateRibbonButton()
         Me.Separator16 = Me.Factory.CreateRibbonSeparator()
         Me.btnexportsheets5 = Me.Factory.CreateRibbonButton()
+        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.TDH.SuspendLayout()
         Me.Group3.SuspendLayout()
         Me.Group4.SuspendLayout()
@@ -444,6 +448,8 @@ Partial Public Class Ribbon1
         Me.mnudelete.Items.Add(Me.btncolumns)
         Me.mnudelete.Items.Add(Me.Separator8)
         Me.mnudelete.Items.Add(Me.btndeleteillustrations)
+        Me.mnudelete.Items.Add(Me.btnDeleteCheckBoxes)
+        Me.mnudelete.Items.Add(Me.btnDeleteOptionButtons)
         Me.mnudelete.Items.Add(Me.Separator9)
         Me.mnudelete.Items.Add(Me.btnRemoveallMacro)
         Me.mnudelete.Label = "Delete"
@@ -484,6 +490,22 @@ Partial Public Class Ribbon1
         Me.btndeleteillustrations.ScreenTip = "Delete Illustrations and Objects"
         Me.btndeleteillustrations.ShowImage = True
         Me.btndeleteillustrations.SuperTip = "1. Delete Charts"
+        '
+        'btnDeleteCheckBoxes
+        '
+        Me.btnDeleteCheckBoxes.Label = "Batch Delete Check Boxes"
+        Me.btnDeleteCheckBoxes.Name = "btnDeleteCheckBoxes"
+        Me.btnDeleteCheckBoxes.ScreenTip = "Batch Delete Check Boxes"
+        Me.btnDeleteCheckBoxes.ShowImage = True
+        Me.btnDeleteCheckBoxes.SuperTip = "Delete all check boxes in a selection with one click"
+        '
+        'btnDeleteOptionButtons
+        '
+        Me.btnDeleteOptionButtons.Label = "Batch Delete Option Buttons"
+        Me.btnDeleteOptionButtons.Name = "btnDeleteOptionButtons"
+        Me.btnDeleteOptionButtons.ScreenTip = "Batch Delete Option Buttons"
+        Me.btnDeleteOptionButtons.ShowImage = True
+        Me.btnDeleteOptionButtons.SuperTip = "Delete all option buttons in a selection with one click"
         '
         'Separator9
         '
@@ -959,6 +981,7 @@ Partial Public Class Ribbon1
         Me.Menu3.Items.Add(Me.btnYTtutorials)
         Me.Menu3.Items.Add(Me.btnshareFB)
         Me.Menu3.Items.Add(Me.btnsharetwitter)
+        Me.Menu3.Items.Add(Me.btnsharegoogle)
         Me.Menu3.Items.Add(Me.Separator2)
         Me.Menu3.Items.Add(Me.btnCheckUpdate)
         Me.Menu3.Items.Add(Me.btnregister)
@@ -1076,6 +1099,12 @@ Partial Public Class Ribbon1
         Me.btnsharetwitter.Name = "btnsharetwitter"
         Me.btnsharetwitter.ShowImage = True
         '
+        'btnsharegoogle
+        '
+        Me.btnsharegoogle.Label = "Share on Google+"
+        Me.btnsharegoogle.Name = "btnsharegoogle"
+        Me.btnsharegoogle.ShowImage = True
+        '
         'Separator2
         '
         Me.Separator2.Name = "Separator2"
@@ -1141,6 +1170,10 @@ Partial Public Class Ribbon1
         Me.btnexportsheets5.Name = "btnexportsheets5"
         Me.btnexportsheets5.ScreenTip = "Export sheets each in separate workbook to your local disk"
         Me.btnexportsheets5.ShowImage = True
+        '
+        'Timer1
+        '
+        Me.Timer1.Interval = 1000
         '
         'Ribbon1
         '

@@ -854,7 +854,7 @@ InsertFailed:
     Private Function GenerateZXingBarcode(value As String, includeText As Boolean) As Bitmap
         On Error GoTo ErrorHandler
 
-        Dim writer As New ZXing.Windows.Compatibility.BarcodeWriter()
+        Dim writer As New ZXing.BarcodeWriter()
 
         ' Set barcode format
         Select Case selectedBarcodeType

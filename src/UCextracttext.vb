@@ -341,8 +341,8 @@ Public Class UCextracttext
             last = InStr(first + 1, str, strbetween2)
             If last = 0 Then Exit Do
             ' Searching for the closing marker starts one character after the opening one, and the
-            ' next search starts at the closing marker, so with equal markers a closing marker can
-            ' open the next match. Example: "a[b]c[d]" with "[" and "]" gives "b d"; with pos 2 it
+            ' next search starts after the closing marker, so with equal markers a closing marker
+            ' never opens the next match. Example: "a[b]c[d]" with "[" and "]" gives "b d"; with pos 2 it
             ' gives "d".
             this = Mid(str, first + Len(strbetween1), last - first - Len(strbetween1))
             ' With dupes on, a match is kept only if it is not already in the joined result, found
@@ -358,7 +358,7 @@ Public Class UCextracttext
                     Exit Do
                 End If
             End If
-            first = last
+            first = last + Len(strbetween2)
         Loop
         ' pos 0 returns every match joined; a pos past the last match returns an empty string
         ' rather than the last match found.

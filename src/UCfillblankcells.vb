@@ -692,13 +692,13 @@ continue25:
 
         Dim runColAbs As Long = 0, runStartRowAbs As Long = 0, runEndRowAbs As Long = 0
 
-        For r = 1 To numRows
+        For rw = 1 To numRows
             ScanKeyboard("")
             If get_out Then Exit For
 
             For c = 1 To numCols
-                If CellObj(vals, r, c, total) Is Nothing Then
-                    Dim rowAbs As Long = startRow + r - 1
+                If CellObj(vals, rw, c, total) Is Nothing Then
+                    Dim rowAbs As Long = startRow + rw - 1
                     Dim colAbs As Long = startCol + c - 1
                     ' A run grows only when the last blank recorded is the cell directly above.
                     ' Any blank in another column in between starts a new run.

@@ -115,4 +115,30 @@ finish:
         select_range()
     End Sub
 
+    ' A ticked fixed box makes its argument's address absolute, an unticked one relative, in the
+    ' same forms select_range writes. Text that is not a range stays as typed.
+    Private Sub chkfixed1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkfixed1.CheckedChanged
+        txtarg1.Text = fixed_address(txtarg1.Text, chkfixed1.Checked, buf_row_fixed1)
+    End Sub
+
+    Private Sub chkfixed2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkfixed2.CheckedChanged
+        txtarg2.Text = fixed_address(txtarg2.Text, chkfixed2.Checked, buf_row_fixed2)
+    End Sub
+
+    Private Sub chkfixed3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkfixed3.CheckedChanged
+        txtarg3.Text = fixed_address(txtarg3.Text, chkfixed3.Checked, buf_row_fixed3)
+    End Sub
+
+    Private Sub chkfixed4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkfixed4.CheckedChanged
+        txtarg4.Text = fixed_address(txtarg4.Text, chkfixed4.Checked, buf_row_fixed4)
+    End Sub
+
+    Private Function fixed_address(ByVal arg As String, ByVal fixd As Boolean, ByVal row_fixed As Boolean) As String
+        If Not range_check(arg) Then Return arg
+        Dim rng As Excel.Range = Globals.ThisAddIn.Application.Range(arg)
+        If fixd Then Return rng.Address(, , xlA1, True)
+        If row_fixed Then Return rng.Address(, 0, xlA1, True) + ":" + rng.Address(0, 0, xlA1, True)
+        Return rng.Address(0, 0, xlA1, True)
+    End Function
+
 End Class

@@ -2447,4 +2447,43 @@ err1:
         End If
     End Sub
 
+    ' msg1 to msg4 check that the first 1 to 4 argument boxes are filled. A missing one is named
+    ' in msg and shown; the caller then stops before writing anything.
+    Private Sub msg1()
+        msg_args(1)
+    End Sub
+
+    Private Sub msg2()
+        msg_args(2)
+    End Sub
+
+    Private Sub msg3()
+        msg_args(3)
+    End Sub
+
+    Private Sub msg4()
+        msg_args(4)
+    End Sub
+
+    Private Sub msg_args(ByVal n As Integer)
+        Dim txt() As TextBox = {txtarg1, txtarg2, txtarg3, txtarg4}
+        Dim lbl() As Label = {lblarg1, lblarg2, lblarg3, lblarg4}
+        msg = ""
+        For i As Integer = 0 To n - 1
+            If txt(i).Text = "" Then msg = msg & ChrW(45) & lbl(i).Text.TrimEnd(":"c) & " " & LocalizationService.T("is missing.") & vbCrLf
+        Next
+        If msg <> "" Then MsgBox(msg, vbCritical, LocalizationService.T("Formula Helper"))
+    End Sub
+
+    ''' <summary>True when the text is a range reference (Excel resolves it), so it goes into the
+    ''' formula bare; a number or a word gives False and is quoted.</summary>
+    Private Function range_check(ByVal arg As String) As Boolean
+        Try
+            Dim rng As exc.Range = Globals.ThisAddIn.Application.Range(arg)
+            Return rng IsNot Nothing
+        Catch
+            Return False
+        End Try
+    End Function
+
 End Class

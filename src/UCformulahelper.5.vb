@@ -34,205 +34,205 @@ Partial Public Class UCformulahelper
             ' the file is absent.
             Select Case select_formula
                 Case 7
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\Count_cells_between_dates.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/Count_cells_between_dates.png")
                 Case 8
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_between_two_numbers.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_between_two_numbers.png")
                 Case 9
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_equal_to.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_equal_to.png")
                 Case 10
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_equal_to_case_sensitive.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_equal_to_case_sensitive.png")
                 Case 11
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_equal_to_either_x_or_y.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_equal_to_either_x_or_y.png")
                 Case 12
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_greater_than.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_greater_than.png")
                 Case 13
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_less_than.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_less_than.png")
                 Case 14
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_not_equal_to.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_not_equal_to.png")
                 Case 15
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_not_equal_to_x_or_y.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_not_equal_to_x_or_y.png")
                 Case 16
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_are_blank.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_are_blank.png")
                 Case 17
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_are_not_blank.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_are_not_blank.png")
                 Case 18
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_begin_with.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_begin_with.png")
                 Case 19
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_certain_number_of_characters.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_certain_number_of_characters.png")
                 Case 20
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_either_x_or_y.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_either_x_or_y.png")
                 Case 21
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_errors.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_errors.png")
                 Case 22
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_negative_numbers.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_negative_numbers.png")
                 Case 23
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_numbers.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_numbers.png")
                 Case 24
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_odd_numbers.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_odd_numbers.png")
                 Case 25
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_positive_numbers.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_positive_numbers.png")
                 Case 26
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_specific_text.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_specific_text.png")
                 Case 27
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_contain_text.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_contain_text.png")
                 Case 28
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_do_not_contain.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_do_not_contain.png")
                 Case 29
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_do_not_contain_errors.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_do_not_contain_errors.png")
                 Case 30
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_cells_that_end_with.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_cells_that_end_with.png")
                 Case 31
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_if_two_criteria_match.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_if_two_criteria_match.png")
                 Case 32
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_matches_between_two_columns.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_matches_between_two_columns.png")
                 Case 34
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_multiple_criteria_with_NOT_logic.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_multiple_criteria_with_NOT_logic.png")
                 Case 35
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_rows_with_multiple_OR_criteria.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_rows_with_multiple_OR_criteria.png")
                 Case 36
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_total_matches_in_two_ranges.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_total_matches_in_two_ranges.png")
                 Case 37
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_unique_numeric_values_in_a_range.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_unique_numeric_values_in_a_range.png")
                 Case 38
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_unique_numeric_values_with_criteria.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_unique_numeric_values_with_criteria.png")
                 Case 39
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_unique_text_values_in_a_range.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_unique_text_values_in_a_range.png")
                 Case 40
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_unique_text_values_with_criteria.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_unique_text_values_with_criteria.png")
                 Case 41
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_unique_values_in_a_range_with_COUNTIF.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_unique_values_in_a_range_with_COUNTIF.png")
                 Case 42
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_visible_rows_in_a_filtered_list.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_visible_rows_in_a_filtered_list.png")
                 Case 43
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_visible_rows_only_with_criteria.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_visible_rows_only_with_criteria.png")
                 Case 44
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\countif_by_weekday.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/countif_by_weekday.png")
                 Case 57
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\group_numbers_into_ranges_with_COUNTIFS.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/group_numbers_into_ranges_with_COUNTIFS.png")
                 Case 68
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\running_count_of_occurrence_in_list.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/running_count_of_occurrence_in_list.png")
                 Case 95
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\summary_count_by_month_with_COUNTIFS.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/summary_count_by_month_with_COUNTIFS.png")
                 Case 96
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\summary_count_with_COUNTIF.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/summary_count_with_COUNTIF.png")
                 Case 97
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\summary_count_with_percentage_breakdown.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/summary_count_with_percentage_breakdown.png")
                 Case 98
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\Two-way_summary_count_with_COUNTIFS.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/Two-way_summary_count_with_COUNTIFS.png")
                 Case 6
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\calculate_running_total.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/calculate_running_total.png")
                 Case 71
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\subtotal_by_criteria.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/subtotal_by_criteria.png")
                 Case 72
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_by_month.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_by_month.png")
                 Case 73
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_by_month_ignore_year.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_by_month_ignore_year.png")
                 Case 74
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_by_week.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_by_week.png")
                 Case 75
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_by_weekday.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_by_weekday.png")
                 Case 77
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_begins_with.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_begins_with.png")
                 Case 78
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_between.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_between.png")
                 Case 76
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_by_year.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_by_year.png")
                 Case 79
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_cell_contains_text_in_another_cell.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_cell_contains_text_in_another_cell.png")
                 Case 80
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_cells_are_equal_to.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_cells_are_equal_to.png")
                 Case 81
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_cells_are_not_equal_to.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_cells_are_not_equal_to.png")
                 Case 82
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_cells_contain_both_x_and_y.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_cells_contain_both_x_and_y.png")
                 Case 83
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_cells_contain_either_x_or_y.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_cells_contain_either_x_or_y.png")
                 Case 84
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_cells_contain_specific_text.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_cells_contain_specific_text.png")
                 Case 85
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_date_is_between.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_date_is_between.png")
                 Case 86
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_date_is_greater_than.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_date_is_greater_than.png")
                 Case 87
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_ends_with.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_ends_with.png")
                 Case 88
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_equal_to_either_x_or_y.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_equal_to_either_x_or_y.png")
                 Case 89
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_greater_than.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_greater_than.png")
                 Case 90
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\Sum_if_less_than.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/Sum_if_less_than.png")
                 Case 91
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_not_blank.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_not_blank.png")
                 Case 92
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_if_one_criteria_multiple_columns.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_if_one_criteria_multiple_columns.png")
                 Case 93
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\sum_visible_rows_in_a_filtered_list.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/sum_visible_rows_in_a_filtered_list.png")
                 Case 94
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\SUMIFS_with_multiple_criteria_and_OR_logic.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/SUMIFS_with_multiple_criteria_and_OR_logic.png")
                 Case 0
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\average_by_month.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/average_by_month.png")
                 Case 1
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\average_numbers_ignore_zero.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/average_numbers_ignore_zero.png")
                 Case 2
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\average_top_3_scores.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/average_top_3_scores.png")
                 Case 99
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\weighted_average.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/weighted_average.png")
                 Case 58
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\large_with_criteria.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/large_with_criteria.png")
                 Case 59
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\larger_of_two_values.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/larger_of_two_values.png")
                 Case 65
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\maximum_value_if.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/maximum_value_if.png")
                 Case 66
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\minimum_value_if.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/minimum_value_if.png")
                 Case 69
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\small_with_criteria.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/small_with_criteria.png")
                 Case 67
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\nth_smallest_value.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/nth_smallest_value.png")
                 Case 70
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\smaller_of_two_values.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/smaller_of_two_values.png")
                 Case 3
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\basic_INDEX_MATCH_approximate.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/basic_INDEX_MATCH_approximate.png")
                 Case 4
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\basic_INDEX_MATCH_exact.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/basic_INDEX_MATCH_exact.png")
                 Case 5
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\basic_Tax_Rate_calculation_with_VLOOKUP.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/basic_Tax_Rate_calculation_with_VLOOKUP.png")
                 Case 33
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\count_missing_values.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/count_missing_values.png")
                 Case 45
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\dynamic_lookup_table_with_INDIRECT.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/dynamic_lookup_table_with_INDIRECT.png")
                 Case 46
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\exact_match_lookup_with_INDEX_and_MATCH.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/exact_match_lookup_with_INDEX_and_MATCH.png")
                 Case 47
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\exact_match_lookup_with_SUMPRODUCT.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/exact_match_lookup_with_SUMPRODUCT.png")
                 Case 48
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\find_lowest_n_values.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/find_lowest_n_values.png")
                 Case 49
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\find_missing_values.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/find_missing_values.png")
                 Case 50
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\first_match_in_range_with_wildcard.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/first_match_in_range_with_wildcard.png")
                 Case 51
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\get_first_match_cell_contains.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/get_first_match_cell_contains.png")
                 Case 52
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\get_first_non-blank_value_in_a_list.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/get_first_non-blank_value_in_a_list.png")
                 Case 53
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\get_first_text_value_in_a_list.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/get_first_text_value_in_a_list.png")
                 Case 54
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\get_first_text_value_with_HLOOKUP.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/get_first_text_value_with_HLOOKUP.png")
                 Case 55
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\get_last_match.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/get_last_match.png")
                 Case 56
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\get_last_match_cell_contains.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/get_last_match_cell_contains.png")
                 Case 60
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\lookup_and_sum_column.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/lookup_and_sum_column.png")
                 Case 61
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\lookup_latest_price.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/lookup_latest_price.png")
                 Case 62
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\lookup_lowest_value.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/lookup_lowest_value.png")
                 Case 63
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\match_first_error.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/match_first_error.png")
                 Case 64
-                    frm.PictureBox1.Image = Image.FromFile(path & "\Formula Pics\match_next_highest_value.png")
+                    frm.PictureBox1.Image = Image.FromFile(path & "/Formula Pics/match_next_highest_value.png")
                 ' Reached for -1 and for any index without a picture. The already open form is
                 ' closed so the user is not left with an empty window.
                 Case Else

@@ -130,7 +130,7 @@ If rng(f, 1).text IsNot Nothing Then
         words = Split(NewString, char1)
         If UBound(words) > 0 Then
         lastElement = words(UBound(words))
-        Array.Clear(words, 0, words.Length)
+        ReDim words(1)
         ' The left part is the text minus the last piece and one delimiter. Example: "a,b,c" gives
         ' last piece "c", and Left takes 5 - (1 + 1) = 3 characters, "a,b".
         words(0) = Strings.Left(NewString, Len(NewString) - (Len(lastElement) + Len(char1)))

@@ -415,13 +415,13 @@ Finish:
     ''' Empty cells and text come back unchanged, and numbers are replaced by their wording. Text
     ''' that also reads as a date is left as is.
     ''' </summary>
-    Private Function oneCell(ByVal cellValue As String)
+    Private Function oneCell(ByVal cellValue As Object)
         On Error Resume Next
         ' This test is also true for "", so blank cells stay blank.
-        If cellValue = Nothing Then
+        If CStr(cellValue) = Nothing Then
             oneCell = cellValue
         Else
-            If IsNumeric(cellValue) And Not IsDate(cellValue) Then
+            If TypeOf cellValue Is Double OrElse IsNumeric(cellValue) And Not IsDate(cellValue) Then
                 cellValue = SpellNumber(cellValue)
             End If
             oneCell = cellValue

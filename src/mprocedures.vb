@@ -86,7 +86,26 @@ Module mprocedures
     Public reading_layout As Boolean
     Public readinglayout_prev As Microsoft.Office.Interop.Excel.Range
     Public formulaViewFormFlag As String
-    Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vkey As Integer) As Short
+    Private Declare Function GetAsyncKeyStateUser32 Lib "user32" Alias "GetAsyncKeyState" (ByVal vkey As Integer) As Short
+    Private user32Missing As Boolean
+
+    ''' <summary>
+    ''' Key state from user32. Where user32 can't be had (Mono off Windows) no key reads as down,
+    ''' so the loops that poll Esc run to their end.
+    ''' </summary>
+    Public Function GetAsyncKeyState(ByVal vkey As Integer) As Short
+        If user32Missing Then Return 0
+        Try
+            Return GetAsyncKeyStateUser32(vkey)
+        Catch ex As Exception When TypeOf ex Is EntryPointNotFoundException OrElse TypeOf ex Is DllNotFoundException
+            user32Missing = True
+            Return 0
+        End Try
+    End Function
+
+    ' The Esc flag under the name that the split, amounts, calendar, duplicates and check-box panes read;
+    ' ScanKeyboard sets it together with get_out.
+    Public out As Boolean
 
 
     Function GetSafeExcelApp() As Object
@@ -188,6 +207,21 @@ Module mprocedures
         Return ShowOwnedDialog(text, caption, buttons, icon)
     End Function
 
+    ''' <summary>
+    ''' Re-checks the stored licence: True only for a signed certificate of this machine, paid or
+    ''' trial (LicenseManager.IsLicensed). With online True the server is asked to refresh the
+    ''' certificate first.
+    ''' </summary>
+    Public Async Function CheckLicense(online As Boolean) As Task(Of Boolean)
+        If online Then
+            Try
+                Await Licensing.LicenseManager.RefreshAsync()
+            Catch
+            End Try
+        End If
+        Return Licensing.LicenseManager.IsLicensed()
+    End Function
+
     Public Sub ScanKeyboard_chatgpt(Optional ByVal readValue3 As String = "")
         'Check if Esc has been pressed
         If CBool(GetAsyncKeyState(27) And &H8000) Then
@@ -211,9 +245,11 @@ Module mprocedures
         ' get_out is cleared on every call, so it is only True if Esc is down during this scan.
         ' get_out_chatgpt is never cleared here and stays True until a caller resets it.
         get_out = False
+        out = False
         '##########  Check if Esc has been pressed
         If CBool(GetAsyncKeyState(27) And &H8000) Then
             get_out = True
+            out = True
             acurrentApp = TryCast(GetSafeExcelApp(), Excel.Application)
             If acurrentApp Is Nothing Then acurrentApp = Globals.ThisAddIn.Application
             acurrentApp.Cursor = Excel.XlMousePointer.xlDefault

@@ -310,6 +310,15 @@ Public NotInheritable Class LicenseManager
         Return HandleCertResponse(resp)
     End Function
 
+    ''' <summary>
+    ''' Foreground check at startup for a stored certificate that reads Expired or WrongMachine:
+    ''' the server is asked to refresh it, and a renewed certificate is stored, so the next
+    ''' GetState sees it. A refusal or no answer leaves the store as RefreshAsync leaves it.
+    ''' </summary>
+    Public Shared Async Function RunStartupVerificationAsync() As Task
+        Await RefreshAsync()
+    End Function
+
     Public Shared Async Function HeartbeatAsync() As Task(Of Boolean)
         Dim certStr = CertStore.ReadAny()
         ' Heartbeat reports False only on an explicit "revoked" flag. Having no certificate, a
@@ -375,7 +384,7 @@ Public NotInheritable Class LicenseManager
             ServicePointManager.SecurityProtocol = CType(3072, SecurityProtocolType)
         End Try
 
-        Dim url As String = ApiBase & endpointFile
+        Dim url As String = ServerAddress.Resolve(ApiBase & endpointFile)
         Dim req As HttpWebRequest = CType(WebRequest.Create(url), HttpWebRequest)
         req.Method = "POST"
         req.ContentType = "application/json"

@@ -1,0 +1,301 @@
+' The start's window: the add-in's ribbon tabs, the active sheet as a grid whose selection is
+' Application.Selection, the sheet tabs, and the task panes the add-in makes visible.
+Imports Microsoft.Office.Tools
+Imports Microsoft.Office.Tools.Ribbon
+Imports Excel = Microsoft.Office.Interop.Excel
+
+Public Class MainWindow
+    Inherits Form
+
+    Private ReadOnly host As AddInHost
+    Private ReadOnly ribbonTabs As New TabControl With {.Dock = DockStyle.Top, .Height = 120}
+    Private ReadOnly grid As New DataGridView With {.Dock = DockStyle.Fill, .VirtualMode = True, .AllowUserToAddRows = False}
+    Private ReadOnly sheetTabs As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 30}
+    Private ReadOnly paneArea As New Panel With {.Dock = DockStyle.Right, .AutoSize = True}
+    Private ReadOnly leftPaneArea As New Panel With {.Dock = DockStyle.Left, .AutoSize = True}
+    Private ReadOnly bound As New Dictionary(Of Control, RibbonControl)
+    Private ReadOnly ticker As New Timer With {.Interval = 500}
+    Private syncing As Boolean
+
+    Public Sub New(ByVal host As AddInHost)
+        Me.host = host
+        Text = "Excel (stand-in) - Dose for Excel"
+        Width = 1280 : Height = 800
+        Controls.Add(grid)
+        Controls.Add(paneArea)
+        Controls.Add(leftPaneArea)
+        Controls.Add(sheetTabs)
+        Controls.Add(ribbonTabs)
+        BuildRibbon()
+        AddHandler grid.CellValueNeeded, AddressOf Grid_CellValueNeeded
+        AddHandler grid.CellValuePushed, AddressOf Grid_CellValuePushed
+        AddHandler grid.SelectionChanged, AddressOf Grid_SelectionChanged
+        AddHandler grid.CellFormatting, AddressOf Grid_CellFormatting
+        AddHandler ticker.Tick, Sub() SyncAll()
+        ticker.Start()
+        SyncAll()
+    End Sub
+
+    ' ---- Ribbon -------------------------------------------------------------------------------
+
+    Private Sub BuildRibbon()
+        For Each r In host.Ribbons
+            For Each rtab In r.Tabs
+                Dim title = If(rtab.ControlId.ControlIdType = RibbonControlIdType.Office, rtab.ControlId.OfficeId.Replace("Tab", ""), rtab.Label)
+                Dim page As New TabPage(title)
+                Dim strip As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False, .AutoScroll = True}
+                page.Controls.Add(strip)
+                For Each grp In rtab.Groups
+                    Dim box As New GroupBox With {.Text = grp.Label, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
+                    Dim items As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = True, .MaximumSize = New Size(0, 78)}
+                    box.Controls.Add(items)
+                    bound(box) = grp
+                    For Each item In grp.Items
+                        Dim c = MakeControl(item)
+                        If c IsNot Nothing Then items.Controls.Add(c)
+                    Next
+                    strip.Controls.Add(box)
+                Next
+                ribbonTabs.TabPages.Add(page)
+            Next
+        Next
+    End Sub
+
+    Private Function MakeControl(ByVal item As RibbonControl) As Control
+        Dim c As Control
+        If TypeOf item Is RibbonToggleButton Then
+            Dim t = DirectCast(item, RibbonToggleButton)
+            Dim cb As New CheckBox With {.Appearance = Appearance.Button, .AutoSize = True}
+            AddHandler cb.Click, Sub()
+                                     t.Checked = cb.Checked
+                                     RunClick(t)
+                                 End Sub
+            c = cb
+        ElseIf TypeOf item Is RibbonButton Then
+            Dim b As New Button With {.AutoSize = True, .FlatStyle = FlatStyle.Flat}
+            AddHandler b.Click, Sub() RunClick(DirectCast(item, RibbonButton))
+            c = b
+        ElseIf TypeOf item Is RibbonMenu Then
+            Dim m = DirectCast(item, RibbonMenu)
+            Dim b As New Button With {.AutoSize = True, .FlatStyle = FlatStyle.Flat}
+            AddHandler b.Click, Sub()
+                                    Dim menu As New ContextMenuStrip
+                                    FillMenu(menu.Items, m)
+                                    menu.Show(b, New Point(0, b.Height))
+                                End Sub
+            c = b
+        Else
+            Return Nothing
+        End If
+        bound(c) = item
+        Return c
+    End Function
+
+    ''' <summary>Menus are read when they open, so the add-in's dynamic items show as they are now.</summary>
+    Private Sub FillMenu(ByVal target As ToolStripItemCollection, ByVal menu As RibbonMenu)
+        For Each item In menu.Items
+            If Not item.Visible Then Continue For
+            If TypeOf item Is RibbonSeparator Then
+                target.Add(New ToolStripSeparator)
+            ElseIf TypeOf item Is RibbonMenu Then
+                Dim sub1 As New ToolStripMenuItem(item.Label) With {.Enabled = item.Enabled}
+                FillMenu(sub1.DropDownItems, DirectCast(item, RibbonMenu))
+                target.Add(sub1)
+            ElseIf TypeOf item Is RibbonButton Then
+                Dim b = DirectCast(item, RibbonButton)
+                Dim mi As New ToolStripMenuItem(b.Label) With {.Enabled = b.Enabled}
+                If TypeOf b Is RibbonToggleButton Then mi.Checked = DirectCast(b, RibbonToggleButton).Checked
+                AddHandler mi.Click, Sub()
+                                         If TypeOf b Is RibbonToggleButton Then DirectCast(b, RibbonToggleButton).Checked = Not mi.Checked
+                                         RunClick(b)
+                                     End Sub
+                target.Add(mi)
+            End If
+        Next
+    End Sub
+
+    Private Sub RunClick(ByVal b As RibbonButton)
+        ' Like Office, an exception that leaves a ribbon callback is not shown; it is logged here.
+        Try
+            b.PerformClick()
+        Catch ex As Exception
+            Console.Error.WriteLine(ex.ToString())
+        End Try
+        SyncAll()
+    End Sub
+
+    ' ---- Keeping the window in step with the workbook and the ribbon ---------------------------
+
+    Private Sub SyncAll()
+        If syncing Then Return
+        syncing = True
+        Try
+            For Each kv In bound
+                kv.Key.Visible = kv.Value.Visible
+                kv.Key.Enabled = kv.Value.Enabled
+                If Not TypeOf kv.Key Is GroupBox Then kv.Key.Text = kv.Value.Label & If(TypeOf kv.Value Is RibbonMenu, " ▾", "")
+                If TypeOf kv.Key Is CheckBox Then DirectCast(kv.Key, CheckBox).Checked = DirectCast(kv.Value, RibbonToggleButton).Checked
+            Next
+            SyncPanes()
+            SyncSheetTabs()
+            SyncGrid()
+        Finally
+            syncing = False
+        End Try
+    End Sub
+
+    Private Sub SyncPanes()
+        Dim panes = host.TaskPanes
+        If panes Is Nothing Then Return
+        For Each p As CustomTaskPane In panes
+            Dim area = If(p.DockPosition = Microsoft.Office.Core.MsoCTPDockPosition.msoCTPDockPositionLeft, leftPaneArea, paneArea)
+            If p.Visible AndAlso p.Control.Parent IsNot area Then
+                p.Control.Dock = DockStyle.Left
+                area.Controls.Add(p.Control)
+            ElseIf Not p.Visible AndAlso p.Control.Parent IsNot Nothing Then
+                p.Control.Parent.Controls.Remove(p.Control)
+            End If
+        Next
+    End Sub
+
+    Private Sub SyncSheetTabs()
+        Dim wb = host.Application.ActiveWorkbook
+        If wb Is Nothing Then Return
+        Dim names As New List(Of String)
+        For i = 1 To wb.Worksheets.Count
+            names.Add(wb.Worksheets(i).Name)
+        Next
+        Dim active As String = host.Application.ActiveSheet.Name
+        Dim shown = sheetTabs.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToList()
+        If shown.SequenceEqual(names) Then
+            For Each c As Control In sheetTabs.Controls
+                c.Font = New Font(c.Font, If(c.Text = active, FontStyle.Bold, FontStyle.Regular))
+            Next
+            Return
+        End If
+        sheetTabs.Controls.Clear()
+        For Each n In names
+            Dim name = n
+            Dim b As New Button With {.Text = name, .AutoSize = True, .FlatStyle = FlatStyle.Flat}
+            If name = active Then b.Font = New Font(b.Font, FontStyle.Bold)
+            AddHandler b.Click, Sub()
+                                    host.Application.ActiveWorkbook.Worksheets(name).Activate()
+                                    SyncAll()
+                                End Sub
+            sheetTabs.Controls.Add(b)
+        Next
+    End Sub
+
+    ' ---- The sheet grid --------------------------------------------------------------------------
+
+    Private ReadOnly Property Sheet As Excel.Worksheet
+        Get
+            Return CType(host.Application.ActiveSheet, Excel.Worksheet)
+        End Get
+    End Property
+
+    Private Sub SyncGrid()
+        Dim ws = Sheet
+        If ws Is Nothing Then Return
+        Dim used = ws.UsedRange
+        Dim rows = Math.Max(100, used.Row + used.Rows.Count + 20)
+        Dim cols = Math.Max(26, used.Column + used.Columns.Count + 5)
+        If grid.ColumnCount <> cols Then
+            grid.ColumnCount = cols
+            For c = 1 To cols
+                grid.Columns(c - 1).HeaderText = ColumnName(c)
+                grid.Columns(c - 1).SortMode = DataGridViewColumnSortMode.NotSortable
+            Next
+        End If
+        If grid.RowCount <> rows Then grid.RowCount = rows
+        For r = 0 To Math.Min(rows, grid.RowCount) - 1
+            grid.Rows(r).HeaderCell.Value = (r + 1).ToString()
+        Next
+        ShowSelection()
+        grid.Invalidate()
+    End Sub
+
+    ''' <summary>When the add-in selects cells, the grid shows that selection.</summary>
+    Private Sub ShowSelection()
+        Dim sel = TryCast(host.Application.Selection, Excel.Range)
+        If sel Is Nothing Then Return
+        Dim wanted As New HashSet(Of Point)
+        For Each area As Excel.Range In sel.Areas
+            Dim r1 = area.Row, c1 = area.Column
+            Dim r2 = Math.Min(r1 + area.Rows.Count - 1, grid.RowCount), c2 = Math.Min(c1 + area.Columns.Count - 1, grid.ColumnCount)
+            For r = r1 To r2
+                For c = c1 To c2
+                    wanted.Add(New Point(c - 1, r - 1))
+                Next
+            Next
+        Next
+        Dim have = grid.SelectedCells.Cast(Of DataGridViewCell)().Select(Function(x) New Point(x.ColumnIndex, x.RowIndex)).ToList()
+        If have.Count = wanted.Count AndAlso have.All(Function(p) wanted.Contains(p)) Then Return
+        grid.ClearSelection()
+        For Each p In wanted
+            grid(p.X, p.Y).Selected = True
+        Next
+    End Sub
+
+    Private Sub Grid_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs)
+        e.Value = Sheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1).Text
+    End Sub
+
+    Private Sub Grid_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs)
+        If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+        Dim cell = Sheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1)
+        Dim fill = cell.Interior.Color
+        If IsNumeric(fill) AndAlso CInt(fill) <> &HFFFFFF Then e.CellStyle.BackColor = ColorTranslator.FromOle(CInt(fill))
+        Dim fore = cell.Font.Color
+        If IsNumeric(fore) AndAlso CInt(fore) <> 0 Then e.CellStyle.ForeColor = ColorTranslator.FromOle(CInt(fore))
+        If cell.Font.Bold = True Then e.CellStyle.Font = New Font(grid.Font, FontStyle.Bold)
+    End Sub
+
+    ''' <summary>An edit is a typed cell value, as in Excel ("=..." is a formula).</summary>
+    Private Sub Grid_CellValuePushed(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs)
+        Dim text = CStr(If(e.Value, ""))
+        Dim cell = Sheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1)
+        If text.StartsWith("=") Then
+            cell.Formula = text
+        ElseIf IsNumeric(text) Then
+            cell.Value = CDbl(text)
+        Else
+            cell.Value = text
+        End If
+    End Sub
+
+    ''' <summary>The grid's selection is Application.Selection: one area per selected block.</summary>
+    Private Sub Grid_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If syncing OrElse grid.SelectedCells.Count = 0 Then Return
+        Dim cells = grid.SelectedCells.Cast(Of DataGridViewCell)().ToList()
+        Dim r1 = cells.Min(Function(x) x.RowIndex) + 1, r2 = cells.Max(Function(x) x.RowIndex) + 1
+        Dim c1 = cells.Min(Function(x) x.ColumnIndex) + 1, c2 = cells.Max(Function(x) x.ColumnIndex) + 1
+        Dim address As String
+        If cells.Count = (r2 - r1 + 1) * (c2 - c1 + 1) Then
+            address = ColumnName(c1) & r1 & ":" & ColumnName(c2) & r2
+        Else
+            address = String.Join(",", cells.Select(Function(x) ColumnName(x.ColumnIndex + 1) & (x.RowIndex + 1)))
+        End If
+        syncing = True
+        Try
+            Sheet.Range(address).Select()
+        Finally
+            syncing = False
+        End Try
+    End Sub
+
+    Private Shared Function ColumnName(ByVal col As Integer) As String
+        Dim s = ""
+        While col > 0
+            s = Chr(65 + (col - 1) Mod 26) & s
+            col = (col - 1) \ 26
+        End While
+        Return s
+    End Function
+
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        ticker.Stop()
+        host.Close()
+        MyBase.OnFormClosed(e)
+    End Sub
+End Class

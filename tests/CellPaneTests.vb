@@ -1,0 +1,374 @@
+Imports Dose_for_Excel
+Imports Excel = Microsoft.Office.Interop.Excel
+
+''' <summary>
+''' The cell and selection panes (issue 6): each pane is made as its ribbon handler makes it, its
+''' controls are set, its button is pressed, and the sheet is read.
+''' </summary>
+Public Class CellPaneTests
+
+    ''' <summary>A fresh workbook with the given rows typed from A1 (Nothing leaves a cell blank).</summary>
+    Private Shared Function NewSheet(ParamArray rows As Object()()) As Excel.Worksheet
+        Host.Application.Workbooks.Add()
+        Dim ws As Excel.Worksheet = Host.Application.ActiveSheet
+        For r = 0 To rows.Length - 1
+            For c = 0 To rows(r).Length - 1
+                If rows(r)(c) IsNot Nothing Then ws.Cells(r + 1, c + 1).Value = rows(r)(c)
+            Next
+        Next
+        Return ws
+    End Function
+
+    ''' <summary>Adds the pane to the task panes as the ribbon handler does and shows it, so its Load runs.</summary>
+    Private Shared Function Open(Of T As UserControl)(uc As T) As T
+        Dim pane = Globals.ThisAddIn.CustomTaskPanes.Add(uc, " ")
+        Dim frm As New Form
+        frm.Controls.Add(uc)
+        frm.Show()
+        pane.Visible = True
+        Return uc
+    End Function
+
+    Private Shared Function Fill(ws As Excel.Worksheet, a As String) As Integer
+        Return CInt(ws.Range(a).Interior.Color)
+    End Function
+
+    <Fact>
+    Public Sub DuplicatesColourEachGroupOfMatchedValues()
+        Dim ws = NewSheet({"a"}, {"b"}, {"a"}, {"c"}, {"b"})
+        ws.Range("A1:A5").Select()
+        Dim uc = Open(New UCduplicatesformat)
+        CTP_duplicatesformat = Globals.ThisAddIn.CustomTaskPanes(Globals.ThisAddIn.CustomTaskPanes.Count - 1)
+        uc.rmatchedvalues.Checked = True
+        uc.btnok.PerformClick()
+        Assert.Equal(Fill(ws, "A1"), Fill(ws, "A3"))
+        Assert.Equal(Fill(ws, "A2"), Fill(ws, "A5"))
+        Assert.NotEqual(Fill(ws, "A1"), Fill(ws, "A2"))
+        Assert.Equal(RGB(201, 218, 248), Fill(ws, "A1"))
+        Assert.Equal(16777215, Fill(ws, "A4"))
+    End Sub
+
+    <Fact>
+    Public Sub DuplicatesOnBlankCellsSayPleaseSelectNonBlank()
+        Dim ws = NewSheet({"a"})
+        ws.Range("C1:C3").Select()
+        Dim uc = Open(New UCduplicatesformat)
+        Using d As New Dialogs()
+            uc.btnok.PerformClick()
+            Assert.Equal({"-Please select NON-Blank cells."}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DuplicatesOfFormulasShareTheColourOfTheirR1C1Text()
+        Dim ws = NewSheet({1, Nothing}, {2, Nothing}, {3, Nothing})
+        ws.Range("B1").Formula = "=A1+1"
+        ws.Range("B2").Formula = "=A2+1"
+        ws.Range("B3").Formula = "=A3*2"
+        ws.Range("B1:B3").Select()
+        Dim uc = Open(New UCduplicatesformat)
+        uc.rmatchedformulas.Checked = True
+        uc.btnok.PerformClick()
+        Assert.Equal(Fill(ws, "B1"), Fill(ws, "B2"))
+        Assert.NotEqual(Fill(ws, "B1"), Fill(ws, "B3"))
+        Assert.NotEqual(16777215, Fill(ws, "B3"))
+    End Sub
+
+    <Fact>
+    Public Sub CountByColorListsEachFillWithItsStatsAndReportsThemOnANewSheet()
+        Dim ws = NewSheet({1}, {2}, {3}, {"x"})
+        ws.Range("A1:A2").Interior.Color = 255
+        ws.Range("A1:A4").Select()
+        Dim uc = Open(New UCcountbycolor)
+        uc.ccolormethod.SelectedIndex = 0
+        uc.ccounttype.SelectedIndex = 0
+        uc.btngenerate.PerformClick()
+        Dim rows = uc.myListView.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(s) s.Text))).ToArray()
+        Assert.Equal({"2|3|1.5|2|1", "2|3|3|3|3"}, rows)
+        Assert.Equal(Drawing.Color.FromArgb(255, 0, 0).ToArgb(), uc.myListView.Items(0).BackColor.ToArgb())
+        uc.btnreport.PerformClick()
+        Dim rep As Excel.Worksheet = Host.Application.ActiveWorkbook.Worksheets(1)
+        Assert.NotSame(ws, rep)
+        Assert.Equal("Color", rep.Range("A1").Value)
+        Assert.True(CBool(rep.Range("A1:F1").Font.Bold))
+        Assert.Equal("2", CStr(rep.Range("B2").Value))
+        Assert.Equal("1.5", CStr(rep.Range("D2").Value))
+        Assert.Equal(255, Fill(rep, "A2"))
+        Assert.Equal(16777215, Fill(rep, "A3"))
+    End Sub
+
+    <Fact>
+    Public Sub CountByColorOnBlankCellsSaysPleaseSelectNonBlank()
+        Dim ws = NewSheet({"a"})
+        ws.Range("C1:C3").Select()
+        Dim uc = Open(New UCcountbycolor)
+        Using d As New Dialogs()
+            uc.btngenerate.PerformClick()
+            Assert.Equal({"-Please select NON-Blank cells." & vbCrLf}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CountByColorInConditionalModeWithoutRulesSaysNoneFound()
+        Dim ws = NewSheet({1}, {2})
+        ws.Range("A1:A2").Select()
+        Dim uc = Open(New UCcountbycolor)
+        uc.ccolormethod.SelectedIndex = 1
+        Using d As New Dialogs()
+            uc.btngenerate.PerformClick()
+            Assert.Equal({"-No conditional formatting was found in the selected range."}, d.Seen)
+        End Using
+    End Sub
+
+    Private Shared Function Selected() As String
+        Return Host.Application.ActiveWindow.Selection.Address
+    End Function
+
+    <Fact>
+    Public Sub SelectIntervalSelectsEveryBlockOfRowsAfterTheGap()
+        Dim ws = NewSheet()
+        ws.Range("A1:B10").Select()
+        Dim uc = Open(New UCselectinterval)
+        uc.chkrows.Checked = True
+        uc.chkselectentire.Checked = False
+        uc.UDrows.Value = 2
+        uc.UDinterval.Value = 1
+        uc.btnOK.PerformClick()
+        Assert.Equal("$A$1:$B$2,$A$4:$B$5,$A$7:$B$8,$A$10:$B$11", Selected())
+    End Sub
+
+    <Fact>
+    Public Sub SelectIntervalOfEntireColumnsSelectsWholeColumns()
+        Dim ws = NewSheet()
+        ws.Range("A1:F1").Select()
+        Dim uc = Open(New UCselectinterval)
+        uc.chkcolumns.Checked = True
+        uc.chkselectentire.Checked = True
+        uc.UDrows.Value = 1
+        uc.UDinterval.Value = 2
+        uc.btnOK.PerformClick()
+        Assert.Equal("$A:$A,$D:$D", Selected())
+    End Sub
+
+    <Fact>
+    Public Sub SelectIntervalOverTenThousandGroupsIsRefused()
+        Dim ws = NewSheet()
+        ws.Range("A1:A30000").Select()
+        Dim uc = Open(New UCselectinterval)
+        uc.chkrows.Checked = True
+        uc.UDrows.Value = 1
+        uc.UDinterval.Value = 1
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"The rows supposed to be selected based on interval must be less than 10,000 rows."}, d.Seen)
+        End Using
+        Assert.Equal("$A$1:$A$30000", Selected())
+    End Sub
+
+    ''' <summary>Sets criterion row i (made with the pane's Add button when needed): operator, value, connector.</summary>
+    Private Shared Sub Criterion(uc As UCselectspecificcells, i As Integer, op As Integer, value As String, Optional connector As Integer = 0)
+        If i >= uc.criteriaHost.Controls.Count Then uc.btnAdd.PerformClick()
+        Dim row = uc.criteriaHost.Controls(i)
+        Dim boxes = row.Controls.OfType(Of ComboBox)().ToList()
+        If i > 0 Then boxes(0).SelectedIndex = connector
+        boxes.Last().SelectedIndex = op
+        row.Controls.OfType(Of TextBox)().Single().Text = value
+    End Sub
+
+    <Fact>
+    Public Sub SelectSpecificCellsSelectsTheCellsMeetingAllCriteria()
+        Dim ws = NewSheet({5, "a"}, {12, "b"}, {7, "c"}, {20, "d"})
+        ws.Range("A1:A4").Select()
+        Dim uc = Open(New UCselectspecificcells)
+        Criterion(uc, 0, 2, "6")
+        Criterion(uc, 1, 4, "15")
+        uc.chkSelectEntireRow.Checked = False
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"2 matched cell(s)"}, d.Seen)
+        End Using
+        Assert.Equal("$A$2:$A$3", Selected())
+    End Sub
+
+    <Fact>
+    Public Sub SelectSpecificCellsWithOrAndEntireRowSelectsTheRows()
+        Dim ws = NewSheet({"apple"}, {"pear"}, {"plum"})
+        ws.Range("A1:A3").Select()
+        Dim uc = Open(New UCselectspecificcells)
+        Criterion(uc, 0, 0, "apple")
+        Criterion(uc, 1, 6, "pl", 1)
+        uc.chkSelectEntireRow.Checked = True
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+        End Using
+        Assert.Equal("$1:$1,$3:$3", Selected())
+    End Sub
+
+    <Fact>
+    Public Sub SelectSpecificCellsWithAnEmptyCriterionSaysFillInCriteria()
+        Dim ws = NewSheet({1})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCselectspecificcells)
+        Criterion(uc, 0, 0, "")
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"Fill in criteria"}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectSpecificCellsWithNoMatchSaysSo()
+        Dim ws = NewSheet({1}, {2})
+        ws.Range("A1:A2").Select()
+        Dim uc = Open(New UCselectspecificcells)
+        Criterion(uc, 0, 0, "9")
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"No cells matched your criteria"}, d.Seen)
+        End Using
+    End Sub
+
+    Private Shared Function Col(ws As Excel.Worksheet, a As String) As Object()
+        Return ws.Range(a).Cells.Cast(Of Excel.Range)().Select(Function(c) c.Value).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub FillBlankCellsCopiesTheValueAboveDownward()
+        Dim ws = NewSheet({1, "x"}, {Nothing, Nothing}, {3, Nothing}, {Nothing, "y"})
+        ws.Range("A1:B4").Select()
+        Dim uc = Open(New UCfillblankcells)
+        uc.rBasedonValues.Checked = True
+        uc.rDown.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btninsert.PerformClick()
+        Assert.Equal(New Object() {1.0, 1.0, 3.0, 3.0}, Col(ws, "A1:A4"))
+        Assert.Equal(New Object() {"x", "x", "x", "y"}, Col(ws, "B1:B4"))
+    End Sub
+
+    <Fact>
+    Public Sub FillBlankCellsWithLinearValuesFillsTheSeries()
+        Dim ws = NewSheet({2}, {Nothing}, {Nothing}, {8}, {Nothing})
+        ws.Range("A1:A5").Select()
+        Dim uc = Open(New UCfillblankcells)
+        uc.rLinearValues.Checked = True
+        uc.rToptoBottom.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btninsert.PerformClick()
+        Assert.Equal(New Object() {2.0, 4.0, 6.0, 8.0, 9.0}, Col(ws, "A1:A5"))
+    End Sub
+
+    <Fact>
+    Public Sub FillBlankCellsWithAFixedValueFillsEveryBlank()
+        Dim ws = NewSheet({1, Nothing}, {Nothing, 2})
+        ws.Range("A1:B2").Select()
+        Dim uc = Open(New UCfillblankcells)
+        uc.rFixedValue.Checked = True
+        uc.txtFixedValue.Text = "n/a"
+        uc.chkbackupsheet.Checked = False
+        uc.btninsert.PerformClick()
+        Assert.Equal(New Object() {1.0, "n/a", "n/a", 2.0}, Col(ws, "A1:B2"))
+    End Sub
+
+    <Fact>
+    Public Sub FillBlankCellsWithAnEmptyFixedValueSaysItIsMissing()
+        Dim ws = NewSheet({1, Nothing})
+        ws.Range("A1:B1").Select()
+        Dim uc = Open(New UCfillblankcells)
+        uc.rFixedValue.Checked = True
+        uc.txtFixedValue.Text = ""
+        Using d As New Dialogs()
+            uc.btninsert.PerformClick()
+            Assert.Equal({"-Filled value is missing."}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FillBlankCellsOnBlankCellsSaysTheyCannotAllBeBlank()
+        Dim ws = NewSheet({1})
+        ws.Range("C1:C3").Select()
+        Dim uc = Open(New UCfillblankcells)
+        Using d As New Dialogs()
+            uc.btninsert.PerformClick()
+            Assert.Equal({"-All cells cannot be blank."}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FillBlankCellsBacksUpTheSheetWhenAsked()
+        Dim ws = NewSheet({1}, {Nothing})
+        ws.Range("A1:A2").Select()
+        Dim uc = Open(New UCfillblankcells)
+        uc.rBasedonValues.Checked = True
+        uc.rDown.Checked = True
+        uc.chkbackupsheet.Checked = True
+        Using d As New Dialogs()
+            uc.btninsert.PerformClick()
+            Assert.Equal({"Do you want to backup your sheet before?"}, d.Seen)
+        End Using
+        Dim wb = Host.Application.ActiveWorkbook
+        Assert.Equal(2, wb.Worksheets.Count)
+        Assert.Same(ws, Host.Application.ActiveSheet)
+        Assert.Equal(1.0, ws.Range("A2").Value)
+        Assert.Null(CType(wb.Worksheets(2), Excel.Worksheet).Range("A2").Value)
+    End Sub
+
+    <Fact>
+    Public Sub InsertEmptyPutsBlankRowsAfterEveryGroup()
+        Dim ws = NewSheet({1}, {2}, {3}, {4}, {5})
+        ws.Range("A1:A5").Select()
+        Dim uc = Open(New UCinsertempty)
+        uc.rrows.Checked = True
+        uc.UDinterval.Value = 2
+        uc.UDrows.Value = 1
+        uc.btninsert.PerformClick()
+        Assert.Equal(New Object() {1.0, 2.0, Nothing, 3.0, 4.0, Nothing, 5.0}, Col(ws, "A1:A7"))
+    End Sub
+
+    <Fact>
+    Public Sub InsertEmptyPutsBlankColumnsAfterEveryGroup()
+        Dim ws = NewSheet({1, 2, 3})
+        ws.Range("A1:C1").Select()
+        Dim uc = Open(New UCinsertempty)
+        uc.rcolumns.Checked = True
+        uc.UDinterval.Value = 1
+        uc.UDrows.Value = 2
+        uc.btninsert.PerformClick()
+        Assert.Equal(New Object() {1.0, Nothing, Nothing, 2.0, Nothing, Nothing, 3.0}, Col(ws, "A1:G1"))
+    End Sub
+
+    <Fact>
+    Public Sub InsertTitleRowsRepeatsTheTitlesAfterEveryGroupOfRows()
+        Dim ws = NewSheet({"Name", "Qty"}, {"a", 1}, {"b", 2}, {"c", 3}, {"d", 4})
+        Dim uc = Open(New UCinserttitlerows)
+        uc.txtTitlesRange.Text = ws.Range("A1:B1").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
+        uc.txtInsertRange.Text = ws.Range("A2:B5").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
+        uc.UDinterval.Value = 2
+        uc.btninsert.PerformClick()
+        Assert.Equal(New Object() {"Name", "a", "b", "Name", "c", "d", "Name", Nothing}, Col(ws, "A1:A8"))
+        Assert.Equal(New Object() {"Qty", 1.0, 2.0, "Qty", 3.0, 4.0, "Qty", Nothing}, Col(ws, "B1:B8"))
+    End Sub
+
+    <Fact>
+    Public Sub InsertTitleRowsWithoutRangesListsWhatIsMissing()
+        NewSheet({"a"})
+        Dim uc = Open(New UCinserttitlerows)
+        uc.txtTitlesRange.Text = ""
+        uc.txtInsertRange.Text = ""
+        Using d As New Dialogs()
+            uc.btninsert.PerformClick()
+            Assert.Equal({"-Titles range is missing." & vbCrLf & "-Insert range is missing." & vbCrLf}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InsertTitleRowsRefusesAWholeColumnDestination()
+        Dim ws = NewSheet({"T"}, {"a"})
+        Dim uc = Open(New UCinserttitlerows)
+        uc.txtTitlesRange.Text = "A1"
+        uc.txtInsertRange.Text = "B:B"
+        Using d As New Dialogs()
+            uc.btninsert.PerformClick()
+            Assert.Equal({"Destination range spans the entire sheet. Please specify a bounded range such as A1:F10000."}, d.Seen)
+        End Using
+    End Sub
+End Class

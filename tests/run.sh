@@ -1,0 +1,15 @@
+#!/bin/bash
+# Builds the add-in, the host stand-in and the tests, then runs the tests under Mono and Xvfb.
+set -eo pipefail
+cd "$(dirname "$0")/.."
+dotnet build tests/Tests.vbproj -c Release -o out/tests -nologo -v q
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+export MONO_IOMAP=all
+status=0
+xvfb-run -a mono "$runner" out/tests/Tests.dll -noshadow -parallel none -xml out/tests/results.xml "$@" || status=$?
+python3 - <<'PY'
+import xml.etree.ElementTree as E
+a = E.parse('out/tests/results.xml').getroot().find('assembly')
+print(f"{int(a.get('passed'))} passed, {int(a.get('failed')) + int(a.get('errors', 0))} failed, {a.get('skipped')} skipped")
+PY
+exit $status
