@@ -89,7 +89,7 @@ Partial Public Class Ribbon1
         End If
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Dim strDatas As String = "&ser=" & readValue_d21
-        Dim request2 = WebRequest.Create("https://licensing.example/phptest/phptest.php")
+        Dim request2 = WebRequest.Create(Licensing.ServerAddress.Resolve("https://licensing.example/phptest/phptest.php"))
         request2.Timeout = 4000
         request2.Method = "POST"
         Dim byteArray2 As Byte() = System.Text.Encoding.UTF8.GetBytes(strDatas)

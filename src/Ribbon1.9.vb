@@ -63,7 +63,7 @@ Partial Public Class Ribbon1
                                  "&End_Period=" & Format(DateAdd(DateInterval.Day, 45, Now), "yyyy-MM-dd") &
                                  "&Lock_Status=" & "Active" & "&MB_serial=" & mprocedures.HWID
 
-            Dim request As WebRequest = WebRequest.Create("https://licensing.example/phptest/phptest2.php")
+            Dim request As WebRequest = WebRequest.Create(Licensing.ServerAddress.Resolve("https://licensing.example/phptest/phptest2.php"))
             request.Method = "POST"
 
             Dim byteArray As Byte() = Encoding.UTF8.GetBytes(postData)

@@ -149,6 +149,7 @@ Public Class UCcellformat
     Private Sub ccellscolors_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ccellscolors.SelectedIndexChanged
 
         On Error Resume Next
+        If ccellscolors.SelectedIndex < 0 Then Exit Sub ' Mono raises this when Delete removes the selected item; Windows does not, and the record stays loaded
 
 
         ' Split below replaces this array outright, so its length then equals the number of fields

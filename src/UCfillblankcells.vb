@@ -553,6 +553,7 @@ Public Class UCfillblankcells
                             End If
 
                             n1 = Nothing : n2 = Nothing : positive = 0 : n1R = 0 : n2R = 0 : incre = 0
+                            If Rw + 1 <= numRows AndAlso CellObj(vals, Rw + 1, C, total) = Nothing Then n1 = v : n1R = Rw : positive = 1 ' the closing value anchors the next gap
                         End If
                     End If
 
@@ -640,6 +641,7 @@ continue15:
                             End If
 
                             n1 = Nothing : n2 = Nothing : positive = 0 : n1R = 0 : n2R = 0 : incre = 0
+                            If C + 1 <= numCols AndAlso CellObj(vals, Rw, C + 1, total) = Nothing Then n1 = v : n1R = C : positive = 1 ' the closing value anchors the next gap
                         End If
                     End If
 

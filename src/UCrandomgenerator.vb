@@ -429,7 +429,7 @@ Public Class UCrandomgenerator
         Dim dtT As Date = dpto.Value.Date
         Dim range As Long
         If Format(dtF, "dd/MM/yyyy") <> Format(dtT, "dd/MM/yyyy") Then
-            range = DateDiff("d", dtF, dtT) + 2
+            range = DateDiff("d", dtF, dtT) + 1
         Else
             range = DateDiff("d", dtF, dtT)
         End If

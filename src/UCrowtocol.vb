@@ -89,6 +89,8 @@ emptycol:
 
         f.Show()
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+        Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+        Globals.ThisAddIn.Application.EnableEvents = True
     End Sub
 
     Private Sub UCrowtocol_Leave(sender As Object, e As EventArgs) Handles Me.Leave

@@ -35,7 +35,7 @@ Public Class frmUpdateCheck
         ' This setting applies to the whole host process, not just this request.
         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
         Dim ser As String = "&ser=" & readValue_d21
-        Dim request As WebRequest = WebRequest.Create("https://symetra.example/getversion.php")
+        Dim request As WebRequest = WebRequest.Create(Licensing.ServerAddress.Resolve("https://symetra.example/getversion.php", "DFE_UPDATE_SERVER"))
         ' A timeout or network error throws out of Load after four seconds.
         request.Timeout = 4000
         request.Method = "POST"

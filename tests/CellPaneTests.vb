@@ -247,7 +247,7 @@ Public Class CellPaneTests
 
     <Fact>
     Public Sub FillBlankCellsWithLinearValuesFillsTheSeries()
-        Dim ws = NewSheet({2}, {Nothing}, {Nothing}, {8}, {Nothing})
+        Dim ws = NewSheet({2}, {Nothing}, {Nothing}, {8}, {Nothing, "end"})
         ws.Range("A1:A5").Select()
         Dim uc = Open(New UCfillblankcells)
         uc.rLinearValues.Checked = True
@@ -295,8 +295,8 @@ Public Class CellPaneTests
 
     <Fact>
     Public Sub FillBlankCellsBacksUpTheSheetWhenAsked()
-        Dim ws = NewSheet({1}, {Nothing})
-        ws.Range("A1:A2").Select()
+        Dim ws = NewSheet({1}, {Nothing}, {3})
+        ws.Range("A1:A3").Select()
         Dim uc = Open(New UCfillblankcells)
         uc.rBasedonValues.Checked = True
         uc.rDown.Checked = True
@@ -370,5 +370,205 @@ Public Class CellPaneTests
             uc.btninsert.PerformClick()
             Assert.Equal({"Destination range spans the entire sheet. Please specify a bounded range such as A1:F10000."}, d.Seen)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteColumnsRemovesTheEmptyColumnsUnderTheirHeaders()
+        Dim ws = NewSheet({"Id", "Note", "Qty"}, {1, Nothing, 5}, {2, Nothing, 6})
+        ws.Range("A1:C3").Select()
+        Dim uc = Open(New UCdelete_columns)
+        uc.rbselection.Checked = True
+        uc.rbemptycols.Checked = True
+        uc.chkWithHeader.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"Id", "Qty", Nothing}, Col(ws, "A1:C1"))
+        Assert.Equal(New Object() {2.0, 6.0}, Col(ws, "A3:B3"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteColumnsWithASpecifiedValueOnTheWholeSheet()
+        Dim ws = NewSheet({"a", "x", "b", "x"}, {1, 2, 3, 4})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCdelete_columns)
+        uc.rbcurrentsheet.Checked = True
+        uc.rbspecifiedvalue.Checked = True
+        uc.txtspecifiedvalue.Text = "x"
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"a", "b", Nothing}, Col(ws, "A1:C1"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteColumnsKeepsTheFirstOfIdenticalColumns()
+        Dim ws = NewSheet({"h1", "h2", "h3"}, {1, 1, 2}, {3, 3, 3})
+        ws.Range("A1:C3").Select()
+        Dim uc = Open(New UCdelete_columns)
+        uc.rbselection.Checked = True
+        uc.rbidenticalcols.Checked = True
+        uc.chkIdentiaclIgnoreHeaders.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"h1", "h3", Nothing}, Col(ws, "A1:C1"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteColumnsRemovesHiddenColumns()
+        Dim ws = NewSheet({"a", "b", "c"})
+        ws.Range("B:B").EntireColumn.Hidden = True
+        ws.Range("A1:C1").Select()
+        Dim uc = Open(New UCdelete_columns)
+        uc.rbselection.Checked = True
+        uc.rbhiddencolumns.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"a", "c"}, Col(ws, "A1:B1"))
+        Assert.False(CBool(ws.Range("B1").EntireColumn.Hidden))
+    End Sub
+
+    <Fact>
+    Public Sub DataCleaningTrimsAndChangesCase()
+        Dim ws = NewSheet({"  hello   world "}, {"ALREADY clean"}, {12})
+        ws.Range("A1:A3").Select()
+        Dim uc = Open(New UCdatacleaning)
+        uc.chktrim.Checked = True
+        uc.chktrimleadingtrailing.Checked = True
+        uc.chkremoveexcessspaces.Checked = True
+        uc.chkchangecase.Checked = True
+        uc.rpropercase.Checked = True
+        uc.chkConvert.Checked = False
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"Hello World", "Already Clean", 12.0}, Col(ws, "A1:A3"))
+    End Sub
+
+    <Fact>
+    Public Sub DataCleaningConvertsTextToNumbersAndBack()
+        Dim ws = NewSheet({" 42 "}, {7.5})
+        ws.Range("A1").NumberFormat = "@"
+        ws.Range("A1:A2").Select()
+        Dim uc = Open(New UCdatacleaning)
+        uc.chktrim.Checked = True
+        uc.chkchangecase.Checked = False
+        uc.chkConvert.Checked = True
+        uc.chktexttonumbers.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(42.0, ws.Range("A1").Value)
+        uc.chknumbertotext.Checked = True
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"42", "7.5"}, Col(ws, "A1:A2"))
+    End Sub
+
+    <Fact>
+    Public Sub DataCleaningWithNoOptionAsksForOne()
+        Dim ws = NewSheet({"a"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCdatacleaning)
+        uc.chktrim.Checked = False
+        uc.chkchangecase.Checked = False
+        uc.chkConvert.Checked = False
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"-Please check at least one of the options."}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataCleaningOnBlankCellsSaysPleaseSelectNonBlank()
+        Dim ws = NewSheet({"a"})
+        ws.Range("C1:C2").Select()
+        Dim uc = Open(New UCdatacleaning)
+        uc.chktrim.Checked = True
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"-Please select NON-Blank cells."}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataCleaningOnAProtectedSheetSaysUnprotectIt()
+        Dim ws = NewSheet({" a "})
+        ws.Protect()
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCdatacleaning)
+        uc.chktrim.Checked = True
+        uc.chktrimleadingtrailing.Checked = True
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"This sheet is protected. Please unprotect it, then try again."}, d.Seen)
+        End Using
+        Assert.Equal(" a ", ws.Range("A1").Value)
+    End Sub
+
+    Private Shared Function CellFormatButton(name As String) As Microsoft.Office.Tools.Ribbon.RibbonButton
+        Return Globals.Ribbons.Ribbon1.Menu4.Items.OfType(Of Microsoft.Office.Tools.Ribbon.RibbonButton)().SingleOrDefault(Function(b) b.Name = name)
+    End Function
+
+    <Fact>
+    Public Sub CellFormatAddsANamedFormatAsAButtonUnderTheCellFormatMenuAndDeletesIt()
+        Const key As String = "HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CKA"
+        NewSheet({"a"})
+        Dim uc = Open(New UCcellformat)
+        uc.txtname.Text = "Hdr 1"
+        uc.txtview.BackColor = Drawing.Color.Yellow
+        uc.txtview.ForeColor = Drawing.Color.Red
+        uc.txtview.Font = New Drawing.Font(uc.txtview.Font.FontFamily, 10, Drawing.FontStyle.Bold)
+        uc.txtborders.Text = "All borders"
+        uc.txtalign.Text = "Center"
+        uc.btnadd.PerformClick()
+        Dim record = "Hdr1,Yellow," & uc.txtview.Font.Name & ",Red,10,True,False,False,False,All borders,Center"
+        Assert.Equal(record, Microsoft.Win32.Registry.GetValue(key, "Hdr1", Nothing))
+        Assert.Equal(record, CellFormatButton("Hdr1").Label)
+        Assert.Equal("Hdr1", CellFormatButton("Hdr1").Tag)
+        Assert.Contains(record, uc.ccellscolors.Items.Cast(Of String)())
+
+        uc.ccellscolors.SelectedItem = record
+        Using d As New Dialogs()
+            uc.btndelete.PerformClick()
+            Assert.Equal({"Are you sure you want to delete?"}, d.Seen)
+        End Using
+        Assert.Null(Microsoft.Win32.Registry.GetValue(key, "Hdr1", Nothing))
+        Assert.Null(CellFormatButton("Hdr1"))
+        Assert.DoesNotContain(record, uc.ccellscolors.Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
+    Public Sub CellFormatRefusesAnEmptyOrUsedName()
+        NewSheet({"a"})
+        Dim uc = Open(New UCcellformat)
+        Using d As New Dialogs()
+            uc.txtname.Text = ""
+            uc.btnadd.PerformClick()
+            uc.txtname.Text = "Twice"
+            uc.btnadd.PerformClick()
+            uc.txtname.Text = "Twice"
+            uc.btnadd.PerformClick()
+            Assert.Equal({"Fill in Name", "Name is already used"}, d.Seen)
+            uc.ccellscolors.SelectedIndex = uc.ccellscolors.Items.Count - 1
+            uc.btndelete.PerformClick()
+        End Using
+        Assert.Single(Globals.Ribbons.Ribbon1.Menu4.Items.Where(Function(b) b.Name = "btncellcolorsadd"))
+        Assert.Null(CellFormatButton("Twice"))
+    End Sub
+
+    <Fact>
+    Public Sub InsertEmptyRemembersItsSettingsUntilReset()
+        NewSheet({1})
+        Dim uc = Open(New UCinsertempty)
+        Try
+            uc.rcolumns.Checked = True
+            uc.UDinterval.Value = 3
+            uc.UDrows.Value = 2
+            uc.RememberMySettingsToolStripMenuItem.PerformClick()
+            Dim again = Open(New UCinsertempty)
+            Assert.True(again.rcolumns.Checked)
+            Assert.Equal({3D, 2D}, {again.UDinterval.Value, again.UDrows.Value})
+        Finally
+            uc.ResetToolStripMenuItem.PerformClick()
+        End Try
+        Dim fresh = Open(New UCinsertempty)
+        Assert.True(fresh.rrows.Checked)
+        Assert.Equal({1D, 1D}, {fresh.UDinterval.Value, fresh.UDrows.Value})
     End Sub
 End Class

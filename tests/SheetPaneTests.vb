@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO
 Imports Microsoft.Win32
 Imports Dose_for_Excel
@@ -193,5 +194,285 @@ Public Class SheetPaneTests
         uc.cCustomLists.Text = "Sun,Mon,Tue,Wed,Thu,Fri,Sat"
         uc.btnok.PerformClick()
         Assert.Equal({"Mon", "Wed", "Notes"}, SheetNames(wb))
+    End Sub
+
+    ' ---- Compare sheets ----
+
+    ''' <summary>An old and a new sheet of one workbook, keyed by ID: row 2 changes, row 3 goes, row 4 comes.</summary>
+    Private Shared Function OldAndNew() As Excel.Workbook
+        Dim old = NewSheet({"ID", "Name", "Qty"}, {1, "Pen", 5}, {2, "Ink", 3})
+        old.Name = "Old"
+        Dim wb As Excel.Workbook = old.Parent
+        Dim nw As Excel.Worksheet = wb.Worksheets.Add(After:=old)
+        nw.Name = "New"
+        nw.Range("A1:C3").Value = New Object(,) {{"ID", "Name", "Qty"}, {1, "Pen", 7}, {4, "Pad", 1}}
+        Return wb
+    End Function
+
+    Private Shared Function OpenCompare() As UCsheetscompare
+        Dim uc As New UCsheetscompare
+        CTP_sheetscompare = Open(uc)
+        uc.roldcurrent.Checked = True : uc.coldsheet.Text = "Old"
+        uc.rnewcurrent.Checked = True : uc.cnewsheet.Text = "New"
+        Return uc
+    End Function
+
+    <Fact>
+    Public Sub CompareSheetsByKeyColumnColoursUpdatedNewAndRemovedRows()
+        Dim wb = OldAndNew()
+        Dim uc = OpenCompare()
+        uc.rbasedoncolumn.Checked = True
+        Assert.Contains("ID", uc.ccolumn.Items.Cast(Of Object)().Select(Function(o) CStr(o)))
+        uc.ccolumn.Text = "ID"
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Single(d.Seen)
+        End Using
+        Dim report = Host.Application.ActiveWorkbook
+        Assert.NotSame(wb, report)
+        Assert.Equal({"Differences", "New Sheet", "Old Sheet"}, SheetNames(report))
+        Dim diff As Excel.Worksheet = report.Worksheets("Differences")
+        Assert.Equal("1 changed   |   1 added   |   1 removed", diff.Range("A2").Value)
+        Assert.Equal({"Changed", "ID = 1", "Qty", "5", "7"}, Enumerable.Range(2, 5).Select(Function(c) CStr(diff.Cells(5, c).Value)).ToArray())
+        Dim nw As Excel.Worksheet = report.Worksheets("New Sheet"), old As Excel.Worksheet = report.Worksheets("Old Sheet")
+        Assert.Equal(ColorTranslator.ToOle(uc.txtupdatecolor.BackColor), CInt(nw.Range("C2").Interior.Color))
+        Assert.Equal(ColorTranslator.ToOle(uc.txtnewcolor.BackColor), CInt(nw.Range("B3").Interior.Color))
+        Assert.Equal(ColorTranslator.ToOle(uc.txtremovedcolor.BackColor), CInt(old.Range("A3").Interior.Color))
+        Assert.Equal(16777215, CInt(nw.Range("A2").Interior.Color))
+    End Sub
+
+    <Fact>
+    Public Sub CompareSheetsCellByCellReportsEachChangedCell()
+        OldAndNew()
+        Dim uc = OpenCompare()
+        uc.rpeertopeer.Checked = True
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+        End Using
+        Dim diff As Excel.Worksheet = Host.Application.ActiveWorkbook.Worksheets("Differences")
+        Assert.Equal("4 changed   |   0 added   |   0 removed", diff.Range("A2").Value)
+        Assert.Equal("Row 2", diff.Range("C5").Value)
+    End Sub
+
+    <Fact>
+    Public Sub CompareSheetsReadsASheetFromAWorkbookFile()
+        Dim dir = TempDir()
+        Dim csv = Path.Combine(dir, "Stock.csv")
+        File.WriteAllText(csv, "ID,Name,Qty" & vbCrLf & "1,Pen,7" & vbCrLf & "4,Pad,1" & vbCrLf)
+        OldAndNew()
+        Dim uc = OpenCompare()
+        uc.rpeertopeer.Checked = True
+        uc.rnewexternal.Checked = True
+        uc.btnnewbrowse.Tag = csv
+        uc.cnewsheet.Text = "Stock"
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+        End Using
+        Dim diff As Excel.Worksheet = Host.Application.ActiveWorkbook.Worksheets("Differences")
+        Assert.Equal("4 changed   |   0 added   |   0 removed", diff.Range("A2").Value)
+    End Sub
+
+    <Fact>
+    Public Sub CompareSheetsNamesWhatIsMissing()
+        NewSheet({"x"})
+        Dim uc As New UCsheetscompare
+        CTP_sheetscompare = Open(uc)
+        uc.rbasedoncolumn.Checked = True
+        uc.coldsheet.Text = "" : uc.cnewsheet.Text = "" : uc.ccolumn.Text = ""
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal("Old Sheet" & vbCrLf & "New Sheet" & vbCrLf & "Based on Column" & vbCrLf, d.Seen(1))
+        End Using
+    End Sub
+
+    ' ---- Compare lists ----
+
+    ''' <summary>Opens the pane and picks list 1 (A1:A4) and list 2 (C1:C3) with its range pickers.</summary>
+    Private Shared Function PickedLists() As UClistscompare
+        Dim uc As New UClistscompare
+        CTP_listscompare = Open(uc)
+        Dim answer = "A1:A4"
+        Excel.Application.InputBoxHandler = Function(p, t, d, ty) answer
+        Try
+            uc.btnselect1.PerformClick()
+            answer = "C1:C3"
+            uc.btnselect2.PerformClick()
+        Finally
+            Excel.Application.InputBoxHandler = Nothing
+        End Try
+        Return uc
+    End Function
+
+    <Fact>
+    Public Sub CompareListsColoursTheCellsOfList1NotInList2()
+        Dim ws = NewSheet({"Pen", Nothing, "Ink"}, {"Ink", Nothing, "Pen"}, {"Pad", Nothing, "Cup"}, {"Cup"})
+        Dim uc = PickedLists()
+        Assert.Equal("[" & ws.Parent.Name & "]Sheet1!A1:A4", uc.txtRange1.Text)
+        uc.cCondition.SelectedIndex = 0
+        uc.btnOK.PerformClick()
+        Dim ole = ColorTranslator.ToOle(uc.txtupdatecolor.BackColor)
+        Assert.Equal({False, False, True, False}, Enumerable.Range(1, 4).Select(Function(r) CInt(ws.Cells(r, 1).Interior.Color) = ole).ToArray())
+        uc.cCondition.SelectedIndex = 1
+        uc.txtupdatecolor.BackColor = Color.Yellow
+        uc.btnOK.PerformClick()
+        Assert.Equal(ColorTranslator.ToOle(Color.Yellow), CInt(ws.Range("A1").Interior.Color))
+        Assert.Equal(ole, CInt(ws.Range("A3").Interior.Color))
+    End Sub
+
+    <Fact>
+    Public Sub CompareListsNamesWhatIsMissing()
+        NewSheet({"x"})
+        Dim uc As New UClistscompare
+        CTP_listscompare = Open(uc)
+        uc.cCondition.SelectedIndex = -1
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"List 1" & vbNewLine & "List 2" & vbNewLine & "Condition" & vbNewLine}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompareListsRefusesAWideList()
+        NewSheet({"a", "b"})
+        Dim uc As New UClistscompare
+        CTP_listscompare = Open(uc)
+        uc.txtRange1.Text = "A1:B1" : uc.txtRange2.Text = "A1"
+        uc.cCondition.SelectedIndex = 0
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"-Please select a single column."}, d.Seen)
+        End Using
+    End Sub
+
+    ' ---- Backup ----
+
+    ''' <summary>A saved workbook in a folder of its own.</summary>
+    Private Shared Function SavedBook(ByVal dir As String) As Excel.Workbook
+        Dim ws = NewSheet({"Saved", 1})
+        ws.Parent.SaveAs(Path.Combine(dir, "Budget.csv"))
+        Return ws.Parent
+    End Function
+
+    <Fact>
+    Public Sub BackupOnceCopiesTheSavedWorkbookToTheFolder()
+        Dim dir = TempDir(), dest = Path.Combine(TempDir(), "copies")
+        SavedBook(dir)
+        Dim uc As New UCbackup
+        CTP_backup = Open(uc)
+        uc.rbackuponce.Checked = True
+        uc.txtBKdestination.Text = dest
+        Using d As New Dialogs()
+            uc.btnok.PerformClick()
+            Assert.Equal({"Confirm the backup changes?"}, d.Seen)
+        End Using
+        Dim copy = Directory.GetFiles(dest).Single()
+        Assert.Matches("Budget \d{2}\w{3}\d{4} \d{6}\.csv$", copy)
+        Assert.Equal("Saved,1" & vbCrLf, File.ReadAllText(copy))
+        Assert.Equal("True", Registry.GetValue(BCK, "BKUPONCEONLY", Nothing))
+        Assert.Equal("False", Registry.GetValue(BCK, "BKUPALLALWAYS", Nothing))
+        Assert.Equal(dest, Registry.GetValue(DSE, "BKD", Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub BackupAnsweredNoChangesNothing()
+        Dim dir = TempDir()
+        SavedBook(dir)
+        Registry.SetValue(BCK, "BKUPONCEONLY", "False")
+        Dim uc As New UCbackup
+        CTP_backup = Open(uc)
+        uc.rbackuponce.Checked = True
+        uc.txtBKdestination.Text = ""
+        Using d As New Dialogs(Function(f, s) DialogResult.No)
+            uc.btnok.PerformClick()
+        End Using
+        Assert.Equal({"Budget.csv"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).ToArray())
+        Assert.Equal("False", Registry.GetValue(BCK, "BKUPONCEONLY", Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub BackupAlwaysCopiesEachWorkbookThatOpens()
+        Dim dir = TempDir()
+        File.WriteAllText(Path.Combine(dir, "Sales.csv"), "Q1,10" & vbCrLf)
+        NewSheet()
+        Dim uc As New UCbackup
+        CTP_backup = Open(uc)
+        uc.ralwaysbackup.Checked = True
+        uc.txtBKdestination.Text = ""
+        Using d As New Dialogs()
+            uc.btnok.PerformClick()
+        End Using
+        Try
+            Host.Application.Workbooks.Open(Path.Combine(dir, "Sales.csv"))
+            Dim copy = Directory.GetFiles(dir).Single(Function(f) Path.GetFileName(f) <> "Sales.csv")
+            Assert.Matches("Sales \d{2}\w{3}\d{4} \d{6}\.csv$", copy)
+        Finally
+            Registry.SetValue(BCK, "BKUPALLALWAYS", "False")
+        End Try
+    End Sub
+
+    ' ---- Navigation ----
+
+    <Fact>
+    Public Sub NavigationOpensAndItsButtonsWorkOnWhatItLists()
+        NewSheet()
+        Dim uc As New UCnavigation
+        CTP_navigation = Open(uc)
+        ' Windows' own windows can't be walked here, so no workbook is listed.
+        Assert.Empty(uc.lworkbooks.Items)
+        uc.lworksheets.Items.AddRange({"b", "c", "a"})
+        uc.btnsortdesc.PerformClick()
+        Assert.Equal({"c", "b", "a"}, uc.lworksheets.Items.Cast(Of String)().ToArray())
+        uc.btnrefresh.PerformClick()
+        Assert.Empty(uc.lworksheets.Items)
+    End Sub
+
+    ' ---- Row to column ----
+
+    ''' <summary>Answers a file dialog with its Save button, as a user keeping the proposed name does.</summary>
+    Private Shared Function ClickSave(ByVal f As Form, ByVal text As String) As DialogResult
+        Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(all(x)))
+        all(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+        Return DialogResult.OK
+    End Function
+
+    Private Shared Function RowToColumnWindow() As frmrowtocol
+        Return Application.OpenForms.OfType(Of frmrowtocol)().Last()
+    End Function
+
+    <Fact>
+    Public Sub RowToColumnShowsTheSelectedRowAgainstItsHeaders()
+        Dim ws = NewSheet({"Name", "City", "Age"}, {"Ann", "Oslo", 31}, {"Bob", "Rome", 40})
+        ws.Range("A3:C3").Select()
+        Dim uc As New UCrowtocol
+        CTP_row_to_col = Open(uc)
+        uc.chkheaderrow.Checked = True
+        uc.UDheaderrow.Value = 1
+        uc.btnok.PerformClick()
+        Dim frm = RowToColumnWindow()
+        Try
+            Assert.Equal({"Column=Value", "Name=Bob", "City=Rome", "Age=40"},
+                         frm.lvrowtocol.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(0).Text & "=" & i.SubItems(1).Text).ToArray())
+            Dim txt = Path.Combine(TempDir(), "row.txt")
+            frm.SaveFileDialog1.FileName = txt
+            Using d As New Dialogs(AddressOf ClickSave)
+                frm.mnusaveas.PerformClick()
+            End Using
+            Assert.StartsWith("Name".PadRight(30) & "Bob", File.ReadAllLines(txt)(1))
+        Finally
+            frm.Close()
+        End Try
+        Assert.True(Host.Application.EnableEvents)
+    End Sub
+
+    <Fact>
+    Public Sub RowToColumnRefusesMoreThanOneRow()
+        Dim ws = NewSheet({"Name"}, {"Ann"})
+        ws.Range("A1:A2").Select()
+        Dim uc As New UCrowtocol
+        CTP_row_to_col = Open(uc)
+        Using d As New Dialogs()
+            uc.btnok.PerformClick()
+            Assert.Equal({"Please select one row only."}, d.Seen)
+        End Using
     End Sub
 End Class

@@ -164,6 +164,7 @@ Public Class ToolPaneTests
         Dim ws = NewSheet()
         ws.Range("A1:A3").Select()
         Dim uc = Open(New UCrandomgenerator)
+        uc.tbcomments.SelectedTab = uc.tbdate
         uc.dpfrom.Value = New Date(2024, 1, 1)
         uc.dpto.Value = New Date(2024, 1, 2)
         uc.chkunique1.Checked = True
@@ -177,6 +178,7 @@ Public Class ToolPaneTests
         Dim ws = NewSheet()
         ws.Range("A1:A3").Select()
         Dim uc = Open(New UCrandomgenerator)
+        uc.tbcomments.SelectedTab = uc.tbstring
         uc.chkAZupper.Checked = False
         uc.chkazlower.Checked = False
         uc.chkspace.Checked = False
@@ -194,6 +196,7 @@ Public Class ToolPaneTests
         Dim ws = NewSheet({"red"}, {"green"}, {"red"})
         ws.Range("A1:A3").Select()
         Dim uc = Open(New UCrandomgenerator)
+        uc.tbcomments.SelectedTab = uc.tbcustomlist
         uc.lcustom.SelectedIndex = -1
         Assert.Equal({"Please select a list"}, Press(uc.btnok4))
         uc.btninsertlist.PerformClick()
@@ -203,6 +206,7 @@ Public Class ToolPaneTests
         uc.btnok4.PerformClick()
         Assert.All(ws.Range("B1:B4").Cast(Of Excel.Range)(), Sub(c) Assert.Contains(CStr(c.Value), {"red", "green"}))
         uc.btndeletelist.PerformClick()
+        uc.tbcomments.SelectedTab = uc.tbboolean
         uc.cboolean.Text = "YES / NO"
         ws.Range("C1:C4").Select()
         uc.btnok3.PerformClick()
@@ -339,7 +343,7 @@ Public Class ToolPaneTests
         uc.ListBox1.SelectedItem = "count cells between two numbers"
         uc.txtarg1.Text = "A1:A3"
         Assert.Equal({"-low is missing." & vbCrLf & "-high is missing." & vbCrLf}, Press(uc.btngenerate))
-        Assert.Null(ws.Range("B1").Formula)
+        Assert.Equal("", ws.Range("B1").Formula)
     End Sub
 
     <Fact>

@@ -5,6 +5,12 @@ cd "$(dirname "$0")/.."
 dotnet build tests/Tests.vbproj -c Release -o out/tests -nologo -v q
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 export MONO_IOMAP=all
+# The licence-server stand-in (always refuses), which the add-in reaches through DFE_LICENSE_SERVER.
+port=$((20000 + $$ % 20000))
+mono out/tests/LicenseServer.exe $port > out/tests/licence-server.log 2>&1 & lic=$!
+trap 'kill $lic 2>/dev/null' EXIT
+for i in $(seq 50); do (echo > /dev/tcp/127.0.0.1/$port) 2>/dev/null && break; sleep 0.2; done
+export DFE_LICENSE_SERVER=http://127.0.0.1:$port
 status=0
 xvfb-run -a mono "$runner" out/tests/Tests.dll -noshadow -parallel none -xml out/tests/results.xml "$@" || status=$?
 python3 - <<'PY'

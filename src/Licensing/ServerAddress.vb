@@ -16,8 +16,8 @@ Namespace Licensing
         ''' "https://licensing.example/phptest/phptest.php" with the setting http://127.0.0.1:8765
         ''' gives "http://127.0.0.1:8765/phptest/phptest.php". Unset or empty gives the URL unchanged.
         ''' </summary>
-        Public Shared Function Resolve(codeUrl As String) As String
-            Dim server As String = Environment.GetEnvironmentVariable(SettingName)
+        Public Shared Function Resolve(codeUrl As String, Optional setting As String = SettingName) As String
+            Dim server As String = Environment.GetEnvironmentVariable(setting)
             If String.IsNullOrEmpty(server) Then Return codeUrl
             Return server.TrimEnd("/"c) & New Uri(codeUrl).PathAndQuery
         End Function

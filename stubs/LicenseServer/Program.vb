@@ -3,8 +3,8 @@
 '   v2 API (LicenseManager, <base>/phptest/api/v2/): activate.php, refresh.php, heartbeat.php and
 '   release.php answer {"ok":false,"error":"license_not_found"} (an empty licence_key on
 '   activate gives "bad_license_key", a body that is not JSON gives "bad_request").
-'   Older endpoints (Ribbon1 check_reg / insert_new_HWID): phptest.php answers "New" (no licence
-'   is recorded for that serial), phptest2.php answers "" (no serial is issued).
+'   Older endpoints (Ribbon1 check_reg / insert_new_HWID): phptest.php answers a record saying the
+'   serial is not active ("<serial>,Inactive,<today>,,"), phptest2.php answers "" (no serial is issued).
 ' The add-in reaches it through the setting DFE_LICENSE_SERVER=http://127.0.0.1:<port>.
 ' Run: mono LicenseServer.exe <port>   (listens on http://127.0.0.1:<port>/ until killed)
 Imports System.IO
@@ -53,8 +53,10 @@ Module Program
             contentType = "application/json"
             reply = RefuseV2(file, body, status)
         ElseIf file = "phptest.php" Then
-            ' check_reg posts "&ser=<serial>". No serial has a licence here.
-            reply = "New"
+            ' check_reg posts "&ser=<serial>". No serial has a licence here: the record says the
+            ' serial is not active and its period ended today, with no key and no machine.
+            Dim ser As String = Net.WebUtility.UrlDecode(body.Substring(body.IndexOf("ser=") + 4))
+            reply = If(ser = "", "none", ser) & ",Inactive," & Date.Today.ToString("yyyy-MM-dd") & ",,"
         ElseIf file = "phptest2.php" Then
             ' insert_new_HWID posts the machine's data to get a serial. None is issued.
             reply = ""

@@ -8,7 +8,7 @@ Public Class MainWindow
     Inherits Form
 
     Private ReadOnly host As AddInHost
-    Private ReadOnly ribbonTabs As New TabControl With {.Dock = DockStyle.Top, .Height = 120}
+    Private ReadOnly ribbonTabs As New TabControl With {.Dock = DockStyle.Top, .Height = 150}
     Private ReadOnly grid As New DataGridView With {.Dock = DockStyle.Fill, .VirtualMode = True, .AllowUserToAddRows = False}
     Private ReadOnly sheetTabs As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 30}
     Private ReadOnly paneArea As New Panel With {.Dock = DockStyle.Right, .AutoSize = True}
@@ -46,14 +46,23 @@ Public Class MainWindow
                 Dim strip As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False, .AutoScroll = True}
                 page.Controls.Add(strip)
                 For Each grp In rtab.Groups
-                    Dim box As New GroupBox With {.Text = grp.Label, .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
-                    Dim items As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = True, .MaximumSize = New Size(0, 78)}
-                    box.Controls.Add(items)
+                    Dim box As New GroupBox With {.Text = grp.Label}
                     bound(box) = grp
+                    ' Three controls a column, as on Office's ribbon.
+                    Dim x = 6, y = 18, colWidth = 0
                     For Each item In grp.Items
                         Dim c = MakeControl(item)
-                        If c IsNot Nothing Then items.Controls.Add(c)
+                        If c Is Nothing Then Continue For
+                        c.Text = item.Label & If(TypeOf item Is RibbonMenu, " ▾", "")
+                        If y > 18 + 2 * 28 Then
+                            x += colWidth + 4 : y = 18 : colWidth = 0
+                        End If
+                        c.Location = New Point(x, y)
+                        box.Controls.Add(c)
+                        colWidth = Math.Max(colWidth, c.PreferredSize.Width)
+                        y += 28
                     Next
+                    box.Size = New Size(Math.Max(x + colWidth + 8, TextRenderer.MeasureText(grp.Label, box.Font).Width + 16), 18 + 3 * 28 + 4)
                     strip.Controls.Add(box)
                 Next
                 ribbonTabs.TabPages.Add(page)

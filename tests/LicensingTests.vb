@@ -1,0 +1,119 @@
+Imports System.IO
+Imports System.Text
+Imports System.Threading
+Imports Dose_for_Excel
+Imports Dose_for_Excel.Licensing
+Imports Microsoft.Office.Tools.Ribbon
+Imports Org.BouncyCastle.Crypto.Parameters
+Imports Org.BouncyCastle.Crypto.Signers
+Imports Org.BouncyCastle.Security
+
+''' <summary>
+''' Licensing and registration (issue 4): the register form against the licence-server stand-in
+''' (which always refuses), the state at load and on a gated tool, and the rules the state rests on.
+''' </summary>
+Public Class LicensingTests
+
+    ''' <summary>The activate requests the stand-in has logged so far (tests/run.sh writes its output here).</summary>
+    Private Shared Function ActivateRequests() As Integer
+        Dim log = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "licence-server.log")
+        Return File.ReadAllLines(log).Count(Function(l) l.Contains("/activate.php"))
+    End Function
+
+    ''' <summary>
+    ''' Opens the register form as a gated tool does, types the key and presses Register. The
+    ''' button closes the dialog and its Async handler shows the message afterwards, on the UI
+    ''' thread's context as in Excel. Returns the texts of the dialogs seen.
+    ''' </summary>
+    Private Shared Function Register(key As String) As String()
+        Dim unused = Host
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Using d As New Dialogs(Function(f, s)
+                                   Dim reg = TryCast(f, frmregister)
+                                   If reg Is Nothing Then Return DialogResult.OK
+                                   reg.txtSN.Text = key
+                                   reg.btnregister.PerformClick()
+                                   Return reg.DialogResult
+                               End Function)
+            Dim frm As New frmregister
+            frm.ShowDialog()
+            Dim until = Date.Now.AddSeconds(30)
+            Do While d.Seen.Count < 2 AndAlso Date.Now < until
+                Application.DoEvents()
+                Thread.Sleep(20)
+            Loop
+            Return d.Seen.ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub RegisterWithAKeyOfTheRightFormReachesTheServerAndSaysTheSerialIsNotValid()
+        Dim before = ActivateRequests()
+        Assert.Equal({"frmregister", "Serial Number is not valid"}, Register("ABCDE12345ABCDE12345ABCDE"))
+        Assert.Equal(before + 1, ActivateRequests())
+    End Sub
+
+    <Fact>
+    Public Sub RegisterWithAKeyOfTheWrongLengthIsCaughtBeforeAnyRequest()
+        Dim before = ActivateRequests()
+        Assert.Equal({"frmregister", "Serial Number is not valid"}, Register("ABCDE-12345"))
+        Assert.Equal(before, ActivateRequests())
+    End Sub
+
+    <Fact>
+    Public Sub RegisterWithTheServerStoppedSaysThereIsNoConnection()
+        Dim server = Environment.GetEnvironmentVariable(ServerAddress.SettingName)
+        Environment.SetEnvironmentVariable(ServerAddress.SettingName, "http://127.0.0.1:1")
+        Try
+            Assert.Equal({"frmregister", "No internet connection, connect to your internet"}, Register("ABCDE12345ABCDE12345ABCDE"))
+        Finally
+            Environment.SetEnvironmentVariable(ServerAddress.SettingName, server)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AtLoadTheStateIsUnlicensedSoAGatedToolOpensTheRegisterForm()
+        Dim tool = Host.Ribbons(0).Tabs.SelectMany(Function(t) t.Groups).SelectMany(Function(g) g.Items) _
+                       .OfType(Of RibbonButton)().Single(Function(b) b.Name = "btnfunctions")
+        Assert.False(mprocedures.reading_layout)
+        Using d As New Dialogs()
+            tool.PerformClick()
+            Assert.Equal({"frmregister"}, d.Seen)
+        End Using
+        Assert.False(mprocedures.reading_layout)
+    End Sub
+
+    <Fact>
+    Public Sub ACertificateOfTheWrongFormIsRefused()
+        Dim reason As String = Nothing
+        Assert.Null(CertVerifier.VerifyAndParseDetailed("not a certificate", New String("0"c, 64), reason))
+        Assert.Equal("bad_format", reason)
+    End Sub
+
+    <Fact>
+    Public Sub ACertificateSignedWithAnotherKeyIsTampered()
+        Dim fp = Fingerprint.ComputeCandidates()(0)
+        Dim payload = Encoding.UTF8.GetBytes("{""v"":2,""key"":""ABCDE12345ABCDE12345ABCDE"",""fp"":""" & fp & """,""tier"":""pro"",""kid"":""ed25519-2026-05""," &
+                                             """issued"":""2026-01-01T00:00:00Z"",""expires"":""2099-01-01T00:00:00Z""}")
+        Dim signer As New Ed25519Signer()
+        signer.Init(True, New Ed25519PrivateKeyParameters(New SecureRandom()))
+        signer.BlockUpdate(payload, 0, payload.Length)
+        Dim cert = Convert.ToBase64String(payload) & "." & Convert.ToBase64String(signer.GenerateSignature())
+        Try
+            Assert.Equal(3, CertStore.WriteAll(cert))
+            Assert.Equal(LicenseState.Tampered, LicenseManager.GetState())
+            Dim reason As String = Nothing
+            CertVerifier.VerifyAndParseDetailed(cert, fp, reason)
+            Assert.Equal("bad_signature", reason)
+        Finally
+            CertStore.WipeAll()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheClockGuardSaysRolledBackWhenTheClockIsBeforeTheCap()
+        Assert.True(ClockGuard.IsClockRolledBack(DateTime.UtcNow.AddHours(2)))
+        Assert.False(ClockGuard.IsClockRolledBack(DateTime.UtcNow))
+    End Sub
+
+End Class
