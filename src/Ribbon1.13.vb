@@ -357,6 +357,28 @@ Partial Public Class Ribbon1
     End Sub
 
     ''' <summary>
+    ''' Duplicates opens the fuller duplicates pane (UCduplicatesformat), the same steps as the
+    ''' neighbours, using registry value UCduplicatesformat.
+    ''' </summary>
+    Private Sub btncolorduplicates_Click(sender As Object, e As RibbonControlEventArgs)
+        On Error Resume Next
+        If reading_layout = False Then
+            Dim i As New frmregister
+            i.ShowDialog()
+        Else
+            Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCduplicatesformat", nothing) 'Width
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            CTP_duplicatesformat = Globals.ThisAddIn.CustomTaskPanes.Add(New UCduplicatesformat, " ")
+            CTP_duplicatesformat.Visible = False
+            CTP_duplicatesformat.Width = IIf(w>0, w, UCduplicatesformat.f.Label3.Width+UCduplicatesformat.f.Label3.Width/23)
+            CTP_duplicatesformat.DockPosition = CTP_dock_position
+            CTP_duplicatesformat.Visible = True
+            PaneChrome.Attach(CTP_duplicatesformat)
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Same steps as the fill-blank-cells handler, using registry value UCconverthyperlinks.
     ''' </summary>
     Private Sub btnConvertHyperlinks_Click(sender As Object, e As RibbonControlEventArgs)
