@@ -149,9 +149,9 @@ Partial Public Class Ribbon1
 
         ws = Globals.ThisAddIn.Application.ActiveSheet
         ws_rng = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        ' Extends the selection down to the row numbered by the used range's row count, keeping
+        ' Extends the selection down to the used range's last row (by .Row, not by count), keeping
         ' the selection's columns: selection B3:C5 with UsedRange A1:F20 gives B3:C20.
-        rng = ws.Range(ws.Cells(ws_rng.Rows(1).row, ws_rng.Cells(1).Column), ws.Cells(ws.UsedRange.Rows.Count, ws_rng.Cells(ws_rng.Columns.Count).column))
+        rng = ws.Range(ws.Cells(ws_rng.Rows(1).row, ws_rng.Cells(1).Column), ws.Cells(ws.UsedRange.Rows(ws.UsedRange.Rows.Count).Row, ws_rng.Cells(ws_rng.Columns.Count).column))
         rng.Select()
     End Sub
 
@@ -167,9 +167,9 @@ Partial Public Class Ribbon1
         End If
         ws = Globals.ThisAddIn.Application.ActiveSheet
         ws_rng = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        ' Extends the selection right to the column numbered by the used range's column count,
+        ' Extends the selection right to the used range's last column (by .Column, not by count),
         ' keeping the selection's rows: selection B3:C5 with UsedRange A1:F20 gives B3:F5.
-        rng = ws.Range(ws.Cells(ws_rng.Rows(1).Row, ws_rng.Cells(1).Column), ws.Cells(ws_rng.Cells(ws_rng.Rows.Count, 1).Row, ws.UsedRange.Columns.Count))
+        rng = ws.Range(ws.Cells(ws_rng.Rows(1).Row, ws_rng.Cells(1).Column), ws.Cells(ws_rng.Cells(ws_rng.Rows.Count, 1).Row, ws.UsedRange.Columns(ws.UsedRange.Columns.Count).Column))
         rng.Select()
     End Sub
 

@@ -614,7 +614,7 @@ Cleanup:
         Dim regkey As RegistryKey
         regkey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If regkey IsNot Nothing Then
-            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER" & "\" & "Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "chkalphanumeric", True) = "" Then
+            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER" & "\" & "Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "rmatchedvalues", True) = "" Then
                 rmatchedvalues.Checked = True
             Else
                 Dim x As System.Windows.Forms.Control

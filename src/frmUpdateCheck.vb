@@ -42,6 +42,9 @@ Public Class frmUpdateCheck
         Dim postData As Byte() = System.Text.Encoding.UTF8.GetBytes(ser)
         request.ContentType = "application/x-www-form-urlencoded"
         request.ContentLength = postData.Length
+        ' An error left in Load breaks every later dialog of the host, so a server out of reach
+        ' is said on the form instead.
+        On Error GoTo NoServer
         Dim dataStream As Stream = request.GetRequestStream()
         dataStream.Write(postData, 0, postData.Length)
         dataStream.Close()
@@ -52,6 +55,7 @@ Public Class frmUpdateCheck
         reader.Close()
         dataStream.Close()
         response.Close()
+        On Error GoTo 0
         ' An empty reply splits to one empty string, which equals Nothing here, so it counts as no
         ' update.
         If split_string(responseFromServer)(0) = Nothing Then
@@ -75,8 +79,11 @@ Public Class frmUpdateCheck
             lblVersionInfo.Text = LocalizationService.T("There is a new version available!")
             lblVersionInfo.BackColor = Color.Yellow
         End If
+        Exit Sub
 
-
+NoServer:
+        btnok.Visible = True
+        lblVersionInfo.Text = LocalizationService.T("No internet connection, connect to your internet")
     End Sub
     Public Shared Function split_string(ByVal LineOfText As String) As Array
         Dim words() As String = LineOfText.Split(New Char() {","c})

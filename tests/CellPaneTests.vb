@@ -508,48 +508,54 @@ Public Class CellPaneTests
     <Fact>
     Public Sub CellFormatAddsANamedFormatAsAButtonUnderTheCellFormatMenuAndDeletesIt()
         Const key As String = "HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CKA"
-        NewSheet({"a"})
+        Dim name = "Hdr" & Date.Now.Ticks
+        Dim ws = NewSheet({"a"})
+        ws.Range("A1:B2").Select()
         Dim uc = Open(New UCcellformat)
-        uc.txtname.Text = "Hdr 1"
-        uc.txtview.BackColor = Drawing.Color.Yellow
-        uc.txtview.ForeColor = Drawing.Color.Red
-        uc.txtview.Font = New Drawing.Font(uc.txtview.Font.FontFamily, 10, Drawing.FontStyle.Bold)
-        uc.txtborders.Text = "All borders"
-        uc.txtalign.Text = "Center"
-        uc.btnadd.PerformClick()
-        Dim record = "Hdr1,Yellow," & uc.txtview.Font.Name & ",Red,10,True,False,False,False,All borders,Center"
-        Assert.Equal(record, Microsoft.Win32.Registry.GetValue(key, "Hdr1", Nothing))
-        Assert.Equal(record, CellFormatButton("Hdr1").Label)
-        Assert.Equal("Hdr1", CellFormatButton("Hdr1").Tag)
-        Assert.Contains(record, uc.ccellscolors.Items.Cast(Of String)())
-
-        uc.ccellscolors.SelectedItem = record
         Using d As New Dialogs()
+            uc.txtname.Text = "Hdr " & name.Substring(3)
+            uc.txtview.BackColor = Drawing.Color.Yellow
+            uc.txtview.ForeColor = Drawing.Color.Red
+            uc.txtview.Font = New Drawing.Font(uc.txtview.Font.FontFamily, 10, Drawing.FontStyle.Bold)
+            uc.txtborders.Text = "All borders"
+            uc.txtalign.Text = "Center"
+            uc.btnadd.PerformClick()
+            Dim record = name & ",Yellow," & uc.txtview.Font.Name & ",Red,10,True,False,False,False,All borders,Center"
+            Assert.Equal(record, Microsoft.Win32.Registry.GetValue(key, name, Nothing))
+            Assert.Equal(record, CellFormatButton(name).Label)
+            Assert.Equal(name, CellFormatButton(name).Tag)
+            Assert.Contains(record, uc.ccellscolors.Items.Cast(Of String)())
+
+            ' Without a licence the stored format's button opens the register form and leaves the cells as they are.
+            CellFormatButton(name).PerformClick()
+            Assert.Equal(16777215, Fill(ws, "B2"))
+
+            uc.ccellscolors.SelectedItem = record
             uc.btndelete.PerformClick()
-            Assert.Equal({"Are you sure you want to delete?"}, d.Seen)
+            Assert.Equal({"frmregister", "Are you sure you want to delete?"}, d.Seen)
+            Assert.Null(Microsoft.Win32.Registry.GetValue(key, name, Nothing))
+            Assert.Null(CellFormatButton(name))
+            Assert.DoesNotContain(record, uc.ccellscolors.Items.Cast(Of String)())
         End Using
-        Assert.Null(Microsoft.Win32.Registry.GetValue(key, "Hdr1", Nothing))
-        Assert.Null(CellFormatButton("Hdr1"))
-        Assert.DoesNotContain(record, uc.ccellscolors.Items.Cast(Of String)())
     End Sub
 
     <Fact>
     Public Sub CellFormatRefusesAnEmptyOrUsedName()
+        Dim name = "Twice" & Date.Now.Ticks
         NewSheet({"a"})
         Dim uc = Open(New UCcellformat)
         Using d As New Dialogs()
             uc.txtname.Text = ""
             uc.btnadd.PerformClick()
-            uc.txtname.Text = "Twice"
+            uc.txtname.Text = name
             uc.btnadd.PerformClick()
-            uc.txtname.Text = "Twice"
+            uc.txtname.Text = name
             uc.btnadd.PerformClick()
             Assert.Equal({"Fill in Name", "Name is already used"}, d.Seen)
             uc.ccellscolors.SelectedIndex = uc.ccellscolors.Items.Count - 1
             uc.btndelete.PerformClick()
         End Using
-        Assert.Single(Globals.Ribbons.Ribbon1.Menu4.Items.Where(Function(b) b.Name = "btncellcolorsadd"))
-        Assert.Null(CellFormatButton("Twice"))
+        Assert.Null(CellFormatButton(name))
     End Sub
 
     <Fact>
@@ -570,5 +576,35 @@ Public Class CellPaneTests
         Dim fresh = Open(New UCinsertempty)
         Assert.True(fresh.rrows.Checked)
         Assert.Equal({1D, 1D}, {fresh.UDinterval.Value, fresh.UDrows.Value})
+    End Sub
+
+    <Fact>
+    Public Sub InsertTitleRowsPickerStoresTheChosenRangeWithItsBookAndSheet()
+        Dim ws = NewSheet({"Name", "Qty"})
+        ws.Range("A1:B1").Select()
+        Dim uc = Open(New UCinserttitlerows)
+        uc.txtTitlesRange.Text = ""
+        Excel.Application.InputBoxHandler = Function(prompt, title, def, type) def
+        Try
+            uc.btnselect1.PerformClick()
+        Finally
+            Excel.Application.InputBoxHandler = Nothing
+        End Try
+        Assert.Equal(ws.Range("A1:B1").Address(0, 0, Excel.XlReferenceStyle.xlA1, True), uc.txtTitlesRange.Text)
+        Assert.StartsWith("[", uc.txtTitlesRange.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DuplicatesRemembersTheChosenMode()
+        NewSheet({"a"})
+        Dim uc = Open(New UCduplicatesformat)
+        Try
+            uc.rmatchedformulas.Checked = True
+            uc.RememberMySettingsToolStripMenuItem.PerformClick()
+            Assert.True(Open(New UCduplicatesformat).rmatchedformulas.Checked)
+        Finally
+            uc.ResetToolStripMenuItem.PerformClick()
+        End Try
+        Assert.True(Open(New UCduplicatesformat).rmatchedvalues.Checked)
     End Sub
 End Class

@@ -21,7 +21,7 @@ Public Class Dialogs
     End Sub
 
     Private Sub Answer_Open(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not x.IsDisposed).ToList()
             Dim msg = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Dim text = If(msg IsNot Nothing, CStr(msg.GetValue(f)), f.Name)
             Seen.Add(text)

@@ -21,28 +21,34 @@ Public Class LicensingTests
     End Function
 
     ''' <summary>
-    ''' Opens the register form as a gated tool does, types the key and presses Register. The
-    ''' button closes the dialog and its Async handler shows the message afterwards, on the UI
-    ''' thread's context as in Excel. Returns the texts of the dialogs seen.
+    ''' Opens the register form as a gated tool does, types the key and presses Register (posted,
+    ''' so a message box it shows at once is not inside the watcher's tick). The button closes the
+    ''' dialog and its Async handler shows the message afterwards, on the UI thread's context as in
+    ''' Excel. Returns the texts of the dialogs seen, each once.
     ''' </summary>
     Private Shared Function Register(key As String) As String()
         Dim unused = Host
+        Dim context = SynchronizationContext.Current
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim typed = False
         Using d As New Dialogs(Function(f, s)
                                    Dim reg = TryCast(f, frmregister)
                                    If reg Is Nothing Then Return DialogResult.OK
+                                   If typed Then Return reg.DialogResult
+                                   typed = True
                                    reg.txtSN.Text = key
-                                   reg.btnregister.PerformClick()
-                                   Return reg.DialogResult
+                                   reg.BeginInvoke(New Action(AddressOf reg.btnregister.PerformClick))
+                                   Return DialogResult.None
                                End Function)
             Dim frm As New frmregister
             frm.ShowDialog()
             Dim until = Date.Now.AddSeconds(30)
-            Do While d.Seen.Count < 2 AndAlso Date.Now < until
+            Do While d.Seen.Distinct().Count() < 2 AndAlso Date.Now < until
                 Application.DoEvents()
                 Thread.Sleep(20)
             Loop
-            Return d.Seen.ToArray()
+            SynchronizationContext.SetSynchronizationContext(context)
+            Return d.Seen.Distinct().ToArray()
         End Using
     End Function
 

@@ -196,6 +196,22 @@ Public Class SheetPaneTests
         Assert.Equal({"Mon", "Wed", "Notes"}, SheetNames(wb))
     End Sub
 
+    <Fact>
+    Public Sub SortSheetsRemembersItsOptionsUntilReset()
+        NewSheet()
+        Dim uc As New UCsortsheets
+        CTP_sortsheets = Open(uc)
+        uc.chkdate.Checked = True : uc.chkdatedescending.Checked = True
+        uc.RememberMySettingsToolStripMenuItem.PerformClick()
+        Dim again As New UCsortsheets
+        CTP_sortsheets = Open(again)
+        Assert.True(again.chkdate.Checked AndAlso again.chkdatedescending.Checked)
+        again.ResetToolStripMenuItem.PerformClick()
+        Dim fresh As New UCsortsheets
+        CTP_sortsheets = Open(fresh)
+        Assert.True(fresh.chkalphanumeric.Checked AndAlso fresh.chkalphaascending.Checked)
+    End Sub
+
     ' ---- Compare sheets ----
 
     ''' <summary>An old and a new sheet of one workbook, keyed by ID: row 2 changes, row 3 goes, row 4 comes.</summary>
@@ -474,5 +490,180 @@ Public Class SheetPaneTests
             uc.btnok.PerformClick()
             Assert.Equal({"Please select one row only."}, d.Seen)
         End Using
+    End Sub
+
+    ' ---- Comments assistant ----
+
+    ''' <summary>A1 "Pen" with the comment "blue ink", B2 "Pad" with "lined ink", A2 "Cup" without one; A1:B2 selected.</summary>
+    Private Shared Function Commented() As Excel.Worksheet
+        Dim ws = NewSheet({"Pen"}, {"Cup", "Pad"})
+        ws.Range("A1").AddComment("blue ink")
+        ws.Range("B2").AddComment("lined ink")
+        ws.Range("A1:B2").Select()
+        Return ws
+    End Function
+
+    Private Shared Function OpenComments() As UCcomments
+        Dim uc As New UCcomments
+        CTP_comments = Open(uc)
+        uc.chkbackupsheet.Checked = False : uc.chkbackupsheet1.Checked = False : uc.chkbackupsheet2.Checked = False
+        Return uc
+    End Function
+
+    <Fact>
+    Public Sub CommentsAreListedInANewFirstSheet()
+        Dim ws = Commented()
+        Dim uc = OpenComments()
+        uc.tbcomments.SelectedTab = uc.tbconvert
+        uc.chkallsheetslistcomments.Checked = True
+        uc.btnok1.PerformClick()
+        Dim list As Excel.Worksheet = Host.Application.ActiveSheet
+        Assert.Same(list, ws.Parent.Worksheets(1))
+        Assert.Equal(New Object(,) {{"Sheet Name", "Cell Text", "Comment"}, {"Sheet1", "Pen", "blue ink"}, {"Sheet1", "Pad", "lined ink"}},
+                     ToZeroBased(list.Range("A1:C3").Value))
+    End Sub
+
+    Private Shared Function ToZeroBased(ByVal v As Object(,)) As Object(,)
+        Dim r(v.GetLength(0) - 1, v.GetLength(1) - 1) As Object
+        For i = 0 To v.GetLength(0) - 1
+            For j = 0 To v.GetLength(1) - 1
+                r(i, j) = v(i + v.GetLowerBound(0), j + v.GetLowerBound(1))
+            Next
+        Next
+        Return r
+    End Function
+
+    <Fact>
+    Public Sub CommentsOfTheSelectionAreShownAndHidden()
+        Dim ws = Commented()
+        Dim uc = OpenComments()
+        uc.chkshowselectedcomments.Checked = True
+        uc.btnok.PerformClick()
+        Assert.True(ws.Range("A1").Comment.Visible AndAlso ws.Range("B2").Comment.Visible)
+        uc.chkselectedhidecomments.Checked = True
+        uc.btnok.PerformClick()
+        Assert.False(ws.Range("A1").Comment.Visible OrElse ws.Range("B2").Comment.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub CommentsAreCopiedToCellsAndCellsToComments()
+        Dim ws = Commented()
+        Dim uc = OpenComments()
+        uc.tbcomments.SelectedTab = uc.tbconvert
+        uc.chkconvertselectedcommentstocells.Checked = True
+        uc.txtRange2.Text = "D1"
+        uc.btnok1.PerformClick()
+        Assert.Equal("blue ink", ws.Range("D1").Value)
+        Assert.Equal("lined ink", ws.Range("E2").Value)
+        uc.chkconvertcelltocomments.Checked = True
+        uc.txtRange1.Text = "G1"
+        uc.btnok1.PerformClick()
+        Assert.Equal("Pen", ws.Range("G1").Comment.Text())
+        Assert.Equal("Cup", ws.Range("G2").Comment.Text())
+        Assert.Equal("Pad", ws.Range("H2").Comment.Text())
+    End Sub
+
+    <Fact>
+    Public Sub CommentsTextIsReplacedAndCommentsDeleted()
+        Dim ws = Commented()
+        Dim uc = OpenComments()
+        uc.tbcomments.SelectedTab = uc.tbsearchreplace
+        uc.txtoldvalue.Text = "ink" : uc.txtnewvalue.Text = "gel"
+        uc.btnok2.PerformClick()
+        Assert.Equal("blue gel", ws.Range("A1").Comment.Text())
+        Assert.Equal("lined gel", ws.Range("B2").Comment.Text())
+        ws.Range("A1").Select()
+        uc.tbcomments.SelectedTab = uc.tbconvert
+        uc.chkdeleteselectedcomments.Checked = True
+        uc.btnok1.PerformClick()
+        Assert.Null(ws.Range("A1").Comment)
+        Assert.NotNull(ws.Range("B2").Comment)
+    End Sub
+
+    <Fact>
+    Public Sub CommentsWithNothingToWorkOnSayWhy()
+        Dim ws = Commented()
+        ws.Range("A2").Select()
+        Dim uc = OpenComments()
+        uc.chkshowselectedcomments.Checked = True
+        Using d As New Dialogs()
+            uc.btnok.PerformClick()
+            uc.tbcomments.SelectedTab = uc.tbsearchreplace
+            uc.txtoldvalue.Text = "" : uc.txtnewvalue.Text = ""
+            uc.btnok2.PerformClick()
+            Assert.Equal({"-No comments were found in the selected range.", "Please fill in Old value" & vbNewLine & "Please fill in New Value" & vbNewLine}, d.Seen)
+        End Using
+    End Sub
+
+    ' ---- Convert hyperlinks ----
+
+    Private Shared Function OpenConvertHyperlinks() As UCconverthyperlinks
+        Dim uc As New UCconverthyperlinks
+        CTP_converthyperlinks = Open(uc)
+        Return uc
+    End Function
+
+    <Fact>
+    Public Sub HyperlinksBecomeCellContentsBesideTheResultCell()
+        Dim ws = NewSheet({"Docs"}, {"Home"})
+        ws.Hyperlinks.Add(ws.Range("A1"), "https://example.com/docs")
+        ws.Hyperlinks.Add(ws.Range("A2"), "", "Sheet1!C5")
+        ws.Range("A1:A2").Select()
+        Dim uc = OpenConvertHyperlinks()
+        uc.rHyperlinkstoCellContents.Checked = True
+        uc.txtResultRange.Text = "C1"
+        uc.btngenerate.PerformClick()
+        Assert.Equal("https://example.com/docs", ws.Range("C1").Value)
+        Assert.Equal("Sheet1!C5", ws.Range("C2").Value)
+    End Sub
+
+    <Fact>
+    Public Sub CellContentsBecomeHyperlinksOrHyperlinkFormulas()
+        Dim ws = NewSheet({"https://example.org"}, {"Sales"})
+        ws.Range("A1:A2").Select()
+        Dim uc = OpenConvertHyperlinks()
+        uc.rCellContentstoHyperlinks.Checked = True
+        uc.chkUseFormula.Checked = False
+        uc.chkHyperlinksLinkedPlaces.Checked = False
+        uc.txtResultRange.Text = "C1"
+        uc.btngenerate.PerformClick()
+        Assert.Equal("https://example.org", ws.Range("C1").Hyperlinks(1).Address)
+        Assert.Equal("Sales", ws.Range("C2").Value)
+        uc.chkHyperlinksLinkedPlaces.Checked = True
+        uc.chkUseFormula.Checked = True
+        uc.txtResultRange.Text = "E1"
+        uc.btngenerate.PerformClick()
+        Assert.Equal("=HYPERLINK(""#'Sales'!A1"",""Sales"")", ws.Range("E2").Formula)
+        Assert.Equal("Sales", ws.Range("E2").Value)
+    End Sub
+
+    <Fact>
+    Public Sub ConvertHyperlinksWithoutAResultCellAsksForIt()
+        Dim ws = NewSheet({"x"})
+        ws.Range("A1").Select()
+        Dim uc = OpenConvertHyperlinks()
+        uc.rCellContentstoHyperlinks.Checked = True
+        uc.txtResultRange.Text = ""
+        Using d As New Dialogs()
+            uc.btngenerate.PerformClick()
+            uc.txtResultRange.Text = "C1:C2"
+            uc.btngenerate.PerformClick()
+            Assert.Equal({"-Result range is missing." & vbCrLf, "-Please select one cell."}, d.Seen)
+        End Using
+    End Sub
+
+    ' ---- ThisAddIn's workbook events ----
+
+    <Fact>
+    Public Sub ANewSheetAfterACustomListNameTakesTheNextName()
+        Dim ws = NewSheet()
+        Dim wb As Excel.Workbook = ws.Parent
+        ws.Name = "Mon"
+        wb.Worksheets.Add(After:=ws)
+        Assert.Equal({"Mon", "Tue"}, SheetNames(wb))
+        ws.Name = "Sat"
+        wb.Worksheets(1).Activate()
+        wb.Worksheets.Add(After:=ws)
+        Assert.Equal({"Sat", "Sheet3", "Tue"}, SheetNames(wb))
     End Sub
 End Class

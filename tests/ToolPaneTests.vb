@@ -111,7 +111,7 @@ Public Class ToolPaneTests
         PickDay(uc.MonthCalendar1, New Date(2024, 3, 5))
         Dim v = CDate(ws.Range("B1").Value)
         Assert.Equal(New Date(2024, 3, 5), v.Date)
-        Assert.Equal(Now.Hour, v.Hour)
+        Assert.InRange((Now.TimeOfDay - v.TimeOfDay).TotalSeconds, 0, 60)
     End Sub
 
     <Fact>

@@ -12,7 +12,7 @@ trap 'kill $lic 2>/dev/null' EXIT
 for i in $(seq 50); do (echo > /dev/tcp/127.0.0.1/$port) 2>/dev/null && break; sleep 0.2; done
 export DFE_LICENSE_SERVER=http://127.0.0.1:$port
 status=0
-xvfb-run -a mono "$runner" out/tests/Tests.dll -noshadow -parallel none -xml out/tests/results.xml "$@" || status=$?
+timeout 1500 xvfb-run -a mono "$runner" out/tests/Tests.dll -noshadow -parallel none -xml out/tests/results.xml "$@" || status=$?
 python3 - <<'PY'
 import xml.etree.ElementTree as E
 a = E.parse('out/tests/results.xml').getroot().find('assembly')
