@@ -7,28 +7,6 @@ Imports Excel = Microsoft.Office.Interop.Excel
 ''' </summary>
 Public Class CellPaneTests
 
-    ''' <summary>A fresh workbook with the given rows typed from A1 (Nothing leaves a cell blank).</summary>
-    Private Shared Function NewSheet(ParamArray rows As Object()()) As Excel.Worksheet
-        Host.Application.Workbooks.Add()
-        Dim ws As Excel.Worksheet = Host.Application.ActiveSheet
-        For r = 0 To rows.Length - 1
-            For c = 0 To rows(r).Length - 1
-                If rows(r)(c) IsNot Nothing Then ws.Cells(r + 1, c + 1).Value = rows(r)(c)
-            Next
-        Next
-        Return ws
-    End Function
-
-    ''' <summary>Adds the pane to the task panes as the ribbon handler does and shows it, so its Load runs.</summary>
-    Private Shared Function Open(Of T As UserControl)(uc As T) As T
-        Dim pane = Globals.ThisAddIn.CustomTaskPanes.Add(uc, " ")
-        Dim frm As New Form
-        frm.Controls.Add(uc)
-        frm.Show()
-        pane.Visible = True
-        Return uc
-    End Function
-
     Private Shared Function Fill(ws As Excel.Worksheet, a As String) As Integer
         Return CInt(ws.Range(a).Interior.Color)
     End Function
@@ -227,10 +205,6 @@ Public Class CellPaneTests
             Assert.Equal({"No cells matched your criteria"}, d.Seen)
         End Using
     End Sub
-
-    Private Shared Function Col(ws As Excel.Worksheet, a As String) As Object()
-        Return ws.Range(a).Cells.Cast(Of Excel.Range)().Select(Function(c) c.Value).ToArray()
-    End Function
 
     <Fact>
     Public Sub FillBlankCellsCopiesTheValueAboveDownward()

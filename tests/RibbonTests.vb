@@ -10,18 +10,6 @@ Imports Excel = Microsoft.Office.Interop.Excel
 Public Class RibbonTests
     Private Const FAVORITES = "HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites"
 
-    ''' <summary>A fresh workbook with the given rows typed from A1 (Nothing leaves a cell blank).</summary>
-    Private Shared Function NewSheet(ParamArray rows As Object()()) As Excel.Worksheet
-        Host.Application.Workbooks.Add()
-        Dim ws As Excel.Worksheet = Host.Application.ActiveSheet
-        For r = 0 To rows.Length - 1
-            For c = 0 To rows(r).Length - 1
-                If rows(r)(c) IsNot Nothing Then ws.Cells(r + 1, c + 1).Value = rows(r)(c)
-            Next
-        Next
-        Return ws
-    End Function
-
     ''' <summary>Every control of the ribbon, menus walked into.</summary>
     Private Shared Function All(items As IEnumerable(Of RibbonControl)) As IEnumerable(Of RibbonControl)
         Return items.SelectMany(Function(i) If(TypeOf i Is RibbonMenu, {i}.Concat(All(DirectCast(i, RibbonMenu).Items)), {i}))
