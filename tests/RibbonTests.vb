@@ -333,4 +333,20 @@ Public Class RibbonTests
         End Try
     End Sub
 
+    ' ---- Languages ----
+
+    <Fact>
+    Public Sub ALanguageButtonSwitchesTheLanguageMarksItselfAndRebuildsTheFavorites()
+        Dim french = DirectCast(Find("btnfrench"), RibbonButton)
+        Try
+            french.PerformClick()
+            Assert.Equal("fr", LocalizationService.Instance.CurrentLanguage)
+            Assert.StartsWith("✔ ", french.Label)
+            Assert.Equal("Ajouter des favoris...", Globals.Ribbons.Ribbon1.mnuFavorites.Items(0).Label)
+        Finally
+            DirectCast(Find("btnenglish"), RibbonButton).PerformClick()
+        End Try
+        Assert.False(french.Label.StartsWith("✔ "))
+    End Sub
+
 End Class

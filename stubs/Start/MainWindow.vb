@@ -21,6 +21,7 @@ Public Class MainWindow
         Me.host = host
         Text = "Excel (stand-in) - Dose for Excel"
         Width = 1280 : Height = 800
+        WindowState = FormWindowState.Maximized
         Controls.Add(grid)
         Controls.Add(paneArea)
         Controls.Add(leftPaneArea)
