@@ -476,6 +476,10 @@ Partial Public Class Ribbon1
                 ElseIf readValue2 = "spanish" Then
                     MsgBox("Por favor seleccione menos de 50,000 Células.", MsgBoxStyle.Critical, "Dosis para Excel")
                     Exit Sub
+                Else
+                    ' The language buttons store a code ("en", "fr", ...): LocalizationService has it.
+                    MsgBox(LocalizationService.T("Please select less than 50,000 cells."), MsgBoxStyle.Critical, "Dose for Excel")
+                    Exit Sub
                 End If
             End If
         End If
@@ -533,6 +537,10 @@ Partial Public Class Ribbon1
                     Exit Sub
                 ElseIf readValue2 = "spanish" Then
                     MsgBox("Por favor seleccione menos de 50,000 Células.", MsgBoxStyle.Critical, "Dosis para Excel")
+                    Exit Sub
+                Else
+                    ' The language buttons store a code ("en", "fr", ...): LocalizationService has it.
+                    MsgBox(LocalizationService.T("Please select less than 50,000 cells."), MsgBoxStyle.Critical, "Dose for Excel")
                     Exit Sub
                 End If
             End If

@@ -256,6 +256,9 @@ Public Class RibbonTests
         ws.Range("A:A").Select()
         Assert.Equal({"Please select less than 50,000 cells."}, Click("btnDeleteCheckBoxes"))
         Assert.Equal(1, ws.CheckBoxes.Count)
+        ' The English button stores the language as a code, which the check reads too.
+        DirectCast(Find("btnenglish"), RibbonButton).PerformClick()
+        Assert.Equal({"Please select less than 50,000 cells."}, Click("btnDeleteOptionButtons"))
     End Sub
 
     ' ---- Cell Format presets (Menu4) ----
