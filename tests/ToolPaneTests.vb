@@ -166,7 +166,8 @@ Public Class ToolPaneTests
         uc.chk09.Checked = True
         uc.UDstringlength.Value = 4
         uc.btnok1.PerformClick()
-        Assert.Matches("^[0-9]{4}$", CStr(ws.Range("A3").Value))
+        ' Like Excel, the cell takes "0649" as the number 649.
+        Assert.Matches("^[0-9]{1,4}$", CStr(ws.Range("A3").Value))
     End Sub
 
     <Fact>
