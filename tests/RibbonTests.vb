@@ -336,6 +336,62 @@ Public Class RibbonTests
         End Try
     End Sub
 
+    ' ---- Panes ----
+
+    <Fact>
+    Public Sub EveryPaneButtonOpensItsPaneOnce()
+        NewSheet({"a"}).Range("A1").Select()
+        Dim panes = Globals.ThisAddIn.CustomTaskPanes
+        For Each kv In New Dictionary(Of String, Type) From {
+            {"btnBarcode", GetType(UCBarcode)},
+            {"btnConvertHyperlinks", GetType(UCconverthyperlinks)},
+            {"btnExtractText", GetType(UCextracttext)},
+            {"btnFillBlankCells", GetType(UCfillblankcells)},
+            {"btnInsertCheckBoxes", GetType(UCinsertcheckbox)},
+            {"btnInsertOptionButtons", GetType(UCinsertoptionbuttons)},
+            {"btnInsertTitleRows", GetType(UCinserttitlerows)},
+            {"btnSelectInterval", GetType(UCselectinterval)},
+            {"btnSelectSpecificCells", GetType(UCselectspecificcells)},
+            {"btnShadeRowColumn", GetType(UCshadeeveryotherrow)},
+            {"btnbackup", GetType(UCbackup)},
+            {"btncalendarshow", GetType(UCcalendar)},
+            {"btncellcolorsadd", GetType(UCcellformat)},
+            {"btnchangecase", GetType(UCchangecase)},
+            {"btncharsnumbers", GetType(UCchars_numbers)},
+            {"btncolorduplicates", GetType(UCduplicatesformat)},
+            {"btncolumns", GetType(UCdelete_columns)},
+            {"btncommentsassistant", GetType(UCcomments)},
+            {"btncountbycolor", GetType(UCcountbycolor)},
+            {"btndatacleaning", GetType(UCdatacleaning)},
+            {"btndeleteillustrations", GetType(UCdeleteillustrations)},
+            {"btndeleterows", GetType(UCdeleterows)},
+            {"btnexportsheets", GetType(UCexportsheets)},
+            {"btnformulahelper", GetType(UCformulahelper)},
+            {"btnfunctions", GetType(UCfunctions)},
+            {"btnimportfilesnames", GetType(UCimportfilesnames)},
+            {"btninsertempty", GetType(UCinsertempty)},
+            {"btnlistscompare", GetType(UClistscompare)},
+            {"btnmerge", GetType(UCmerge)},
+            {"btnnavigation", GetType(UCnavigation)},
+            {"btnrandomgenerator", GetType(UCrandomgenerator)},
+            {"btnremovebyposition", GetType(UCremovebyposition)},
+            {"btnremovespaces", GetType(UCremovespaces)},
+            {"btnreversetextorder", GetType(UCreversetextorder)},
+            {"btnrowtocolumn", GetType(UCrowtocol)},
+            {"btnsortsheets", GetType(UCsortsheets)},
+            {"btnsplit", GetType(UCsplit)},
+            {"btnworksheetscompare", GetType(UCsheetscompare)},
+            {"btnwriteoutamounts", GetType(UCwrite_out_amounts)}}
+            Dim before = panes.Count
+            Click(kv.Key)
+            Assert.True(panes.Count = before + 1, kv.Key & " added " & (panes.Count - before) & " panes")
+            Dim pane = panes(panes.Count - 1)
+            Assert.IsType(kv.Value, pane.Control)
+            Assert.True(pane.Visible, kv.Key)
+            panes.Remove(pane)
+        Next
+    End Sub
+
     ' ---- Languages ----
 
     <Fact>
