@@ -21,7 +21,7 @@ Public Class MainWindow
         Me.host = host
         Text = "Excel (stand-in) - Dose for Excel"
         Width = 1280 : Height = 800
-        WindowState = FormWindowState.Maximized
+        Bounds = Screen.PrimaryScreen.WorkingArea
         Controls.Add(grid)
         Controls.Add(paneArea)
         Controls.Add(leftPaneArea)
@@ -176,7 +176,7 @@ Public Class MainWindow
             names.Add(wb.Worksheets(i).Name)
         Next
         Dim active As String = host.Application.ActiveSheet.Name
-        Dim shown = sheetTabs.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToList()
+        Dim shown = sheetTabs.Controls.Cast(Of Control)().Where(Function(c) c.Tag Is Nothing).Select(Function(c) c.Text).ToList()
         If shown.SequenceEqual(names) Then
             For Each c As Control In sheetTabs.Controls
                 c.Font = New Font(c.Font, If(c.Text = active, FontStyle.Bold, FontStyle.Regular))
@@ -186,14 +186,27 @@ Public Class MainWindow
         sheetTabs.Controls.Clear()
         For Each n In names
             Dim name = n
-            Dim b As New Button With {.Text = name, .AutoSize = True, .FlatStyle = FlatStyle.Flat}
-            If name = active Then b.Font = New Font(b.Font, FontStyle.Bold)
-            AddHandler b.Click, Sub()
-                                    host.Application.ActiveWorkbook.Worksheets(name).Activate()
-                                    SyncAll()
-                                End Sub
-            sheetTabs.Controls.Add(b)
+            ' A tab as in Excel: a click activates the sheet, a double-click renames it.
+            Dim tab As New Label With {.Text = name, .AutoSize = True, .BorderStyle = BorderStyle.FixedSingle, .Padding = New Padding(6, 4, 6, 4)}
+            If name = active Then tab.Font = New Font(tab.Font, FontStyle.Bold)
+            AddHandler tab.Click, Sub()
+                                      host.Application.ActiveWorkbook.Worksheets(name).Activate()
+                                      SyncAll()
+                                  End Sub
+            AddHandler tab.DoubleClick, Sub()
+                                            Dim newName = Interaction.InputBox("Sheet name:", "Rename Sheet", name)
+                                            If newName <> "" Then host.Application.ActiveWorkbook.Worksheets(name).Name = newName
+                                            SyncAll()
+                                        End Sub
+            sheetTabs.Controls.Add(tab)
         Next
+        ' Excel's new-sheet button: a new sheet after the active one.
+        Dim plus As New Button With {.Text = "+", .Tag = "new", .AutoSize = True, .FlatStyle = FlatStyle.Flat}
+        AddHandler plus.Click, Sub()
+                                   host.Application.ActiveWorkbook.Worksheets.Add(After:=Sheet)
+                                   SyncAll()
+                               End Sub
+        sheetTabs.Controls.Add(plus)
     End Sub
 
     ' ---- The sheet grid --------------------------------------------------------------------------
