@@ -20,7 +20,6 @@ Public Class MainWindow
     Public Sub New(ByVal host As AddInHost)
         Me.host = host
         Text = "Excel (stand-in) - Dose for Excel"
-        Width = 1280 : Height = 800
         Bounds = Screen.PrimaryScreen.WorkingArea
         Controls.Add(grid)
         Controls.Add(paneArea)
