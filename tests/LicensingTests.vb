@@ -4,9 +4,6 @@ Imports System.Threading
 Imports Dose_for_Excel
 Imports Dose_for_Excel.Licensing
 Imports Microsoft.Office.Tools.Ribbon
-Imports Org.BouncyCastle.Crypto.Parameters
-Imports Org.BouncyCastle.Crypto.Signers
-Imports Org.BouncyCastle.Security
 
 ''' <summary>
 ''' Licensing and registration (issue 4): the register form against the licence-server stand-in
@@ -97,14 +94,12 @@ Public Class LicensingTests
     End Sub
 
     <Fact>
-    Public Sub ACertificateSignedWithAnotherKeyIsTampered()
+    Public Sub ACertificateWithAForeignSignatureIsTampered()
         Dim fp = Fingerprint.ComputeCandidates()(0)
         Dim payload = Encoding.UTF8.GetBytes("{""v"":2,""key"":""ABCDE12345ABCDE12345ABCDE"",""fp"":""" & fp & """,""tier"":""pro"",""kid"":""ed25519-2026-05""," &
                                              """issued"":""2026-01-01T00:00:00Z"",""expires"":""2099-01-01T00:00:00Z""}")
-        Dim signer As New Ed25519Signer()
-        signer.Init(True, New Ed25519PrivateKeyParameters(New SecureRandom()))
-        signer.BlockUpdate(payload, 0, payload.Length)
-        Dim cert = Convert.ToBase64String(payload) & "." & Convert.ToBase64String(signer.GenerateSignature())
+        ' A signature of the right length that no key made.
+        Dim cert = Convert.ToBase64String(payload) & "." & Convert.ToBase64String(New Byte(63) {})
         Try
             Assert.Equal(3, CertStore.WriteAll(cert))
             Assert.Equal(LicenseState.Tampered, LicenseManager.GetState())

@@ -346,6 +346,7 @@ Public Class RibbonTests
             {"btnBarcode", GetType(UCBarcode)},
             {"btnConvertHyperlinks", GetType(UCconverthyperlinks)},
             {"btnExtractText", GetType(UCextracttext)},
+            {"btnfillbeforeafter", GetType(UCinsertbeforeafter)},
             {"btnFillBlankCells", GetType(UCfillblankcells)},
             {"btnInsertCheckBoxes", GetType(UCinsertcheckbox)},
             {"btnInsertOptionButtons", GetType(UCinsertoptionbuttons)},

@@ -84,6 +84,22 @@ Public Class SettingsTests
             Assert.False(Ribbon.mnuFavorites.Visible)
             Assert.True(Ribbon.Group2.Visible)
             Assert.Equal("Gold", txtHighlightCellBackcolor1)
+            ' A pane opened afterwards docks on the left; the next Reading layout uses the colour.
+            mprocedures.reading_layout = True
+            Try
+                Dim panes = Globals.ThisAddIn.CustomTaskPanes
+                Ribbon.btnsortsheets.PerformClick()
+                Assert.Equal(Microsoft.Office.Core.MsoCTPDockPosition.msoCTPDockPositionLeft, panes(panes.Count - 1).DockPosition)
+                panes.Remove(panes(panes.Count - 1))
+                NewSheet({"x"}).Range("A1").Select()
+                Ribbon.btnreadinglayout.Checked = True
+                Ribbon.btnreadinglayout_Click(Nothing, Nothing)
+                Assert.Equal(Drawing.ColorTranslator.ToOle(Drawing.Color.Gold), CInt(Host.Application.ActiveSheet.Range("A1").DisplayFormat.Interior.Color))
+            Finally
+                Ribbon.btnreadinglayout.Checked = False
+                Ribbon.btnreadinglayout_Click(Nothing, Nothing)
+                mprocedures.reading_layout = False
+            End Try
             ' The dialog shows what was stored when it opens again.
             ShowAndAct(New frmbackup, Sub(f)
                                           Assert.True(f.rbleft.Checked)

@@ -89,7 +89,9 @@ Public Class ToolPaneTests
         PickDay(uc.MonthCalendar1, New Date(2024, 3, 5))
         Dim v = CDate(ws.Range("B1").Value)
         Assert.Equal(New Date(2024, 3, 5), v.Date)
-        Assert.InRange((Now.TimeOfDay - v.TimeOfDay).TotalSeconds, 0, 60)
+        Dim late = (Now.TimeOfDay - v.TimeOfDay).TotalSeconds
+        If late < 0 Then late += 86400 ' the clock passed midnight
+        Assert.InRange(late, 0, 60)
     End Sub
 
     <Fact>

@@ -3,8 +3,12 @@
 set -eo pipefail
 cd "$(dirname "$0")/.."
 dotnet build tests/Tests.vbproj -c Release -o out/tests -nologo -v q
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 export MONO_IOMAP=all
+# The tests keep their registry (Mono keeps it under $HOME/.mono) and settings files in a home of
+# their own, new for each run, so they neither read nor change the user's settings.
+export HOME="$PWD/out/tests/home"
+rm -rf "$HOME" && mkdir -p "$HOME"
 # The licence-server stand-in (always refuses), which the add-in reaches through DFE_LICENSE_SERVER.
 port=$((20000 + $$ % 20000))
 mono out/tests/LicenseServer.exe $port > out/tests/licence-server.log 2>&1 & lic=$!
