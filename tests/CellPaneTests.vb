@@ -480,7 +480,7 @@ Public Class CellPaneTests
     End Function
 
     <Fact>
-    Public Sub CellFormatAddsANamedFormatAsAButtonUnderTheCellFormatMenuAndDeletesIt()
+    Public Sub CellFormatAddsEditsAndDeletesANamedFormatAndItsButton()
         Const key As String = "HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CKA"
         Dim name = "Hdr" & Date.Now.Ticks
         Dim ws = NewSheet({"a"})
@@ -504,9 +504,17 @@ Public Class CellPaneTests
             CellFormatButton(name).PerformClick()
             Assert.Equal(16777215, Fill(ws, "B2"))
 
+            ' Edit: the selected format is stored again under its name, and its button follows.
+            uc.ccellscolors.SelectedItem = record
+            uc.txtview.BackColor = Drawing.Color.Green
+            uc.btnsave.PerformClick()
+            record = record.Replace(",Yellow,", ",Green,")
+            Assert.Equal(record, Microsoft.Win32.Registry.GetValue(key, name, Nothing))
+            Assert.Equal(record, CellFormatButton(name).Label)
+
             uc.ccellscolors.SelectedItem = record
             uc.btndelete.PerformClick()
-            Assert.Equal({"frmregister", "Are you sure you want to delete?"}, d.Seen)
+            Assert.Equal({"frmregister", "Are you sure you want to save?", "Are you sure you want to delete?"}, d.Seen)
             Assert.Null(Microsoft.Win32.Registry.GetValue(key, name, Nothing))
             Assert.Null(CellFormatButton(name))
             Assert.DoesNotContain(record, uc.ccellscolors.Items.Cast(Of String)())
