@@ -229,10 +229,12 @@ Public Class MainWindow
                 grid.Columns(c - 1).SortMode = DataGridViewColumnSortMode.NotSortable
             Next
         End If
-        If grid.RowCount <> rows Then grid.RowCount = rows
-        For r = 0 To Math.Min(rows, grid.RowCount) - 1
-            grid.Rows(r).HeaderCell.Value = (r + 1).ToString()
-        Next
+        If grid.RowCount <> rows Then
+            grid.RowCount = rows
+            For r = 0 To rows - 1
+                grid.Rows(r).HeaderCell.Value = (r + 1).ToString()
+            Next
+        End If
         ShowSelection()
         grid.Invalidate()
     End Sub
