@@ -24,7 +24,7 @@ Public Class UCremovebyposition
         ' The spinner values are Decimal. Capping them at Integer.MaxValue keeps CInt from
         ' overflowing.
         numberChars = CInt(Math.Min(UDnumbers.Value, 2147483647D))
-        numberSpecify = CInt(Math.Min(UDspecify.Value, 2147483647D))
+        numberSpecify = CInt(Math.Min(UDspecify.Value, 2147483647D)) - 1
 
         ' PositionRule reads these fields for every cell, so they must be set before
         ' ApplyToSelection runs.
@@ -66,8 +66,8 @@ Public Class UCremovebyposition
         ElseIf removeRight Then
             r = If(s.Length > numberChars, s.Substring(0, s.Length - numberChars), "")
         ElseIf removeSpecify AndAlso s.Length > numberSpecify Then
-            ' numberSpecify is passed straight to String.Remove as a zero-based index. With
-            ' "ABCDEF", numberSpecify 1 and numberChars 2, Remove(1, 2) gives "ADEF". Math.Min
+            ' numberSpecify is the start position less one, a zero-based index. With "ABCDEF",
+            ' starts from 2 and numberChars 2, Remove(1, 2) gives "ADEF". Math.Min
             ' stops the count from running past the end. If the text is no longer than
             ' numberSpecify, it stays unchanged and the cell is skipped.
             r = s.Remove(numberSpecify, Math.Min(numberChars, s.Length - numberSpecify))

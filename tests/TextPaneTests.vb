@@ -270,6 +270,19 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub RemoveByPositionStartsFromTheGivenCharacter()
+        Dim ws = NewSheet({"ABCDEF"}, {"Hello World"})
+        ws.Range("A1:A2").Select()
+        Dim uc = Open(New UCremovebyposition)
+        uc.rspecify.Checked = True
+        uc.UDspecify.Value = 3
+        uc.UDnumbers.Value = 2
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"ABEF", "Heo World"}, Col(ws, "A1:A2"))
+    End Sub
+
+    <Fact>
     Public Sub RemoveByPositionOnAProtectedSheetGivesItsMessage()
         Dim ws = NewSheet({"ABCDEF"})
         ws.Protect()
