@@ -177,16 +177,16 @@ Public Class UCcellformat
         txtview.Font = New Font(split_buffer(2), CSng(split_buffer(4)), FontStyle.Regular)
 
         If split_buffer(5) Then
-            txtview.Font = New Font(split_buffer(2), CSng(split_buffer(4)), FontStyle.Bold)
+            txtview.Font = New Font(txtview.Font, txtview.Font.Style Or FontStyle.Bold)
         End If
         If split_buffer(6) Then
-            txtview.Font = New Font(split_buffer(2), CSng(split_buffer(4)), FontStyle.Underline)
+            txtview.Font = New Font(txtview.Font, txtview.Font.Style Or FontStyle.Underline)
         End If
         If split_buffer(7) Then
-            txtview.Font = New Font(split_buffer(2), CSng(split_buffer(4)), FontStyle.Strikeout)
+            txtview.Font = New Font(txtview.Font, txtview.Font.Style Or FontStyle.Strikeout)
         End If
         If split_buffer(8) Then
-            txtview.Font = New Font(split_buffer(2), CSng(split_buffer(4)), FontStyle.Italic)
+            txtview.Font = New Font(txtview.Font, txtview.Font.Style Or FontStyle.Italic)
         End If
         ' A stored record may have fewer than 11 fields, so borders and alignment fall back to
         ' their defaults when absent.

@@ -522,6 +522,24 @@ Public Class CellPaneTests
     End Sub
 
     <Fact>
+    Public Sub CellFormatEditKeepsEveryStoredFontStyle()
+        Const key As String = "HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CKA"
+        Dim name = "Styles" & Date.Now.Ticks
+        NewSheet({"a"})
+        Dim uc = Open(New UCcellformat)
+        Using d As New Dialogs()
+            uc.txtname.Text = name
+            uc.txtview.Font = New Drawing.Font(uc.txtview.Font.FontFamily, 10, Drawing.FontStyle.Bold Or Drawing.FontStyle.Italic Or Drawing.FontStyle.Underline)
+            uc.btnadd.PerformClick()
+            uc.ccellscolors.SelectedIndex = uc.ccellscolors.Items.Count - 1
+            uc.txtalign.Text = "Right"
+            uc.btnsave.PerformClick()
+            Assert.EndsWith(",10,True,True,False,True,No borders,Right", CStr(Microsoft.Win32.Registry.GetValue(key, name, Nothing)))
+            uc.btndelete.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CellFormatRefusesAnEmptyOrUsedName()
         Dim name = "Twice" & Date.Now.Ticks
         NewSheet({"a"})
