@@ -362,8 +362,9 @@ Cleanup:
                                     ' Only the cell that Find returns for a value gets a new
                                     ' palette colour. Every other copy takes that cell's fill, so
                                     ' all copies of one value share a colour. Find matches the
-                                    ' whole cell, ignores case and searches by rows.
-                                    If r1.Find(r2, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByRows, XlSearchDirection.xlNext, False, , False).Address = r2.Address Then
+                                    ' whole cell, ignores case and searches by columns, the order
+                                    ' the walk colours in, so that cell is coloured first.
+                                    If r1.Find(r2, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByColumns, XlSearchDirection.xlNext, False, , False).Address = r2.Address Then
                                         ' The text of the value is the dictionary key, so the
                                         ' number 5 and the text "5" map to the same colour.
                                         cellValue = r2.Value.ToString()
@@ -372,7 +373,7 @@ Cleanup:
                                         End If
                                         r2.Interior.Color = uniqueValuesColors(cellValue)
                                     Else
-                                        r2.Interior.Color = r1.Cells.Find(r2, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByRows, XlSearchDirection.xlNext, False, , False).Interior.Color
+                                        r2.Interior.Color = r1.Cells.Find(r2, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByColumns, XlSearchDirection.xlNext, False, , False).Interior.Color
                                     End If
                                 Else
                                     ' A count of one means the value is unique within the visible
@@ -399,14 +400,14 @@ Cleanup:
                                     Else
                                         If (r2.Columns(i).Cells.Count) <> 1 Then
                                         ElseIf Globals.ThisAddIn.Application.WorksheetFunction.CountIf(r1.Cells, r2.Columns(i)) > 1 Then
-                                            If r1.Find(r2.Columns(i), r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByRows, XlSearchDirection.xlNext, False, , False).Address = r2.Columns(i).Address Then
+                                            If r1.Find(r2.Columns(i), r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByColumns, XlSearchDirection.xlNext, False, , False).Address = r2.Columns(i).Address Then
                                                 cellValue = r2.Columns(i).Value.ToString()
                                                 If Not uniqueValuesColors.ContainsKey(cellValue) Then
                                                     uniqueValuesColors.Add(cellValue, GetNextAvailableColor(selectedPalette, uniqueValuesColors))
                                                 End If
                                                 r2.Columns(i).Interior.Color = uniqueValuesColors(cellValue)
                                             Else
-                                                r2.Columns(i).Interior.Color = r1.Cells.Find(r2.Columns(i), r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByRows, XlSearchDirection.xlNext, False, , False).Interior.Color
+                                                r2.Columns(i).Interior.Color = r1.Cells.Find(r2.Columns(i), r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByColumns, XlSearchDirection.xlNext, False, , False).Interior.Color
                                             End If
                                             Continue For
                                         Else
@@ -424,14 +425,14 @@ Cleanup:
                                                 c = r2.Columns(i).Areas(textInteger)
                                                 If c.Cells.Count = 1 Then
                                                     If Globals.ThisAddIn.Application.WorksheetFunction.CountIf(r1.Cells, c) > 1 Then
-                                                        If r1.Find(c, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByRows, XlSearchDirection.xlNext, False, , False).Address = c.Address Then
+                                                        If r1.Find(c, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByColumns, XlSearchDirection.xlNext, False, , False).Address = c.Address Then
                                                             cellValue = c.Value.ToString()
                                                             If Not uniqueValuesColors.ContainsKey(cellValue) Then
                                                                 uniqueValuesColors.Add(cellValue, GetNextAvailableColor(selectedPalette, uniqueValuesColors))
                                                             End If
                                                             c.Interior.Color = uniqueValuesColors(cellValue)
                                                         Else
-                                                            c.Interior.Color = r1.Cells.Find(c, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByRows, XlSearchDirection.xlNext, False, , False).Interior.Color
+                                                            c.Interior.Color = r1.Cells.Find(c, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByColumns, XlSearchDirection.xlNext, False, , False).Interior.Color
                                                         End If
                                                     Else
                                                         c.Interior.ColorIndex = 0
@@ -453,14 +454,14 @@ Cleanup:
                                                             GoTo Cleanup
                                                         Else
                                                             If Globals.ThisAddIn.Application.WorksheetFunction.CountIf(r1.Cells, cell) > 1 Then
-                                                                If r1.Find(cell, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByRows, XlSearchDirection.xlNext, False, , False).Address = cell.Address Then
+                                                                If r1.Find(cell, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByColumns, XlSearchDirection.xlNext, False, , False).Address = cell.Address Then
                                                                     cellValue = cell.Value.ToString()
                                                                     If Not uniqueValuesColors.ContainsKey(cellValue) Then
                                                                         uniqueValuesColors.Add(cellValue, GetNextAvailableColor(selectedPalette, uniqueValuesColors))
                                                                     End If
                                                                     cell.Interior.Color = uniqueValuesColors(cellValue)
                                                                 Else
-                                                                    cell.Interior.Color = r1.Cells.Find(cell, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByRows, XlSearchDirection.xlNext, False, , False).Interior.Color
+                                                                    cell.Interior.Color = r1.Cells.Find(cell, r1.Cells.Count, XlFindLookIn.xlValues, XlLookAt.xlWhole, XlSearchOrder.xlByColumns, XlSearchDirection.xlNext, False, , False).Interior.Color
                                                                 End If
                                                             Else
                                                                 cell.Interior.ColorIndex = 0

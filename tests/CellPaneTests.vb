@@ -27,6 +27,22 @@ Public Class CellPaneTests
     End Sub
 
     <Fact>
+    Public Sub DuplicatesGiveEveryCellOfAGroupItsColourAcrossColumns()
+        Dim ws = NewSheet({10, 20}, {20, 40}, {10, 40}, {30, 50}, {"apple", "Apple"}, {"pear"})
+        ws.Range("A1:B6").Select()
+        Dim uc = Open(New UCduplicatesformat)
+        uc.rmatchedvalues.Checked = True
+        uc.btnok.PerformClick()
+        ' Matching ignores case, as CountIf and Find do, so apple and Apple are one group.
+        Dim groups = {({"A1", "A3"}), ({"A2", "B1"}), ({"B2", "B3"}), ({"A5", "B5"})}
+        For Each g In groups
+            Assert.True(Fill(ws, g(0)) = Fill(ws, g(1)) AndAlso Fill(ws, g(0)) <> 16777215, String.Join(",", g))
+        Next
+        Assert.Equal(4, groups.Select(Function(g) Fill(ws, g(0))).Distinct().Count())
+        Assert.Equal({16777215, 16777215, 16777215}, {Fill(ws, "A4"), Fill(ws, "B4"), Fill(ws, "A6")})
+    End Sub
+
+    <Fact>
     Public Sub DuplicatesOnBlankCellsSayPleaseSelectNonBlank()
         Dim ws = NewSheet({"a"})
         ws.Range("C1:C3").Select()
