@@ -59,7 +59,7 @@ Public Class UCrowtocol
 
         For j = 1 To lastcolumn
             If Not chkheaderrow.Checked Then
-                If activesheetname.Cells(1, j).value = "" Or IsNothing(activesheetname.Cells(1, j).value) Then
+                If CStr(activesheetname.Cells(1, j).value) = "" Or IsNothing(activesheetname.Cells(1, j).value) Then
                     GoTo emptycol
                 Else
                     Exit For
@@ -67,7 +67,7 @@ Public Class UCrowtocol
             Else
                 ' With a header row, listing stops at the first blank header cell. For example,
                 ' headers in A–D with E blank and F filled list only A–D.
-                If activesheetname.Cells(srow, j).value = "" Or IsNothing(activesheetname.Cells(srow, j).value) Then
+                If CStr(activesheetname.Cells(srow, j).value) = "" Or IsNothing(activesheetname.Cells(srow, j).value) Then
                     Exit For
                 End If
             End If

@@ -481,6 +481,26 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub RowToColumnListsNumberHeadersAndLeavesEventsAndCalculationOn()
+        Dim ws = NewSheet({2024, 2025}, {"Ann", 31})
+        ws.Range("A2:B2").Select()
+        Dim uc As New UCrowtocol
+        CTP_row_to_col = Open(uc)
+        uc.chkheaderrow.Checked = True
+        uc.UDheaderrow.Value = 1
+        uc.btnok.PerformClick()
+        Dim frm = RowToColumnWindow()
+        Try
+            Assert.Equal({"Column=Value", "2024=Ann", "2025=31"},
+                         frm.lvrowtocol.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(0).Text & "=" & i.SubItems(1).Text).ToArray())
+        Finally
+            frm.Close()
+        End Try
+        Assert.True(Host.Application.EnableEvents)
+        Assert.Equal(Excel.XlCalculation.xlCalculationAutomatic, Host.Application.Calculation)
+    End Sub
+
+    <Fact>
     Public Sub RowToColumnRefusesMoreThanOneRow()
         Dim ws = NewSheet({"Name"}, {"Ann"})
         ws.Range("A1:A2").Select()
