@@ -153,10 +153,10 @@ Partial Public Class Ribbon1
         Catch ex As Exception
         End Try
         Try
-            ' ToList takes a copy, so items can be removed while looping. Items named ":" are
-            ' kept, and every other item is cleared before Favorites rebuilds the menu.
-            For Each item As RibbonButton In Me.mnuFavorites.Items.ToList()
-                If item.Name <> ":" Then Me.mnuFavorites.Items.Remove(item)
+            ' ToList takes a copy, so items can be removed while looping. "Add Favorites..." and its
+            ' separator are kept, and every other item is cleared before Favorites rebuilds the menu.
+            For Each item As RibbonControl In Me.mnuFavorites.Items.ToList()
+                If Not item.Name Like "btnFavorites*" AndAlso TypeOf item IsNot RibbonSeparator Then Me.mnuFavorites.Items.Remove(item)
             Next
         Catch ex As Exception
         End Try
@@ -167,8 +167,8 @@ Partial Public Class Ribbon1
         Try
             ' The same clearing is done for the second favorites menu before Favorites1 rebuilds
             ' it.
-            For Each bttn1 As RibbonButton In Me.mnuFavorites1.Items.ToList()
-                If bttn1.Name <> ":" Then Me.mnuFavorites1.Items.Remove(bttn1)
+            For Each bttn1 As RibbonControl In Me.mnuFavorites1.Items.ToList()
+                If Not bttn1.Name Like "btnFavorites*" AndAlso TypeOf bttn1 IsNot RibbonSeparator Then Me.mnuFavorites1.Items.Remove(bttn1)
             Next
         Catch ex As Exception
         End Try

@@ -336,6 +336,30 @@ Public Class RibbonTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AfterTheRibbonLoadsEachFavouritesMenuOpensAddFavoritesAndHoldsTheSavedFavourites()
+        Dim load = Host.Ribbons.Single()
+        Dim ribbon = Globals.Ribbons.Ribbon1
+        Dim before = Registry.GetValue(FAVORITES, "Words", Nothing)
+        Registry.SetValue(FAVORITES, "Words", "True")
+        Try
+            load.RaiseLoad()
+            For Each m In {ribbon.mnuFavorites, ribbon.mnuFavorites1}
+                Assert.Equal("Add Favorites...", m.Items(0).Label)
+                Assert.IsType(Of RibbonSeparator)(m.Items(1))
+                Assert.Contains("Words", m.Items.Skip(2).Select(Function(i) CStr(i.Tag)))
+                Assert.Equal({"frmFavorites"}, Click(DirectCast(m.Items(0), RibbonButton), DialogResult.Cancel))
+            Next
+        Finally
+            If before Is Nothing Then
+                Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue("Words")
+            Else
+                Registry.SetValue(FAVORITES, "Words", before)
+            End If
+            load.RaiseLoad()
+        End Try
+    End Sub
+
     ' ---- Panes ----
 
     <Fact>
