@@ -331,8 +331,9 @@ ErrorHandler:
                         ' so with result cell F10 the address lands in H12. Cells(i, j) on a
                         ' one-cell range reaches past that cell, so the output can fill a block as
                         ' large as the work range. For an in-workbook link Address is empty and
-                        ' only SubAddress is written.
-                        CType(rRange.Cells(textCell.Row - baseRow + 1, textCell.Column - baseCol + 1), Microsoft.Office.Interop.Excel.Range).Value = h.Address & h.SubAddress
+                        ' only SubAddress is written. A target that begins with an apostrophe
+                        ' ('people'!A1) gets a second one, which Excel takes as the text prefix.
+                        CType(rRange.Cells(textCell.Row - baseRow + 1, textCell.Column - baseCol + 1), Microsoft.Office.Interop.Excel.Range).Value = If((h.Address & h.SubAddress).StartsWith("'"), "'", "") & h.Address & h.SubAddress
                     End If
                 Catch
                 End Try

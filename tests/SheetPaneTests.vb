@@ -618,6 +618,24 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub ALinkToASheetComesBackWithItsFullTarget()
+        Dim ws = NewSheet({"people"})
+        ws.Name = "people"
+        ws.Range("A1").Select()
+        Dim uc = OpenConvertHyperlinks()
+        uc.rCellContentstoHyperlinks.Checked = True
+        uc.chkUseFormula.Checked = False
+        uc.chkHyperlinksLinkedPlaces.Checked = True
+        uc.txtResultRange.Text = "C1"
+        uc.btngenerate.PerformClick()
+        ws.Range("C1").Select()
+        uc.rHyperlinkstoCellContents.Checked = True
+        uc.txtResultRange.Text = "E1"
+        uc.btngenerate.PerformClick()
+        Assert.Equal("'people'!A1", ws.Range("E1").Value)
+    End Sub
+
+    <Fact>
     Public Sub CellContentsBecomeHyperlinksOrHyperlinkFormulas()
         Dim ws = NewSheet({"https://example.org"}, {"Sales"})
         ws.Range("A1:A2").Select()
