@@ -443,7 +443,7 @@ Public Class UCinsertbeforeafter
         Return cellValue
     End Function
 
-    Private Sub txtbefore_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtbefore_KeyDown(sender As Object, e As KeyEventArgs) Handles txtbefore.KeyDown
         If e.KeyCode = Keys.Enter Then btnok_Click(Nothing, EventArgs.Empty)
     End Sub
 
@@ -451,7 +451,7 @@ Public Class UCinsertbeforeafter
         If e.KeyCode = Keys.Enter Then btnok_Click(Nothing, EventArgs.Empty)
     End Sub
 
-    Private Sub txtSN_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtSN_KeyDown(sender As Object, e As KeyEventArgs) Handles txtSN.KeyDown
         If e.KeyCode = Keys.Enter Then btnok_Click(Nothing, EventArgs.Empty)
     End Sub
 

@@ -216,6 +216,22 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub AddTextRunsOnEnterInTheTextAndSequenceBoxes()
+        Dim ws = NewSheet({"abc"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCinsertbeforeafter)
+        uc.rText.Checked = True
+        uc.txtbefore.Text = "#"
+        uc.rBeforeFirstChar.Checked = True
+        uc.chkbackupsheet.Checked = False
+        Dim keyDown = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        keyDown.Invoke(uc.txtbefore, {New KeyEventArgs(Keys.Enter)})
+        Assert.Equal("#abc", ws.Range("A1").Value)
+        keyDown.Invoke(uc.txtSN, {New KeyEventArgs(Keys.Enter)})
+        Assert.Equal("##abc", ws.Range("A1").Value)
+    End Sub
+
+    <Fact>
     Public Sub AddTextWithAnEmptyTextBoxGivesItsMessage()
         Dim ws = NewSheet({"abc"})
         ws.Range("A1").Select()
