@@ -38,10 +38,6 @@ Partial Public Class Ribbon1
         Catch
         End Try
         Try
-            load_settings()
-        Catch ex As Exception
-        End Try
-        Try
             frmbackup.show_hide_tabs()
         Catch ex As Exception
         End Try
@@ -113,6 +109,11 @@ Partial Public Class Ribbon1
                 reporterTab = True
             End If
         Catch
+        End Try
+        ' After Excel's own options, so the favourites groups show where Settings keeps them.
+        Try
+            load_settings()
+        Catch ex As Exception
         End Try
         Try
             If Not Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Common\General", False) Is Nothing Then
@@ -206,8 +207,8 @@ Partial Public Class Ribbon1
     End Sub
 
     ''' <summary>
-    ''' Reads back what the settings dialog stores (frmbackup's OK): the reading-layout colours and
-    ''' the side the panes dock on, with the same defaults.
+    ''' Reads back what the settings dialog stores (frmbackup's OK): the reading-layout colours,
+    ''' the side the panes dock on and the tabs the favourites group shows on, with the same defaults.
     ''' </summary>
     Private Sub load_settings()
         cHighlightCellBackcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "cHighlightCellBackcolor", 1)
@@ -224,6 +225,12 @@ Partial Public Class Ribbon1
         Else
             CTP_dock_position = 0
         End If
+        ' The DOSE tab's group and menu, and Home's group, as OK sets them (DOSE only by default).
+        CTP_Favrites_Dose_show = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTP_Favrites_Dose_show", True)
+        CTP_Favrites_Home_show = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTP_Favrites_Home_show", False)
+        mnuFavorites.Visible = CTP_Favrites_Dose_show
+        Group3.Visible = CTP_Favrites_Dose_show
+        Group2.Visible = CTP_Favrites_Home_show
     End Sub
 
     ''' <summary>

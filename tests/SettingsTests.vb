@@ -119,6 +119,29 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub TheRibbonLoadShowsTheFavouritesGroupsWhereSettingsKeepsThem()
+        Dim load = Host.Ribbons.Single()
+        Try
+            ShowAndAct(New frmbackup, Sub(f)
+                                          f.chkDoseTab.Checked = False : f.chkHomeTab.Checked = True
+                                          f.btnok.PerformClick()
+                                      End Sub)
+            ' A restart: the groups as the designer makes them, then the ribbon's Load.
+            Ribbon.Group3.Visible = True : Ribbon.mnuFavorites.Visible = True : Ribbon.Group2.Visible = True
+            load.RaiseLoad()
+            Assert.Equal({False, False, True}, {Ribbon.Group3.Visible, Ribbon.mnuFavorites.Visible, Ribbon.Group2.Visible})
+        Finally
+            ShowAndAct(New frmbackup, Sub(f)
+                                          f.chkDoseTab.Checked = True : f.chkHomeTab.Checked = False
+                                          f.btnok.PerformClick()
+                                      End Sub)
+        End Try
+        Ribbon.Group2.Visible = True
+        load.RaiseLoad()
+        Assert.Equal({True, True, False}, {Ribbon.Group3.Visible, Ribbon.mnuFavorites.Visible, Ribbon.Group2.Visible})
+    End Sub
+
+    <Fact>
     Public Sub SettingsResetRestoresTheDefaultReadingLayoutColours()
         ShowAndAct(New frmbackup, Sub(f)
                                       f.cHighlightCrossFontcolor.SelectedIndex = 1
