@@ -38,10 +38,6 @@ Partial Public Class Ribbon1
         Catch
         End Try
         Try
-            load_settings()
-        Catch ex As Exception
-        End Try
-        Try
             frmbackup.show_hide_tabs()
         Catch ex As Exception
         End Try
@@ -114,6 +110,11 @@ Partial Public Class Ribbon1
             End If
         Catch
         End Try
+        ' After Excel's own options, so the favourites groups show where Settings keeps them.
+        Try
+            load_settings()
+        Catch ex As Exception
+        End Try
         Try
             If Not Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Common\General", False) Is Nothing Then
                 ' An empty or missing ShownFileFmtPrompt falls back to the fixed binary-workbook
@@ -153,10 +154,10 @@ Partial Public Class Ribbon1
         Catch ex As Exception
         End Try
         Try
-            ' ToList takes a copy, so items can be removed while looping. Items named ":" are
-            ' kept, and every other item is cleared before Favorites rebuilds the menu.
-            For Each item As RibbonButton In Me.mnuFavorites.Items.ToList()
-                If item.Name <> ":" Then Me.mnuFavorites.Items.Remove(item)
+            ' ToList takes a copy, so items can be removed while looping. "Add Favorites..." and its
+            ' separator are kept, and every other item is cleared before Favorites rebuilds the menu.
+            For Each item As RibbonControl In Me.mnuFavorites.Items.ToList()
+                If Not item.Name Like "btnFavorites*" AndAlso TypeOf item IsNot RibbonSeparator Then Me.mnuFavorites.Items.Remove(item)
             Next
         Catch ex As Exception
         End Try
@@ -167,8 +168,8 @@ Partial Public Class Ribbon1
         Try
             ' The same clearing is done for the second favorites menu before Favorites1 rebuilds
             ' it.
-            For Each bttn1 As RibbonButton In Me.mnuFavorites1.Items.ToList()
-                If bttn1.Name <> ":" Then Me.mnuFavorites1.Items.Remove(bttn1)
+            For Each bttn1 As RibbonControl In Me.mnuFavorites1.Items.ToList()
+                If Not bttn1.Name Like "btnFavorites*" AndAlso TypeOf bttn1 IsNot RibbonSeparator Then Me.mnuFavorites1.Items.Remove(bttn1)
             Next
         Catch ex As Exception
         End Try
@@ -206,8 +207,8 @@ Partial Public Class Ribbon1
     End Sub
 
     ''' <summary>
-    ''' Reads back what the settings dialog stores (frmbackup's OK): the reading-layout colours and
-    ''' the side the panes dock on, with the same defaults.
+    ''' Reads back what the settings dialog stores (frmbackup's OK): the reading-layout colours,
+    ''' the side the panes dock on and the tabs the favourites group shows on, with the same defaults.
     ''' </summary>
     Private Sub load_settings()
         cHighlightCellBackcolor1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "cHighlightCellBackcolor", 1)
@@ -224,6 +225,12 @@ Partial Public Class Ribbon1
         Else
             CTP_dock_position = 0
         End If
+        ' The DOSE tab's group and menu, and Home's group, as OK sets them (DOSE only by default).
+        CTP_Favrites_Dose_show = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTP_Favrites_Dose_show", True)
+        CTP_Favrites_Home_show = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTP_Favrites_Home_show", False)
+        mnuFavorites.Visible = CTP_Favrites_Dose_show
+        Group3.Visible = CTP_Favrites_Dose_show
+        Group2.Visible = CTP_Favrites_Home_show
     End Sub
 
     ''' <summary>
