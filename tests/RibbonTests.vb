@@ -409,4 +409,19 @@ Public Class RibbonTests
         Assert.False(french.Label.StartsWith("✔ "))
     End Sub
 
+    <Fact>
+    Public Sub FrenchLabelsTheRibbonInFrenchAndEnglishBringsTheDesignersLabelsBack()
+        Dim tabs = Host.Ribbons(0).Tabs
+        Dim labels = Function() {tabs.First(Function(t) t.Name = "Tab1").Label,
+                                 tabs.First(Function(t) t.Name = "TDH").Groups.First(Function(g) g.Name = "Group4").Label,
+                                 Find("btnworkarea").Label}
+        Try
+            DirectCast(Find("btnfrench"), RibbonButton).PerformClick()
+            Assert.Equal({"Accueil", "Affichage", "Zone de travail"}, labels())
+        Finally
+            DirectCast(Find("btnenglish"), RibbonButton).PerformClick()
+        End Try
+        Assert.Equal({"TabHome", "View", "Work Area"}, labels())
+    End Sub
+
 End Class
