@@ -46,28 +46,38 @@ Public Class MainWindow
                 Dim strip As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False, .AutoScroll = True}
                 page.Controls.Add(strip)
                 For Each grp In rtab.Groups
-                    Dim box As New GroupBox With {.Text = grp.Label}
+                    Dim box As New GroupBox
                     bound(box) = grp
-                    ' Three controls a column, as on Office's ribbon.
-                    Dim x = 6, y = 18, colWidth = 0
                     For Each item In grp.Items
                         Dim c = MakeControl(item)
-                        If c Is Nothing Then Continue For
-                        c.Text = item.Label & If(TypeOf item Is RibbonMenu, " ▾", "")
-                        If y > 18 + 2 * 28 Then
-                            x += colWidth + 4 : y = 18 : colWidth = 0
-                        End If
-                        c.Location = New Point(x, y)
-                        box.Controls.Add(c)
-                        colWidth = Math.Max(colWidth, c.PreferredSize.Width)
-                        y += 28
+                        If c IsNot Nothing Then box.Controls.Add(c)
                     Next
-                    box.Size = New Size(Math.Max(x + colWidth + 8, TextRenderer.MeasureText(grp.Label, box.Font).Width + 16), 18 + 3 * 28 + 4)
+                    LayOut(box)
                     strip.Controls.Add(box)
                 Next
                 ribbonTabs.TabPages.Add(page)
             Next
         Next
+    End Sub
+
+    Private Shared Function Caption(ByVal item As RibbonControl) As String
+        Return item.Label & If(TypeOf item Is RibbonMenu, " ▾", "")
+    End Function
+
+    ''' <summary>Three controls a column, as on Office's ribbon; laid out again when a label changes (a language).</summary>
+    Private Sub LayOut(ByVal box As GroupBox)
+        box.Text = bound(box).Label
+        Dim x = 6, y = 18, colWidth = 0
+        For Each c As Control In box.Controls
+            c.Text = Caption(bound(c))
+            If y > 18 + 2 * 28 Then
+                x += colWidth + 4 : y = 18 : colWidth = 0
+            End If
+            c.Location = New Point(x, y)
+            colWidth = Math.Max(colWidth, c.PreferredSize.Width)
+            y += 28
+        Next
+        box.Size = New Size(Math.Max(x + colWidth + 8, TextRenderer.MeasureText(box.Text, box.Font).Width + 16), 18 + 3 * 28 + 4)
     End Sub
 
     Private Function MakeControl(ByVal item As RibbonControl) As Control
@@ -81,12 +91,12 @@ Public Class MainWindow
                                  End Sub
             c = cb
         ElseIf TypeOf item Is RibbonButton Then
-            Dim b As New Button With {.AutoSize = True, .FlatStyle = FlatStyle.Flat}
+            Dim b As New Button With {.AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .FlatStyle = FlatStyle.Flat}
             AddHandler b.Click, Sub() RunClick(DirectCast(item, RibbonButton))
             c = b
         ElseIf TypeOf item Is RibbonMenu Then
             Dim m = DirectCast(item, RibbonMenu)
-            Dim b As New Button With {.AutoSize = True, .FlatStyle = FlatStyle.Flat}
+            Dim b As New Button With {.AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .FlatStyle = FlatStyle.Flat}
             AddHandler b.Click, Sub()
                                     Dim menu As New ContextMenuStrip
                                     FillMenu(menu.Items, m)
@@ -139,11 +149,15 @@ Public Class MainWindow
         If syncing Then Return
         syncing = True
         Try
+            Dim relabelled As New HashSet(Of GroupBox)
             For Each kv In bound
                 kv.Key.Visible = kv.Value.Visible
                 kv.Key.Enabled = kv.Value.Enabled
-                If Not TypeOf kv.Key Is GroupBox Then kv.Key.Text = kv.Value.Label & If(TypeOf kv.Value Is RibbonMenu, " ▾", "")
+                If kv.Key.Text <> Caption(kv.Value) Then relabelled.Add(If(TryCast(kv.Key, GroupBox), DirectCast(kv.Key.Parent, GroupBox)))
                 If TypeOf kv.Key Is CheckBox Then DirectCast(kv.Key, CheckBox).Checked = DirectCast(kv.Value, RibbonToggleButton).Checked
+            Next
+            For Each box In relabelled
+                LayOut(box)
             Next
             SyncPanes()
             SyncSheetTabs()
