@@ -243,6 +243,29 @@ Public Class ToolPaneTests
     End Sub
 
     <Fact>
+    Public Sub CheckBoxesAndOptionButtonsGiveEachCaptionBackToItsOwnCell()
+        Dim loaded = Host
+        Dim boxes = Open(New UCinsertcheckbox)
+        CTP_insertchecboxes = Globals.ThisAddIn.CustomTaskPanes(Globals.ThisAddIn.CustomTaskPanes.Count - 1)
+        Dim buttons = Open(New UCinsertoptionbuttons)
+        CTP_insertoptionbuttons = Globals.ThisAddIn.CustomTaskPanes(Globals.ThisAddIn.CustomTaskPanes.Count - 1)
+        ' Both panes fit the columns before they place or read the controls, which move with their cells.
+        For Each p In {(boxes.chkInsertCheckboxes, boxes.chkDeleteCheckboxes, boxes.btnok), (buttons.chkInsertOptionbuttons, buttons.chkDeleteOptionbuttons, buttons.btnok)}
+            Dim ws = NewSheet({Nothing}, {Nothing, "Apples", "Yes"}, {Nothing, "Pears", "No"})
+            ws.Range("B2:C3").Select()
+            p.Item1.Checked = True
+            p.Item3.PerformClick()
+            p.Item2.Checked = True
+            ws.Range("B2:B3").Select()
+            p.Item3.PerformClick()
+            Assert.Equal({"Apples", Nothing, "Pears", Nothing}, Col(ws, "B2:C3"))
+            ws.Range("B2:C3").Select()
+            p.Item3.PerformClick()
+            Assert.Equal({"Apples", "Yes", "Pears", "No"}, Col(ws, "B2:C3"))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub OptionButtonsOnMoreThan5000CellsSaySelectLess()
         Dim ws = NewSheet()
         ws.Range("A1:B2501").Select()

@@ -223,8 +223,24 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
         Public Property Name As String
         Public ReadOnly Property ID As Integer
+        ' A shape sits at a place in its top-left cell and moves with that cell, as in Excel, when sizes change.
+        Private _r As Integer, _c As Integer, _dx As Double, _dy As Double
         Public Property Left As Single
+            Get
+                Return CSng(Sheet.ColLeft(_c) + _dx)
+            End Get
+            Set(v As Single)
+                _c = Sheet.CellAtPoint(v, 0)(1) : _dx = v - Sheet.ColLeft(_c)
+            End Set
+        End Property
         Public Property Top As Single
+            Get
+                Return CSng(Sheet.RowTop(_r) + _dy)
+            End Get
+            Set(v As Single)
+                _r = Sheet.CellAtPoint(0, v)(0) : _dy = v - Sheet.RowTop(_r)
+            End Set
+        End Property
         Public Property Width As Single
         Public Property Height As Single
         Public Property Visible As Integer = -1
@@ -250,8 +266,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
         Public ReadOnly Property TopLeftCell As Range
             Get
-                Dim p = Sheet.CellAtPoint(Left, Top)
-                Return New Range(Sheet, New Area(p(0), p(1), p(0), p(1)))
+                Return New Range(Sheet, New Area(_r, _c, _r, _c))
             End Get
         End Property
         Public ReadOnly Property TextFrame As TextFrame

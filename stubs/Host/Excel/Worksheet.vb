@@ -243,7 +243,7 @@ Namespace Microsoft.Office.Interop.Excel
             Next
             Return y
         End Function
-        ' The cell under a point (for TopLeftCell of shapes).
+        ' The cell under a point (where a shape placed there sits).
         Friend Function CellAtPoint(x As Double, y As Double) As Integer()
             Dim r = 1, c = 1, top = 0.0, left = 0.0
             Do While r < A1.MaxRows AndAlso top + RowHeight(r) <= y + 0.001
