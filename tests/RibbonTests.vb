@@ -288,6 +288,32 @@ Public Class RibbonTests
         Assert.Equal(16777215, CInt(ws.Range("C3").Interior.Color))
     End Sub
 
+    <Fact>
+    Public Sub RecentFilesOpenedBeforeAreListedAtTheNextLoadAndOpenWhenClicked()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "dfe_recent_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        IO.Directory.CreateDirectory(dir)
+        Dim files = {"first", "second"}.Select(Function(n) IO.Path.Combine(dir, n & ".csv")).ToArray()
+        For Each f In files
+            IO.File.WriteAllText(f, "x" & vbCrLf)
+            Host.Application.Workbooks.Open(f, AddToMru:=True).Close()
+        Next
+        ' The next start's ribbon Load reads Excel's list: the newest is item1.
+        Dim menu = Globals.Ribbons.Ribbon1.Menu4
+        Dim before = menu.Items.Count
+        Host.Ribbons.Single().RaiseLoad()
+        Dim listed = menu.Items.Skip(before).Cast(Of RibbonButton)().ToList()
+        Try
+            Assert.Equal({"item1=" & files(1), "item2=" & files(0)}, listed.Select(Function(b) b.Tag & "=" & b.Label).OrderBy(Function(s) s))
+            listed.Single(Function(b) b.Label = files(0)).PerformClick()
+            Assert.Equal(files(0), Host.Application.ActiveWorkbook.FullName)
+        Finally
+            For Each b In listed
+                menu.Items.Remove(b)
+            Next
+            Registry.CurrentUser.DeleteSubKey("Software\Microsoft\Office\" & Host.Application.Version & "\Excel\recent files", False)
+        End Try
+    End Sub
+
     ' ---- Sheets names to hyperlinks ----
 
     <Fact>

@@ -17,7 +17,8 @@ Public Class AddInHost
         If String.IsNullOrEmpty(csvPath) Then
             Application.Workbooks.Add()
         Else
-            Application.Workbooks.Open(IO.Path.GetFullPath(csvPath))
+            ' Opened by the user, so it joins Excel's recent files.
+            Application.Workbooks.Open(IO.Path.GetFullPath(csvPath), AddToMru:=True)
         End If
         Dim asm = Assembly.Load("DoseforExcel")
         Dim addInType = asm.GetTypes().First(Function(t) t.GetCustomAttributes(GetType(StartupObjectAttribute), False).Any())

@@ -92,6 +92,16 @@ Namespace Microsoft.Office.Interop.Excel
             If Clipboard IsNot Nothing AndAlso Clipboard.Sheet.Book Is wb Then Clipboard = Nothing
         End Sub
 
+        ' Excel's list of recent files (item1 the newest, three kept): a workbook opened or saved with AddToMru joins it.
+        Friend Sub AddToRecentFiles(file As String)
+            Dim key = "HKEY_CURRENT_USER\Software\Microsoft\Office\" & Version & "\Excel\recent files"
+            Dim files = {file}.Concat({1, 2, 3}.Select(Function(i) CStr(Microsoft.Win32.Registry.GetValue(key, "item" & i, "")))).
+                Where(Function(f) f <> "").Distinct(StringComparer.OrdinalIgnoreCase).Take(3).ToList()
+            For i = 0 To files.Count - 1
+                Microsoft.Win32.Registry.SetValue(key, "item" & (i + 1), files(i))
+            Next
+        End Sub
+
         ' ---- objects ----
         Public ReadOnly Property Application As Application
             Get

@@ -75,6 +75,7 @@ Namespace Microsoft.Office.Interop.Excel
             If Not File.Exists(full) Then Throw XlErr.Fail("'" & Filename & "' could not be found.")
             Dim wb = Workbook.FromFile(_app, full)
             wb.ReadOnly = Has([ReadOnly]) AndAlso CBool([ReadOnly])
+            If Has(AddToMru) AndAlso CBool(AddToMru) Then _app.AddToRecentFiles(full)
             List.Add(wb)
             _app.SetActiveWorkbook(wb)
             _app.RaiseWorkbookOpen(wb)
@@ -376,6 +377,7 @@ Namespace Microsoft.Office.Interop.Excel
             WriteFile(file, fmt)
             Me.FileFormat = fmt
             Rename(System.IO.Path.GetFileName(file), System.IO.Path.GetDirectoryName(file))
+            If Has(AddToMru) AndAlso CBool(AddToMru) Then _app.AddToRecentFiles(file)
             Saved = True
         End Sub
 
