@@ -1,5 +1,6 @@
 ' The start's window: the add-in's ribbon tabs, the active sheet as a grid whose selection is
-' Application.Selection, the sheet tabs, and the task panes the add-in makes visible.
+' Application.Selection (shown as Excel shows it: displayed colours, sizes, hidden rows and columns,
+' pictures and form controls at their cells), the sheet tabs, and the task panes the add-in makes visible.
 Imports Microsoft.Office.Tools
 Imports Microsoft.Office.Tools.Ribbon
 Imports Excel = Microsoft.Office.Interop.Excel
@@ -31,6 +32,7 @@ Public Class MainWindow
         AddHandler grid.CellValuePushed, AddressOf Grid_CellValuePushed
         AddHandler grid.SelectionChanged, AddressOf Grid_SelectionChanged
         AddHandler grid.CellFormatting, AddressOf Grid_CellFormatting
+        AddHandler grid.Paint, AddressOf Grid_Paint
         AddHandler ticker.Tick, Sub() SyncAll()
         ticker.Start()
         SyncAll()
@@ -235,9 +237,24 @@ Public Class MainWindow
                 grid.Rows(r).HeaderCell.Value = (r + 1).ToString()
             Next
         End If
+        ' Columns and rows take the sheet's sizes (a point is 4/3 pixel); hidden ones are hidden.
+        For Each column As DataGridViewColumn In grid.Columns
+            Dim w = Px(CType(ws.Columns(column.Index + 1), Excel.Range).Width)
+            If column.Visible <> (w > 0) Then column.Visible = w > 0
+            If w > 0 AndAlso column.Width <> w Then column.Width = w
+        Next
+        For Each row As DataGridViewRow In grid.Rows
+            Dim h = Px(CType(ws.Rows(row.Index + 1), Excel.Range).RowHeight)
+            If row.Visible <> (h > 0) Then row.Visible = h > 0
+            If h > 0 AndAlso row.Height <> h Then row.Height = h
+        Next
         ShowSelection()
         grid.Invalidate()
     End Sub
+
+    Private Shared Function Px(ByVal points As Object) As Integer
+        Return CInt(CDbl(points) * 4 / 3)
+    End Function
 
     ''' <summary>When the add-in selects cells, the grid shows that selection.</summary>
     Private Sub ShowSelection()
@@ -268,12 +285,47 @@ Public Class MainWindow
     Private Sub Grid_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs)
         If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
         Dim cell = Sheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1)
-        Dim fill = cell.Interior.Color
+        ' The colours shown, as Excel shows them: conditional formats over the cell's own.
+        Dim shown = cell.DisplayFormat
+        Dim fill = shown.Interior.Color
         If IsNumeric(fill) AndAlso CInt(fill) <> &HFFFFFF Then e.CellStyle.BackColor = ColorTranslator.FromOle(CInt(fill))
-        Dim fore = cell.Font.Color
+        Dim fore = shown.Font.Color
         If IsNumeric(fore) AndAlso CInt(fore) <> 0 Then e.CellStyle.ForeColor = ColorTranslator.FromOle(CInt(fore))
         If cell.Font.Bold = True Then e.CellStyle.Font = New Font(grid.Font, FontStyle.Bold)
     End Sub
+
+    ''' <summary>The active sheet's pictures, check boxes and option buttons, drawn at their cells.</summary>
+    Private Sub Grid_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
+        Dim ws = Sheet
+        If ws Is Nothing Then Return
+        For Each p In ws.Pictures()
+            Dim box = Place(p)
+            If box.HasValue Then
+                Using m As New IO.MemoryStream(ws.PictureOf(p)), img = Image.FromStream(m)
+                    e.Graphics.DrawImage(img, box.Value)
+                End Using
+            End If
+        Next
+        For Each kind In {ws.CheckBoxes(), ws.OptionButtons()}
+            For Each c In kind
+                Dim box = Place(c)
+                If Not box.HasValue Then Continue For
+                Dim b = box.Value, y = b.Y + (b.Height - 13) \ 2
+                Dim state = If(CInt(c.Value) = 1, ButtonState.Checked, ButtonState.Normal)
+                If TypeOf c Is Excel.CheckBox Then ControlPaint.DrawCheckBox(e.Graphics, b.X + 2, y, 13, 13, state) Else ControlPaint.DrawRadioButton(e.Graphics, b.X + 2, y, 13, 13, state)
+                TextRenderer.DrawText(e.Graphics, CStr(c.Caption), grid.Font, New Rectangle(b.X + 18, b.Y, b.Width - 18, b.Height), Color.Black, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Where a shape shows in the grid: at its top-left cell, if that cell is in view.</summary>
+    Private Function Place(ByVal s As Object) As Rectangle?
+        Dim cell As Excel.Range = s.TopLeftCell
+        If s.Visible = 0 OrElse cell.Row > grid.RowCount OrElse cell.Column > grid.ColumnCount Then Return Nothing
+        Dim at = grid.GetCellDisplayRectangle(cell.Column - 1, cell.Row - 1, False)
+        If at.IsEmpty Then Return Nothing
+        Return New Rectangle(at.X + Px(s.Left - cell.Left), at.Y + Px(s.Top - cell.Top), Px(s.Width), Px(s.Height))
+    End Function
 
     ''' <summary>An edit is a typed cell value, as in Excel ("=..." is a formula).</summary>
     Private Sub Grid_CellValuePushed(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs)

@@ -209,14 +209,14 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ReadOnly Sheet As Worksheet
         Friend ReadOnly Kind As ShapeKind
         Friend Control As Object
-        Friend FilePath As String
+        Friend Picture As Byte() ' a picture's file, kept with the workbook
         Private Shared _ids As Integer
         Friend Sub New(ws As Worksheet, kind As ShapeKind, name As String)
             Sheet = ws : Me.Kind = kind : Me.Name = name
             _ids += 1 : ID = _ids
         End Sub
         Friend Function CloneFor(ws As Worksheet) As Shape
-            Dim s As New Shape(ws, Kind, Name) With {.Left = Left, .Top = Top, .Width = Width, .Height = Height, .FilePath = FilePath, .Visible = Visible}
+            Dim s As New Shape(ws, Kind, Name) With {.Left = Left, .Top = Top, .Width = Width, .Height = Height, .Picture = Picture, .Visible = Visible}
             If TypeOf Control Is CheckBox Then s.Control = New CheckBox(s) With {.Caption = DirectCast(Control, CheckBox).Caption, .Value = DirectCast(Control, CheckBox).Value}
             If TypeOf Control Is OptionButton Then s.Control = New OptionButton(s) With {.Caption = DirectCast(Control, OptionButton).Caption, .Value = DirectCast(Control, OptionButton).Value}
             Return s
@@ -326,7 +326,7 @@ Namespace Microsoft.Office.Interop.Excel
                                    Optional Width As Single = -1, Optional Height As Single = -1) As Shape
             Filename = NativePath(Filename)
             If Not IO.File.Exists(Filename) Then Throw XlErr.Fail("The specified file wasn't found.")
-            Dim s As New Shape(_ws, ShapeKind.Picture, "Picture " & (_ws.ShapeList.Count + 1)) With {.Left = Left, .Top = Top, .FilePath = Filename}
+            Dim s As New Shape(_ws, ShapeKind.Picture, "Picture " & (_ws.ShapeList.Count + 1)) With {.Left = Left, .Top = Top, .Picture = IO.File.ReadAllBytes(Filename)}
             If Width < 0 OrElse Height < 0 Then
                 Try
                     Using img = System.Drawing.Image.FromFile(Filename)

@@ -775,6 +775,9 @@ Namespace Microsoft.Office.Interop.Excel
             Dim d = CellAt(row, column)
             Return d IsNot Nothing AndAlso d.F.Bold
         End Function
+        Public Function PictureOf(shape As Shape) As Byte()
+            Return shape.Picture
+        End Function
     End Class
 
     Public Class Worksheet
