@@ -209,22 +209,38 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ReadOnly Sheet As Worksheet
         Friend ReadOnly Kind As ShapeKind
         Friend Control As Object
-        Friend FilePath As String
+        Friend Picture As Byte() ' a picture's file, kept with the workbook
         Private Shared _ids As Integer
         Friend Sub New(ws As Worksheet, kind As ShapeKind, name As String)
             Sheet = ws : Me.Kind = kind : Me.Name = name
             _ids += 1 : ID = _ids
         End Sub
         Friend Function CloneFor(ws As Worksheet) As Shape
-            Dim s As New Shape(ws, Kind, Name) With {.Left = Left, .Top = Top, .Width = Width, .Height = Height, .FilePath = FilePath, .Visible = Visible}
+            Dim s As New Shape(ws, Kind, Name) With {.Left = Left, .Top = Top, .Width = Width, .Height = Height, .Picture = Picture, .Visible = Visible}
             If TypeOf Control Is CheckBox Then s.Control = New CheckBox(s) With {.Caption = DirectCast(Control, CheckBox).Caption, .Value = DirectCast(Control, CheckBox).Value}
             If TypeOf Control Is OptionButton Then s.Control = New OptionButton(s) With {.Caption = DirectCast(Control, OptionButton).Caption, .Value = DirectCast(Control, OptionButton).Value}
             Return s
         End Function
         Public Property Name As String
         Public ReadOnly Property ID As Integer
+        ' A shape sits at a place in its top-left cell and moves with that cell, as in Excel, when sizes change.
+        Private _r As Integer, _c As Integer, _dx As Double, _dy As Double
         Public Property Left As Single
+            Get
+                Return CSng(Sheet.ColLeft(_c) + _dx)
+            End Get
+            Set(v As Single)
+                _c = Sheet.CellAtPoint(v, 0)(1) : _dx = v - Sheet.ColLeft(_c)
+            End Set
+        End Property
         Public Property Top As Single
+            Get
+                Return CSng(Sheet.RowTop(_r) + _dy)
+            End Get
+            Set(v As Single)
+                _r = Sheet.CellAtPoint(0, v)(0) : _dy = v - Sheet.RowTop(_r)
+            End Set
+        End Property
         Public Property Width As Single
         Public Property Height As Single
         Public Property Visible As Integer = -1
@@ -250,8 +266,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
         Public ReadOnly Property TopLeftCell As Range
             Get
-                Dim p = Sheet.CellAtPoint(Left, Top)
-                Return New Range(Sheet, New Area(p(0), p(1), p(0), p(1)))
+                Return New Range(Sheet, New Area(_r, _c, _r, _c))
             End Get
         End Property
         Public ReadOnly Property TextFrame As TextFrame
@@ -311,7 +326,7 @@ Namespace Microsoft.Office.Interop.Excel
                                    Optional Width As Single = -1, Optional Height As Single = -1) As Shape
             Filename = NativePath(Filename)
             If Not IO.File.Exists(Filename) Then Throw XlErr.Fail("The specified file wasn't found.")
-            Dim s As New Shape(_ws, ShapeKind.Picture, "Picture " & (_ws.ShapeList.Count + 1)) With {.Left = Left, .Top = Top, .FilePath = Filename}
+            Dim s As New Shape(_ws, ShapeKind.Picture, "Picture " & (_ws.ShapeList.Count + 1)) With {.Left = Left, .Top = Top, .Picture = IO.File.ReadAllBytes(Filename)}
             If Width < 0 OrElse Height < 0 Then
                 Try
                     Using img = System.Drawing.Image.FromFile(Filename)

@@ -243,7 +243,7 @@ Namespace Microsoft.Office.Interop.Excel
             Next
             Return y
         End Function
-        ' The cell under a point (for TopLeftCell of shapes).
+        ' The cell under a point (where a shape placed there sits).
         Friend Function CellAtPoint(x As Double, y As Double) As Integer()
             Dim r = 1, c = 1, top = 0.0, left = 0.0
             Do While r < A1.MaxRows AndAlso top + RowHeight(r) <= y + 0.001
@@ -774,6 +774,9 @@ Namespace Microsoft.Office.Interop.Excel
         Public Function CellIsBold(row As Integer, column As Integer) As Boolean
             Dim d = CellAt(row, column)
             Return d IsNot Nothing AndAlso d.F.Bold
+        End Function
+        Public Function PictureOf(shape As Shape) As Byte()
+            Return shape.Picture
         End Function
     End Class
 
