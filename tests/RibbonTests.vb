@@ -36,6 +36,15 @@ Public Class RibbonTests
         Return Click(DirectCast(Find(name), RibbonButton), answer)
     End Function
 
+    ''' <summary>Puts the saved "Words" favourite back as it was before a test stored one.</summary>
+    Private Shared Sub RestoreWordsFavourite(before As Object)
+        If before Is Nothing Then
+            Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue("Words")
+        Else
+            Registry.SetValue(FAVORITES, "Words", before)
+        End If
+    End Sub
+
     Private Shared Function Items(collection As Object) As IEnumerable(Of Object)
         Return DirectCast(collection, Collections.IEnumerable).Cast(Of Object)()
     End Function
@@ -354,11 +363,7 @@ Public Class RibbonTests
             For Each a In added
                 a.Item1.Items.Remove(a.Item2)
             Next
-            If before Is Nothing Then
-                Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue("Words")
-            Else
-                Registry.SetValue(FAVORITES, "Words", before)
-            End If
+            RestoreWordsFavourite(before)
         End Try
     End Sub
 
@@ -377,11 +382,7 @@ Public Class RibbonTests
                 Assert.Equal({"frmFavorites"}, Click(DirectCast(m.Items(0), RibbonButton), DialogResult.Cancel))
             Next
         Finally
-            If before Is Nothing Then
-                Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue("Words")
-            Else
-                Registry.SetValue(FAVORITES, "Words", before)
-            End If
+            RestoreWordsFavourite(before)
             load.RaiseLoad()
         End Try
     End Sub

@@ -21,18 +21,6 @@ Public Class SheetPaneTests
         Return pane
     End Function
 
-    ''' <summary>A fresh workbook whose first sheet holds the given rows from A1.</summary>
-    Private Shared Function NewSheet(ByVal ParamArray rows As Object()()) As Excel.Worksheet
-        Dim wb = Host.Application.Workbooks.Add()
-        Dim ws As Excel.Worksheet = wb.Worksheets(1)
-        For r = 0 To rows.Length - 1
-            For c = 0 To rows(r).Length - 1
-                If rows(r)(c) IsNot Nothing Then ws.Cells(r + 1, c + 1).Value = rows(r)(c)
-            Next
-        Next
-        Return ws
-    End Function
-
     Private Shared Function TempDir() As String
         Dim d = Path.Combine(Path.GetTempPath(), "dfe_sheets_" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(d)
