@@ -41,7 +41,7 @@ Partial Public Class Ribbon1
         End Try
         If va Is Nothing Then Return 0
 
-        Dim visible As Range = va
+        Dim visible As Range = Nothing
         Try
             visible = va.SpecialCells(XlCellType.xlCellTypeVisible)
         Catch
@@ -128,11 +128,12 @@ Partial Public Class Ribbon1
         readinglayout_prev = xlSheet.Cells
         ' Every expression condition with formula "=ROW()>0" or "=1" on the sheet is deleted,
         ' including ones not added here. Unchecking therefore just leaves the highlight cleared.
-        For Each xlcondition As FormatCondition In readinglayout_prev.FormatConditions
+        For i As Integer = readinglayout_prev.FormatConditions.Count To 1 Step -1
+            Dim xlcondition As FormatCondition = TryCast(readinglayout_prev.FormatConditions(i), FormatCondition)
             If xlcondition.Type = XlFormatConditionType.xlExpression And _
                 (xlcondition.Formula1 = "=ROW()>0" Or xlcondition.Formula1 = "=1") Then _
                 xlcondition.Delete()
-        Next xlcondition
+        Next i
 
         If Globals.Ribbons.Ribbon1.btnreadinglayout.Checked Then
             Dim mygrid As Range = xlSheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
@@ -230,7 +231,7 @@ Partial Public Class Ribbon1
 
         ' AutoFilter needs a header in A1. An empty A1 is filled temporarily and cleared again,
         ' with bc recording this.
-        If xlSheet.Range("A1").Value = Nothing Then
+        If xlSheet.Range("A1").Value Is Nothing Then
             xlSheet.Range("A1").Value = "Autofilter"
             bc = False
         End If
