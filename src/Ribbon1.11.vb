@@ -59,8 +59,9 @@ Partial Public Class Ribbon1
         ' that were already seeded.
         If CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "DOSE", Nothing)) = "" Then
 
-            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsNodes")
+            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsNodes").Close()
             Dim subkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", True)
+            subkey.Close()
             ' Registry.SetValue stores a Boolean as the string "True", not as a DWORD. That string
             ' is non-empty, so the check above fails on later calls.
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "DOSE", True)
