@@ -26,7 +26,8 @@ Partial Public Class Ribbon1
             ' its initial 0.
             Dim w As integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCfillblankcells", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-            ' A new pane is added on every click, and the field then refers to that newest pane.
+            ' The pane of an earlier click is removed, so one pane stays and the field refers to it.
+            If CTP_fillblankcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_fillblankcells)
             CTP_fillblankcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfillblankcells, " ")
             ' The pane stays hidden while its width and dock position are applied, and is shown
             ' once both are set.
@@ -54,6 +55,7 @@ Partial Public Class Ribbon1
         Else
             Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCinsertcheckbox", Nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_insertchecboxes IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertchecboxes)
             CTP_insertchecboxes = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertcheckbox, " ")
             CTP_insertchecboxes.Visible = False
             CTP_insertchecboxes.Width = IIf(w>0, w, UCinsertcheckbox.f.Label3.Width+UCinsertcheckbox.f.Label3.Width/23)
@@ -75,6 +77,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCinsertoptionbuttons", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_insertoptionbuttons IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertoptionbuttons)
             CTP_insertoptionbuttons = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertoptionbuttons, " ")
             CTP_insertoptionbuttons.Visible = False
             CTP_insertoptionbuttons.Width = IIf(w>0, w, UCinsertoptionbuttons.f.Label3.Width+UCinsertoptionbuttons.f.Label3.Width/23)
@@ -96,6 +99,7 @@ Partial Public Class Ribbon1
         Else
             Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCdeleterows", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_delete_rows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_rows)
             CTP_delete_rows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleterows, " ")
             CTP_delete_rows.Visible = False
             CTP_delete_rows.Width = IIf(w>0, w, UCdeleterows.f.Label1.Width+UCdeleterows.f.Label1.Width/23)
@@ -117,6 +121,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCdelete_columns", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_delete_columns IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_columns)
             CTP_delete_columns = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdelete_columns, " ")
             CTP_delete_columns.Visible = False
             CTP_delete_columns.Width = IIf(w>0, w, UCdelete_columns.f.Label1.Width+UCdelete_columns.f.Label1.Width/23)
@@ -138,6 +143,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCdeleteillustrations", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_deleteillustrations IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_deleteillustrations)
             CTP_deleteillustrations = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleteillustrations, " ")
             CTP_deleteillustrations.Visible = False
             CTP_deleteillustrations.Width = IIf(w>0, w, UCdeleteillustrations.f.Label3.Width+UCdeleteillustrations.f.Label3.Width/23)
@@ -170,8 +176,8 @@ Partial Public Class Ribbon1
         If objDocument Is Nothing Then Exit Sub
         Dim lCount As Long
         Dim lIndex As Long
-        ' If this read fails, the exception leaves this sub, and the caller's On Error Resume Next
-        ' continues after the call.
+        ' If this read fails, lCount keeps 0 and the protected-project message is shown.
+        On Error Resume Next
         lCount = objDocument.VBProject.VBComponents.Count
         On Error GoTo 0
         If lCount < 1 Then
@@ -220,6 +226,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCremovespaces", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_remove_spaces IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_remove_spaces)
             CTP_remove_spaces = Globals.ThisAddIn.CustomTaskPanes.Add(New UCremovespaces, " ")
             CTP_remove_spaces.Visible = False
             CTP_remove_spaces.Width = IIf(w>0, w, UCremovespaces.f.Label1.Width+UCremovespaces.f.Label1.Width/23)
@@ -241,6 +248,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCchangecase", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_changecase IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_changecase)
             CTP_changecase = Globals.ThisAddIn.CustomTaskPanes.Add(New UCchangecase, " ")
             CTP_changecase.Visible = False
             CTP_changecase.Width = IIf(w>0, w, UCchangecase.f.Label3.Width+UCchangecase.f.Label3.Width/23)
@@ -262,6 +270,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCchars_numbers", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_chars_numbers IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_chars_numbers)
             CTP_chars_numbers = Globals.ThisAddIn.CustomTaskPanes.Add(New UCchars_numbers, " ")
             CTP_chars_numbers.Visible = False
             CTP_chars_numbers.Width = IIf(w>0, w, UCchars_numbers.f.Label3.Width+UCchars_numbers.f.Label3.Width/23)
@@ -283,6 +292,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCsplit", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_split IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_split)
             CTP_split = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsplit, " ")
             CTP_split.Visible = False
             CTP_split.Width = IIf(w>0, w, UCsplit.f.Label3.Width+UCsplit.f.Label3.Width/23)

@@ -175,8 +175,12 @@ Namespace Microsoft.Office.Interop.Excel
                 Return New Names(Me)
             End Get
         End Property
+        ' Excel refuses the project while "Trust access to the VBA project object model" (Security\AccessVBOM) is 0;
+        ' here an unset value counts as trusted.
         Public ReadOnly Property VBProject As Global.Microsoft.Vbe.Interop.VBProject
             Get
+                Dim trust = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" & _app.Version & "\Excel\Security", "AccessVBOM", Nothing)
+                If trust IsNot Nothing AndAlso CInt(trust) = 0 Then Throw XlErr.Fail("Programmatic access to Visual Basic Project is not trusted")
                 Return _vb
             End Get
         End Property
