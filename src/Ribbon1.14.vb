@@ -17,6 +17,7 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
         ' The pane stays hidden until width and dock position are set, so it first appears at its
         ' final size and place. The single-space title keeps the pane header blank.
+        If CTP_functions IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_functions)
         CTP_functions = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfunctions, " ") : CTP_functions.Visible = False
         ' IIf evaluates both branches, so f.Label3 is read even when a saved width exists. The
         ' default is the label width plus about a twenty-third, e.g. 250 + 250/23 = 260.87, stored
