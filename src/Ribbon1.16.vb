@@ -51,7 +51,7 @@ Partial Public Class Ribbon1
         If readValue2 = "arabic" Then msg = msg & "الأوراق المخفية : " & c2 & vbNewLine & vbNewLine
         If readValue2 = "german" Then msg = msg & "Versteckte Blätter : " & c2 & vbNewLine
         If readValue2 = "italian" Then msg = msg & "Fogli nascosti : " & c2 & vbNewLine & vbNewLine
-        If readValue2 = "spanish" Then msg = msg & "Hidden Sheets : " & c2 & vbNewLine & vbNewLine
+        If readValue2 = "spanish" Then msg = msg & "Hojas ocultas : " & c2 & vbNewLine & vbNewLine
 
         ' "+" binds tighter than "&", so the counts are added before being appended: 3 visible and
         ' 2 hidden give "5", not "32".
