@@ -41,6 +41,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
 
+            If CTP_inserttitlerows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_inserttitlerows)
             CTP_inserttitlerows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinserttitlerows, " ")
 
             ' The pane stays hidden while its width and dock position are set, then is shown with
@@ -69,6 +70,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
 
+            If CTP_fillblankcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_fillblankcells)
             CTP_fillblankcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfillblankcells, " ")
 
             CTP_fillblankcells.Visible = False
