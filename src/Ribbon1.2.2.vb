@@ -29,6 +29,7 @@ Partial Public Class Ribbon1
         locy = (wnd.ProgressBar1.Height / 2) - (objSizeF.Height / 2)
 
         g.DrawString(str, wnd.ProgressBar1.Font, Brushes.Black, locx, locy)
+        g.Dispose()
     End Sub
 
 #End Region
