@@ -25,7 +25,8 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
-            ' Each click adds a new pane and stores it in CTP_inserttitlerows.
+            ' Each click replaces any earlier pane with a new one stored in CTP_inserttitlerows.
+            If CTP_inserttitlerows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_inserttitlerows)
             CTP_inserttitlerows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinserttitlerows, " ")
             ' Width and dock position are set while the pane is hidden, so it first appears at its
             ' final size and place.
@@ -58,6 +59,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
+            If CTP_fillblankcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_fillblankcells)
             CTP_fillblankcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfillblankcells, " ")
             CTP_fillblankcells.Visible = False
             CTP_fillblankcells.Width = CInt(IIf(int_width > 0, int_width, UCfillblankcells.f.Label3.Width + (UCfillblankcells.f.Label3.Width / 23)))
@@ -87,6 +89,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
+            If CTP_insertchecboxes IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertchecboxes)
             CTP_insertchecboxes = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertcheckbox, " ")
             CTP_insertchecboxes.Visible = False
             CTP_insertchecboxes.Width = CInt(IIf(int_width > 0, int_width, UCinsertcheckbox.f.Label3.Width + (UCinsertcheckbox.f.Label3.Width / 23)))
@@ -114,6 +117,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
+            If CTP_insertoptionbuttons IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertoptionbuttons)
             CTP_insertoptionbuttons = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertoptionbuttons, " ")
             CTP_insertoptionbuttons.Visible = False
             CTP_insertoptionbuttons.Width = CInt(IIf(int_width > 0, int_width, UCinsertoptionbuttons.f.Label3.Width + (UCinsertoptionbuttons.f.Label3.Width / 23)))
@@ -141,6 +145,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
+            If CTP_delete_rows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_rows)
             CTP_delete_rows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleterows, " ")
             CTP_delete_rows.Visible = False
             ' This pane takes its default width from Label1 rather than Label3.
@@ -169,6 +174,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
+            If CTP_delete_columns IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_columns)
             CTP_delete_columns = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdelete_columns, " ")
             CTP_delete_columns.Visible = False
             ' This pane takes its default width from Label1 rather than Label3.
@@ -198,6 +204,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
+            If CTP_deleteillustrations IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_deleteillustrations)
             CTP_deleteillustrations = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleteillustrations, " ")
             CTP_deleteillustrations.Visible = False
             CTP_deleteillustrations.Width = CInt(IIf(int_width > 0, int_width, UCdeleteillustrations.f.Label3.Width + (UCdeleteillustrations.f.Label3.Width / 23)))
@@ -245,8 +252,8 @@ Partial Public Class Ribbon1
         I = 0
         Dim lngDelLines As Long
         ' Reading VBProject can throw, for example when programmatic access to the VB project is
-        ' not trusted. There is no handler at this point, so the error goes back to the caller,
-        ' whose Resume Next ends the action without a message.
+        ' not trusted. The error is skipped here, so I stays 0 and the message below is shown.
+        On Error Resume Next
         I = objDocument.VBProject.VBComponents.Count
         On Error GoTo 0
         ' Only the five listed languages, or an empty value, show this message.
@@ -329,6 +336,7 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
 
+            If CTP_remove_spaces IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_remove_spaces)
             CTP_remove_spaces = Globals.ThisAddIn.CustomTaskPanes.Add(New UCremovespaces, " ")
             CTP_remove_spaces.Visible = False
             ' This pane takes its default width from Label1 rather than Label3.
