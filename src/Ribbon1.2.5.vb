@@ -44,6 +44,7 @@ Partial Public Class Ribbon1
             End If
             Dim Sheet As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
             Dim SelectionRange As Excel.Range = Globals.ThisAddIn.Application.Selection
+            If SelectionRange Is Nothing Then Exit Sub
             wnd.Show()
             ' The maximum counts every check box on the sheet, not just selected ones, because
             ' each visited box advances the bar whether deleted or not.
@@ -100,6 +101,7 @@ Partial Public Class Ribbon1
             End If
             Dim Sheet As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
             Dim SelectionRange As Excel.Range = Globals.ThisAddIn.Application.Selection
+            If SelectionRange Is Nothing Then Exit Sub
             wnd.Show()
             wnd.ProgressBar1.Maximum = Sheet.OptionButtons().count
             For Each cb As Excel.OptionButton In Sheet.OptionButtons()
