@@ -15,6 +15,7 @@ Partial Public Class Ribbon1
         Dim intersection As Excel.Range
         Dim j As Long
         Dim lastCell As Excel.Range
+        Dim calcMode As Excel.XlCalculation
 
 
         ' When this flag is False, the registration form is shown instead of running the command.
@@ -73,8 +74,9 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
 
-            ' Calculation is manual while cells are colored. It is set back to automatic at the
-            ' end, whatever it was before.
+            ' Calculation is manual while cells are colored. It is set back to the mode it had
+            ' before at the end.
+            calcMode = Globals.ThisAddIn.Application.Calculation
             Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationManual
 
             With intersection
@@ -194,11 +196,10 @@ Partial Public Class Ribbon1
 
                             ' This line finds the value of the first cell 
                             ' just like the line of code above it. 
-                            If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, MatchCase:=False, After:=lastCell).Address = Calc.Address Then
+                            If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, SearchOrder:=Microsoft.Office.Interop.Excel.XlSearchOrder.xlByRows, SearchDirection:=Microsoft.Office.Interop.Excel.XlSearchDirection.xlNext, LookIn:=Microsoft.Office.Interop.Excel.XlFindLookIn.xlValues, MatchCase:=False, After:=lastCell).Address = Calc.Address Then
 
-                                ' This Find leaves LookIn and SearchOrder out. Excel then reuses
-                                ' the settings from the last Find, including the ones set in the
-                                ' numeric branch.
+                                ' This Find sets LookIn and SearchOrder itself, so the settings
+                                ' from the last Find are not reused.
                                 Calc.Interior.ColorIndex = j
 
                                 j = j + 1
@@ -233,7 +234,7 @@ Partial Public Class Ribbon1
                             Else
                                 ' This line colors the cell 
                                 ' just like the method above.
-                                Calc.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, MatchCase:=False, After:=lastCell).Interior.ColorIndex
+                                Calc.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, SearchOrder:=Microsoft.Office.Interop.Excel.XlSearchOrder.xlByRows, SearchDirection:=Microsoft.Office.Interop.Excel.XlSearchDirection.xlNext, LookIn:=Microsoft.Office.Interop.Excel.XlFindLookIn.xlValues, MatchCase:=False, After:=lastCell).Interior.ColorIndex
 
                             End If
                         End If
@@ -252,7 +253,7 @@ NoColorMsg:
 
             End If
 
-            Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.Calculation = calcMode
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
             wnd.Hide()
             ' Reset so the next run starts from an empty bar.
