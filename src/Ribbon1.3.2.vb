@@ -226,6 +226,7 @@ Partial Public Class Ribbon1
 
         With Globals.ThisAddIn.Application
             .Cursor = Excel.XlMousePointer.xlWait
+            If CTP_row_to_col IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_row_to_col)
             CTP_row_to_col = Globals.ThisAddIn.CustomTaskPanes.Add(New UCrowtocol, " ")
             ' Width and dock position are set while the pane is hidden, so it appears once in its
             ' final layout.
