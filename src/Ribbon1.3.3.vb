@@ -161,6 +161,7 @@ Partial Public Class Ribbon1
             ' between fails.
             Globals.ThisAddIn.Application.Cursor = excel.XlMousePointer.xlWait
 
+            If CTP_functions IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_functions)
             CTP_functions = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfunctions, " ")
             ' The pane stays hidden while its width and dock position are applied, and is shown
             ' only at the end.
