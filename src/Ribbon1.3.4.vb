@@ -344,6 +344,10 @@ Partial Public Class Ribbon1
                     ' match this button.
                     btnFavoritesMenu__1_.Label = "Backcolor Add"
                     Dim FavoritesCellsColorsMenu As RibbonMenu = Me.Factory.CreateRibbonMenu()
+                    FavoritesCellsColorsMenu.Label = Menu4.Label
+                    FavoritesCellsColorsMenu.Image = Menu4.Image
+                    FavoritesCellsColorsMenu.ScreenTip = Menu4.ScreenTip
+                    FavoritesCellsColorsMenu.SuperTip = Menu4.SuperTip
                     FavoritesCellsColorsMenu.Items.Add(btnFavoritesMenu__1_)
                     ' The colour list is a subkey of Favorites, so it never appears among the
                     ' value names enumerated above. If this subkey is missing, the submenu holds
@@ -363,10 +367,9 @@ Partial Public Class Ribbon1
                             ' leaves the caption empty.
                             btnAssitantMenu.Label = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Dose\Favorites\CellColorsAdd", namesFavoritesnameCell_In_ColorsAdd__1_, Nothing), String)
                             btnAssitantMenu.Tag = namesFavoritesnameCell_In_ColorsAdd__1_
-                            ' Menu4's caption, icon and tips are set inside the loop, so the
-                            ' submenu gets them only when CellColorsAdd holds at least one value.
-                            ' With no colours saved, the submenu is added without Menu4's caption
-                            ' or image. Repeating the assignment on later passes changes nothing
+                            ' Menu4's caption, icon and tips are already set when the submenu is
+                            ' created, so the submenu has them even with no colours saved.
+                            ' Repeating the assignment here changes nothing
                             ' further.
                             FavoritesCellsColorsMenu.Label = Menu4.Label
                             FavoritesCellsColorsMenu.Image = Menu4.Image
@@ -375,6 +378,7 @@ Partial Public Class Ribbon1
                             FavoritesCellsColorsMenu.Items.Add(btnAssitantMenu)
                             AddHandler btnAssitantMenu.Click, AddressOf Me.CellcolorsaddTabs_Click
                         Next
+                        regFavoritesnameCellsColors__1_.Close()
                     End If
                     ' Only the submenu goes into mnuFavorites. The Backcolor Add button is
                     ' reachable through it as its first item.
@@ -548,6 +552,7 @@ Partial Public Class Ribbon1
                     AddHandler btnFavoritesMenu__1_.Click, AddressOf Me.btnsettings_Click
                 End If
             Next
+            regFavoritesName.Close()
         End If
     End Sub
 End Class
