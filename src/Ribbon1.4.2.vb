@@ -120,7 +120,7 @@ Partial Public Class Ribbon1
             End If
             If readValue2 = "es" Then
 
-                m = m + "Hidden Sheets : " + CStr(hiddens) + vbCrLf & vbCrLf
+                m = m + "Hojas ocultas : " + CStr(hiddens) + vbCrLf & vbCrLf
 
             End If
 
