@@ -358,6 +358,10 @@ Partial Public Class Ribbon1
                     ' tips. The remaining tests in this pass now compare against this text.
                     button1.Label = Cols.Word(16103)
                     Dim button3 As RibbonMenu = Factory.CreateRibbonMenu
+                    button3.Label = Menu4.Label
+                    button3.Image = Menu4.Image
+                    button3.ScreenTip = Menu4.ScreenTip
+                    button3.SuperTip = Menu4.SuperTip
                     button3.Items.Add(button1)
                     Dim arbuttons As RegistryKey
                     ' Saved colours live under their own key. When that key is missing, the
@@ -386,7 +390,7 @@ Partial Public Class Ribbon1
                             ' value name.
                             AddHandler button2.Click, AddressOf Colors_Click
                         Next subkey1
-
+                        arbuttons.Close()
                     End If
                     ' The submenu is added even when no colours were found. In that case it
                     ' contains only button1.
@@ -560,6 +564,7 @@ Partial Public Class Ribbon1
                     AddHandler button1.Click, AddressOf btnsettings_Click
                 End If
             Next subkey
+            DB_Path1.Close()
         End If
     End Sub
 
