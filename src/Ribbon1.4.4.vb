@@ -50,6 +50,8 @@ Partial Public Class Ribbon1
                 ' Cells in hidden rows add nothing but still move the progress bar one step.
                 If Not findcell.EntireRow.Hidden Then
                     words = findcell.Value
+                    ' Line breaks and tabs inside the cell separate words just like spaces.
+                    words = Replace(Replace(Replace(words, vbCr, " "), vbLf, " "), vbTab, " ")
                     words = Trim(words)
                     ' Only cells holding text after trimming start at one word, so blank or
                     ' space-only cells add nothing.
@@ -199,7 +201,9 @@ Partial Public Class Ribbon1
                     ' The single starting cell is kept so that turning the toggle off can select
                     ' it again.
                     str_reading_layout = .Address
-
+                Else
+                    ' A multi-cell selection is kept whole so turning the toggle off restores it.
+                    str_reading_layout = .Address
                 End If
             End With
 
