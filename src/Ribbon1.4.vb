@@ -399,6 +399,7 @@ Partial Public Class Ribbon1
                             ' name.
                             AddHandler button2.Click, AddressOf RibbonButton_Click
                         Next
+                        key2.Close()
                     End If
 
                     ' The submenu is added to mnuFavorites rather than btn itself. btn is
@@ -611,6 +612,7 @@ Partial Public Class Ribbon1
                 End If
 
             Next
+            key.Close()
 
         End If
 
