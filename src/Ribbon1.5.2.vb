@@ -22,7 +22,8 @@ Partial Public Class Ribbon1
             ' Highlight conditions are recognised by their formula text "=ROW()>0", so removing
             ' them first keeps repeated clicks from stacking. Any other xlExpression condition
             ' with exactly that formula is deleted too.
-            For Each c As Microsoft.Office.Interop.Excel.FormatCondition In readinglayout_prev.FormatConditions
+            For i As Integer = readinglayout_prev.FormatConditions.Count To 1 Step -1
+                Dim c As Microsoft.Office.Interop.Excel.FormatCondition = readinglayout_prev.FormatConditions(i)
                 If c.Type = Microsoft.Office.Interop.Excel.XlFormatConditionType.xlExpression And c.Formula1 = "=ROW()>0" Then
                     c.Delete()
                 End If
@@ -112,7 +113,8 @@ Partial Public Class Ribbon1
             ' of it, e.g. 230 becomes 240.
             Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcomments", Nothing)
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
-            ' Each click adds a new pane.
+            ' Each click replaces the previous pane with a new one.
+            If CTP_comments IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_comments)
             CTP_comments = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcomments, " ")
             ' The pane stays hidden while it is sized and docked, then it is shown.
             CTP_comments.Visible = False
@@ -137,7 +139,7 @@ Partial Public Class Ribbon1
             Dim ultimacolonna As Long = ws.Cells(1, ws.Columns.Count).End(Excel.XlDirection.xlToLeft).Column
             ' AutoFilter needs a header in A1. An empty A1 gets placeholder text, which is cleared
             ' once the filter is set.
-            If ws.Range("A1").Value = Nothing Then
+            If ws.Range("A1").Value Is Nothing Then
                 ws.Range("A1").Value = "Autofilter"
                 autofiltermode = 0
             End If
@@ -173,6 +175,7 @@ Partial Public Class Ribbon1
         Else
             Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCimportfilesnames", Nothing)
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
+            If CTP_importfilesnames IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_importfilesnames)
             CTP_importfilesnames = Globals.ThisAddIn.CustomTaskPanes.Add(New UCimportfilesnames, " ")
             CTP_importfilesnames.Visible = False
             CTP_importfilesnames.Width = IIf(w > 0, w, UCimportfilesnames.f.Label3.Width + UCimportfilesnames.f.Label3.Width / 23)
