@@ -85,8 +85,6 @@ Partial Public Class Ribbon1
                         ' cells in row order, so the first occurrence is coloured before its
                         ' repeats.
                         If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Address = Rm.Address Then
-                            Rm.Interior.ColorIndex = i
-                            i = i + 1
                             If i > 56 Then
                                 Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
                                 If readValue2 = "english" Or readValue2 = "" Then
@@ -106,16 +104,16 @@ Partial Public Class Ribbon1
                                 End If
                                 Exit For
                             End If
+                            Rm.Interior.ColorIndex = i
+                            i = i + 1
                         Else
                             ' A repeat takes the colour already given to its first occurrence.
                             Rm.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Interior.ColorIndex
                         End If
                     Else
                         ' Find keeps LookIn and SearchOrder from its previous use, so the options
-                        ' left out here come from that earlier search.
-                        If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, MatchCase:=False, After:=Rng1).Address = Rm.Address Then
-                            Rm.Interior.ColorIndex = i
-                            i = i + 1
+                        ' are given here explicitly.
+                        If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Address = Rm.Address Then
                             If i > 56 Then
                                 Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
                                 If readValue2 = "english" Or readValue2 = "" Then
@@ -135,8 +133,10 @@ Partial Public Class Ribbon1
                                 End If
                                 Exit For
                             End If
+                            Rm.Interior.ColorIndex = i
+                            i = i + 1
                         Else
-                            Rm.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, MatchCase:=False, After:=Rng1).Interior.ColorIndex
+                            Rm.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Interior.ColorIndex
                         End If
                     End If
                 End If
