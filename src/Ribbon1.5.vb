@@ -356,6 +356,12 @@ Partial Public Class Ribbon1
                     ' checks, so nothing more is added for this value.
                     favorite.Label = "Add, Edit or Remove Buttons"
                     Dim menu As Microsoft.Office.Tools.Ribbon.RibbonMenu = Factory.CreateRibbonMenu
+                    ' The submenu takes Menu4's label, image and tips before any user buttons are
+                    ' read, so it keeps them even when the CKA key is missing or empty.
+                    menu.Label = Menu4.Label
+                    menu.Image = Menu4.Image
+                    menu.ScreenTip = Menu4.ScreenTip
+                    menu.SuperTip = Menu4.SuperTip
                     menu.Items.Add(favorite)
                     ' User-defined buttons come from the CKA key. Each value name becomes a
                     ' button's Name and Tag, and the value's data becomes its label.
@@ -374,19 +380,13 @@ Partial Public Class Ribbon1
                             ' as its decimal digits.
                             RibbonCKAbutton.Label = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CKA", CN, Nothing)
                             RibbonCKAbutton.Tag = CN
-                            ' The submenu takes Menu4's label, image and tips only inside this
-                            ' loop. They are set only when the CKA key exists and holds at least
-                            ' one value; otherwise the submenu is added without them.
-                            menu.Label = Menu4.Label
-                            menu.Image = Menu4.Image
-                            menu.ScreenTip = Menu4.ScreenTip
-                            menu.SuperTip = Menu4.SuperTip
                             menu.Items.Add(RibbonCKAbutton)
                             ' Every user button shares RibbonButton_Click. Name and Tag carry the
                             ' value name, and apart from the label that is the only per-button
                             ' data set here.
                             AddHandler RibbonCKAbutton.Click, AddressOf RibbonButton_Click
                         Next
+                        roots8.Close()
                     End If
                     ' The submenu goes into the favorites menu, not the shortcut. The shortcut
                     ' sits inside the submenu as its first item, above the user buttons.
@@ -587,6 +587,7 @@ Partial Public Class Ribbon1
                     AddHandler favorite.Click, AddressOf btnsettings_Click
                 End If
             Next
+            roots2.Close()
         End If
 
     End Sub
