@@ -16,7 +16,7 @@ Partial Public Class Ribbon1
     ''' </summary>
     Private Sub add_nodes1()
         If CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DFEtabsNodes", "DOSE", Nothing)) = "" Then
-            My.Computer.Registry.CurrentUser.CreateSubKey("Software\VB and VBA Program Settings\DFE\DFEtabsNodes")
+            My.Computer.Registry.CurrentUser.CreateSubKey("Software\VB and VBA Program Settings\DFE\DFEtabsNodes").Close()
             Dim registerKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\DFE\DFEtabsNodes", True)
             ' DOSE is the marker tested above. Once it is written, a later write that throws does
             ' not cause this block to run again.
@@ -93,6 +93,7 @@ Partial Public Class Ribbon1
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DFEtabsNodes", "Data Cleaning", True)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DFEtabsNodes", "Comparison", True)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DFEtabsNodes", "Compare Sheets", True)
+            registerKey.Close()
 
 
         End If
