@@ -111,11 +111,11 @@ Partial Public Class Ribbon1
 
         ' Both forms are tried so a colour stored with or without "#" works; whichever FromHtml
         ' call throws is skipped by Resume Next, leaving the other's result.
-        myrng.Interior.Color = ColorTranslator.FromHtml("#" & split_buffer1(1))
-        myrng.Interior.Color = ColorTranslator.FromHtml((split_buffer1(1)))
+        myrng.Interior.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml("#" & split_buffer1(1)))
+        myrng.Interior.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml((split_buffer1(1))))
         myrng.Font.Name = split_buffer1(2)
-        myrng.Font.Color = ColorTranslator.FromHtml("#" & split_buffer1(3))
-        myrng.Font.Color = ColorTranslator.FromHtml((split_buffer1(3)))
+        myrng.Font.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml("#" & split_buffer1(3)))
+        myrng.Font.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml((split_buffer1(3))))
         myrng.Font.Size = split_buffer1(4)
         myrng.Font.Bold = split_buffer1(5)
         myrng.Font.Underline = split_buffer1(6)
@@ -194,6 +194,7 @@ Partial Public Class Ribbon1
             End If
         End If
 err1:
+        On Error GoTo -1
 
         On Error GoTo err2
         If split_buffer1(10) = "Left" Then
