@@ -149,10 +149,9 @@ Partial Public Class Ribbon1
             Dim MySheet As Excel.Worksheet
             MySheet = Globals.ThisAddIn.Application.ActiveSheet
             myrange = MySheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-            ' Keeps the selected columns and extends from the first selected row to row
-            ' UsedRange.Rows.Count, which is the last used row when the used range starts at row
-            ' 1. Selection B3:C5 with used range A1:F40 gives B3:C40.
-            rng = MySheet.Range(MySheet.Cells(myrange.Rows(1).row, myrange.Cells(1).Column), MySheet.Cells(MySheet.UsedRange.Rows.Count, myrange.Cells(myrange.Columns.Count).column))
+            ' Keeps the selected columns and extends from the first selected row to the last used
+            ' row of the used range. Selection B3:C5 with used range A1:F40 gives B3:C40.
+            rng = MySheet.Range(MySheet.Cells(myrange.Rows(1).row, myrange.Cells(1).Column), MySheet.Cells(MySheet.UsedRange.Row + MySheet.UsedRange.Rows.Count - 1, myrange.Cells(myrange.Columns.Count).column))
             rng.Select()
         End If
     End Sub
@@ -167,10 +166,9 @@ Partial Public Class Ribbon1
             Dim MySheet As Excel.Worksheet
             MySheet = Globals.ThisAddIn.Application.ActiveSheet
             myrange = MySheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-            ' Keeps the selected rows and extends from the first selected column to column
-            ' UsedRange.Columns.Count, the last used column when the used range starts at column
-            ' A. Selection B3:C5 with used range A1:F40 gives B3:F5.
-            rng = MySheet.Range(MySheet.Cells(myrange.Rows(1).Row, myrange.Cells(1).Column), MySheet.Cells(myrange.Cells(myrange.Rows.Count, 1).Row, MySheet.UsedRange.Columns.Count))
+            ' Keeps the selected rows and extends from the first selected column to the last used
+            ' column of the used range. Selection B3:C5 with used range A1:F40 gives B3:F5.
+            rng = MySheet.Range(MySheet.Cells(myrange.Rows(1).Row, myrange.Cells(1).Column), MySheet.Cells(myrange.Cells(myrange.Rows.Count, 1).Row, MySheet.UsedRange.Column + MySheet.UsedRange.Columns.Count - 1))
             rng.Select()
         End If
     End Sub
