@@ -28,6 +28,7 @@ Partial Public Class Ribbon1
         ' computed width below.
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdatacleaning", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_datacleaning IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_datacleaning)
         CTP_datacleaning = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdatacleaning, " ")
         ' Width and dock position are set while the pane is hidden, and it is shown only
         ' afterwards.
@@ -226,9 +227,9 @@ Partial Public Class Ribbon1
         End If
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         Dim rng2 As Excel.Range = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        ' This keeps the selection's columns and runs down to the row numbered
-        ' UsedRange.Rows.Count. With B3:D5 selected and used range A1:F40, the result is B3:D40.
-        rng = ws.Range(ws.Cells(rng2.Rows(1).row, rng2.Cells(1).Column), ws.Cells(ws.UsedRange.Rows.Count, rng2.Cells(rng2.Columns.Count).column))
+        ' This keeps the selection's columns and runs down to the last row of the
+        ' used range. With B3:D5 selected and used range A1:F40, the result is B3:D40.
+        rng = ws.Range(ws.Cells(rng2.Rows(1).row, rng2.Cells(1).Column), ws.Cells(ws.UsedRange.Rows(ws.UsedRange.Rows.Count).Row, rng2.Cells(rng2.Columns.Count).column))
         rng.Select()
     End Sub
 
@@ -241,9 +242,9 @@ Partial Public Class Ribbon1
         End If
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         Dim rng2 As Excel.Range = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        ' This keeps the selection's rows and runs right to the column numbered
-        ' UsedRange.Columns.Count. With B3:D5 selected and used range A1:F40, the result is B3:F5.
-        rng = ws.Range(ws.Cells(rng2.Rows(1).row, rng2.Cells(1).Column), ws.Cells(rng2.Rows(rng2.Rows.Count).Row, ws.UsedRange.Columns.Count))
+        ' This keeps the selection's rows and runs right to the last column of the
+        ' used range. With B3:D5 selected and used range A1:F40, the result is B3:F5.
+        rng = ws.Range(ws.Cells(rng2.Rows(1).row, rng2.Cells(1).Column), ws.Cells(rng2.Rows(rng2.Rows.Count).Row, ws.UsedRange.Columns(ws.UsedRange.Columns.Count).Column))
         rng.Select()
     End Sub
 
