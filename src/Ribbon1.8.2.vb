@@ -23,6 +23,7 @@ Partial Public Class Ribbon1
         lastwidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinserttitlerows", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_inserttitlerows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_inserttitlerows)
         CTP_inserttitlerows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinserttitlerows, " ")
         ' The pane stays hidden until its width and dock position are set, then is shown once.
         CTP_inserttitlerows.Visible = False
