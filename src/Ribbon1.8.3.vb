@@ -36,8 +36,9 @@ Partial Public Class Ribbon1
         End If
         addin_width = Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcalendar", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-        ' Each click adds a new pane and stores it in myCustomTaskPane, replacing the previous
-        ' reference.
+        ' Each click removes the previous pane, then adds a new one and stores it in
+        ' myCustomTaskPane.
+        If myCustomTaskPane IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(myCustomTaskPane)
         myCustomTaskPane = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcalendar, " ")
         ' The width and dock position are set while the pane is hidden, so it appears only
         ' once, at its final size and place.
@@ -60,6 +61,7 @@ Partial Public Class Ribbon1
         End If
         addin_width = Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinserttitlerows", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_inserttitlerows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_inserttitlerows)
         CTP_inserttitlerows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinserttitlerows, " ")
         CTP_inserttitlerows.Visible = False
         CTP_inserttitlerows.Width = IIf(addin_width > 0, addin_width, UCinserttitlerows.f.Label3.Width + UCinserttitlerows.f.Label3.Width / 23)
@@ -78,6 +80,7 @@ Partial Public Class Ribbon1
         End If
         addin_width = Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCfillblankcells", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_fillblankcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_fillblankcells)
         CTP_fillblankcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfillblankcells, " ")
         CTP_fillblankcells.Visible = False
         CTP_fillblankcells.Width = IIf(addin_width > 0, addin_width, UCfillblankcells.f.Label3.Width + UCfillblankcells.f.Label3.Width / 23)
