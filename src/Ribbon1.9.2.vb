@@ -28,7 +28,8 @@ Partial Public Class Ribbon1
         ' Because of On Error Resume Next, a failure in the pane steps still reaches the line that
         ' restores the default cursor.
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-        ' Each click adds a new pane, and CTP_functions then refers to the newest one.
+        ' Each click removes any earlier pane and adds a new one, and CTP_functions then refers to it.
+        If CTP_functions IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_functions)
         CTP_functions = Globals.ThisAddIn.CustomTaskPanes.Add(New Dose_for_Excel.UCfunctions, " ")
             ' The pane stays hidden while its width and dock position are set, so it first appears
             ' at its final size and place.
@@ -51,6 +52,7 @@ Partial Public Class Ribbon1
         End If
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCformulahelper", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_formula_helper IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_formula_helper)
         CTP_formula_helper = Globals.ThisAddIn.CustomTaskPanes.Add(New Dose_for_Excel.UCformulahelper, " ")
             CTP_formula_helper.Visible = False
             CTP_formula_helper.Width = IIf(w > 0, w, UCformulahelper.f.Label3.Width + UCformulahelper.f.Label3.Width / 23)
@@ -68,6 +70,7 @@ Partial Public Class Ribbon1
         End If
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdatacleaning", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_datacleaning IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_datacleaning)
         CTP_datacleaning = Globals.ThisAddIn.CustomTaskPanes.Add(New Dose_for_Excel.UCdatacleaning, " ")
             CTP_datacleaning.Visible = False
             CTP_datacleaning.Width = IIf(w > 0, w, UCdatacleaning.f.Label3.Width + UCdatacleaning.f.Label3.Width / 23)
@@ -85,6 +88,7 @@ Partial Public Class Ribbon1
         End If
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsheetscompare", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_sheetscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sheetscompare)
         CTP_sheetscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New Dose_for_Excel.UCsheetscompare, " ")
             CTP_sheetscompare.Visible = False
             CTP_sheetscompare.Width = IIf(w > 0, w, UCsheetscompare.f.Label3.Width + UCsheetscompare.f.Label3.Width / 23)
@@ -119,6 +123,7 @@ Partial Public Class Ribbon1
         End If
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UClistscompare", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_listscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_listscompare)
         CTP_listscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New Dose_for_Excel.UClistscompare, " ")
             CTP_listscompare.Visible = False
             CTP_listscompare.Width = IIf(w > 0, w, UClistscompare.f.Label3.Width + UClistscompare.f.Label3.Width / 23)
