@@ -38,6 +38,7 @@ Partial Public Class Ribbon1
 
         lngCounter = 0
 
+        On Error Resume Next
         lngCounter = objDocument.VBProject.VBComponents.Count
 
         On Error GoTo 0
@@ -123,7 +124,8 @@ Partial Public Class Ribbon1
 "HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", _
 "UCremovespaces", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-        ' Each click adds a new pane, and CTP_remove_spaces then refers to the newest one.
+        ' Any earlier pane is removed before a new one is added, so CTP_remove_spaces refers to the only one.
+        If CTP_remove_spaces IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_remove_spaces)
         CTP_remove_spaces = Globals.ThisAddIn.CustomTaskPanes.Add(New UCremovespaces, " ")
         ' The pane stays hidden while its width and dock position are set. It is shown only after
         ' both are in place.
@@ -148,7 +150,8 @@ Partial Public Class Ribbon1
 "HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", _
 "UCchangecase", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-        ' Each click adds a new pane, and CTP_changecase then refers to the newest one.
+        ' Any earlier pane is removed before a new one is added, so CTP_changecase refers to the only one.
+        If CTP_changecase IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_changecase)
         CTP_changecase = Globals.ThisAddIn.CustomTaskPanes.Add(New UCchangecase, " ")
         CTP_changecase.Visible = False
         ' This uses the same sizing rule as the remove-spaces pane, based on Label3.
