@@ -147,6 +147,11 @@ Namespace Microsoft.Office.Interop.Excel
                 Return CInt(CellCount)
             End Get
         End Property
+        Public ReadOnly Property CountLarge As Object
+            Get
+                Return CellCount
+            End Get
+        End Property
 
         ' ---- sub-ranges ----
         Public ReadOnly Property Cells As Range
@@ -807,6 +812,9 @@ Namespace Microsoft.Office.Interop.Excel
 
         ' ---- queries ----
         Public Function SpecialCells(Type As XlCellType, Optional Value As Object = Nothing) As Range
+            ' As Excel does, SpecialCells on a single cell answers for the sheet's whole used range.
+            Dim used = Sheet.UsedArea()
+            If CellCount = 1 AndAlso Type <> XlCellType.xlCellTypeLastCell AndAlso used.HasValue AndAlso used.Value.Size > 1 Then Return Sheet.UsedRange.SpecialCells(Type, Value)
             Dim found As New List(Of Integer())
             Select Case Type
                 Case XlCellType.xlCellTypeVisible
