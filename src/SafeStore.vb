@@ -170,7 +170,10 @@ Public Module SafeStore
         Dim root As JObject
         Dim c As Copy
         Try
-            root = JObject.Parse(text)
+            Using reader As New JsonTextReader(New StringReader(text))
+                reader.DateParseHandling = DateParseHandling.None
+                root = JObject.Load(reader)
+            End Using
             c = New Copy()
             c.Stamp = CType(root(FieldStamp), Long)
 
