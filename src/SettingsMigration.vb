@@ -76,11 +76,19 @@ Public Module SettingsMigration
             If existing IsNot Nothing AndAlso (existing.ValueCount > 0 OrElse existing.SubKeyCount > 0) Then Return True
         End Using
 
-        CopyTree(LegacyPath, newPath)
+        Try
+            CopyTree(LegacyPath, newPath)
+        Catch ex As Exception
+            Registry.CurrentUser.DeleteSubKeyTree(newPath, False)
+            Throw
+        End Try
 
-        ' The legacy tree is deleted only after the copy matches it. On a mismatch both trees are
-        ' kept and False makes Run retry.
-        If Not TreesMatch(LegacyPath, newPath) Then Return False
+        ' The legacy tree is deleted only after the copy matches it. On a mismatch the legacy tree
+        ' is kept, the partial copy is removed, and False makes Run retry.
+        If Not TreesMatch(LegacyPath, newPath) Then
+            Registry.CurrentUser.DeleteSubKeyTree(newPath, False)
+            Return False
+        End If
         ' Passing False means a tree that is already gone does not throw.
         Registry.CurrentUser.DeleteSubKeyTree(LegacyPath, False)
         Return True
