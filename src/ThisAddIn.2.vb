@@ -50,8 +50,10 @@ Public NotInheritable Class ThisAddIn
 
         If Globals.Ribbons.Ribbon1.btnreadinglayout.Checked Then
             Dim myfc As Excel.FormatCondition
+            Dim fci As Integer
 
-            For Each myfc In mprocedures.readinglayout_prev.FormatConditions
+            For fci = mprocedures.readinglayout_prev.FormatConditions.Count To 1 Step -1
+                myfc = mprocedures.readinglayout_prev.FormatConditions(fci)
                 ' Only expression conditions whose formula is exactly =ROW()>0 or =1 count as
                 ' highlighting, and other conditional formats stay. The same texts are tested in
                 ' WorkbookBeforeClose, so a change must be made in both.
@@ -101,14 +103,15 @@ Public NotInheritable Class ThisAddIn
 
             ' Each sheet is selected in turn because the inner loop's bound is read from
             ' Selection.
-            For r = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+            For r = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
                 Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(r).Name).select() ' selezione foglio per creare formati condizionali e passi per tutte le colonne
 
                 For c = Globals.ThisAddIn.Application.Selection.rows.count To 1 Step -1
                     ' Overwrites the shared readinglayout_prev, which SheetSelectionChange also
                     ' reads.
                     mprocedures.readinglayout_prev = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(r).Name).Cells ' intera selezione
-                    For Each myfc In mprocedures.readinglayout_prev.FormatConditions
+                    For fci As Integer = mprocedures.readinglayout_prev.FormatConditions.Count To 1 Step -1
+                        myfc = mprocedures.readinglayout_prev.FormatConditions(fci)
                         If myfc.Type = Excel.XlFormatConditionType.xlExpression And _
                         (myfc.Formula1 = "=ROW()>0" Or myfc.Formula1 = "=1") Then
                             myfc.Delete()
@@ -152,6 +155,7 @@ Public NotInheritable Class ThisAddIn
                     My.Computer.FileSystem.CopyFile(Globals.ThisAddIn.Application.ActiveWorkbook.FullName, Globals.ThisAddIn.Application.ActiveWorkbook.Path & "\" & backupfile & System.IO.Path.GetExtension(Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
                 End If
             End If
+            scriptregistry.Close()
         End If
     End Sub
 
