@@ -218,6 +218,7 @@ Public NotInheritable Class ThisAddIn
             rkBEFORE = Microsoft.Win32.Registry.CurrentUser.OpenSubKey _
              ("Software\VB and VBA Program Settings\DFE\BCK", True)
             If rkBEFORE IsNot Nothing Then
+                rkBEFORE.Close()
                 If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\BCK", "BKUPALLALWAYS", False) = True Then
                 Else
                     Exit Sub
@@ -227,6 +228,7 @@ Public NotInheritable Class ThisAddIn
                 Exit Sub
             End If
 
+            On Error GoTo BackupError
             BF = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DSE", "BKD", Nothing)
             If BF <> "" Then
                 FN = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy hhmmss")
@@ -239,6 +241,9 @@ Public NotInheritable Class ThisAddIn
                                                                 (Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
             End If
         End If
+        Exit Sub
+BackupError:
+        MsgBox("Backup could not be created: " & Err.Description, MsgBoxStyle.Critical, "Backup")
     End Sub
     Private Sub ThisAddIn_Startup(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Startup
         Globals.Ribbons.Ribbon1.mnuinsert.OfficeImageId = "InsertCellMenu"
