@@ -121,6 +121,8 @@ Public Class UCBarcode
         ' triggering recalculation or workbook handlers. Every exit path below turns both back on.
         Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationManual
         Globals.ThisAddIn.Application.EnableEvents = False
+        ' A cancel left over from an earlier run must not hide this run's closing message.
+        get_out = False
 
         Dim oWs As Worksheet
         Dim sourceRng As Range = Nothing
@@ -275,6 +277,7 @@ Public Class UCBarcode
                                             InsertBarcodeIntoCell(targetCell, acr.Columns(CntC).Value.ToString(), totalCellsProcessed, totalCells, showBarcodeText)
                                         End If
                                     End If
+                                    totalCellsProcessed = totalCellsProcessed + 1
                                 Else
                                     For CntA As Long = 1 To acr.Columns(CntC).Areas.Count
                                         ScanKeyboard("")
@@ -377,8 +380,8 @@ Public Class UCBarcode
             End If
         End If
 
-' Reached after normal completion, after a single cell and after cancelling, so the closing
-' message appears in all three cases. Resetting the Static counters here keeps the next run from
+' Reached after normal completion, after a single cell and after cancelling; the closing
+' message appears only when the run was not cancelled. Resetting the Static counters here keeps the next run from
 ' starting mid-count.
 Finish:
         i = 0
@@ -395,7 +398,9 @@ Finish:
         Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
         Globals.ThisAddIn.Application.EnableEvents = True
 
-        MsgBox(msgBarcodesGeneratedSuccessfully, MsgBoxStyle.Information, titleInsertBarcode)
+        If Not get_out Then
+            MsgBox(msgBarcodesGeneratedSuccessfully, MsgBoxStyle.Information, titleInsertBarcode)
+        End If
 
     End Sub
 
@@ -458,9 +463,9 @@ Finish:
             barcodeImage.Save(tempFilePath, System.Drawing.Imaging.ImageFormat.Png)
 
             ' The picture is embedded rather than linked (msoFalse, msoCTrue), which is why the
-            ' temporary file can be deleted straight after. Width and height are passed
-            ' unconverted as points.
-            Dim insertedShape As Microsoft.Office.Interop.Excel.Shape = shapes.AddPicture(tempFilePath, MsoTriState.msoFalse, MsoTriState.msoCTrue, 0, 0, barcodeWidth, barcodeHeight)
+            ' temporary file can be deleted straight after. Width and height are converted
+            ' from pixels to points at 0.75, as in AutoFitCellToBarcode.
+            Dim insertedShape As Microsoft.Office.Interop.Excel.Shape = shapes.AddPicture(tempFilePath, MsoTriState.msoFalse, MsoTriState.msoCTrue, 0, 0, CSng(barcodeWidth * 0.75), CSng(barcodeHeight * 0.75))
 
             AutoFitCellToBarcode(cell, barcodeWidth, barcodeHeight)
 
@@ -498,6 +503,10 @@ Finish:
             Return
 
 InsertFailed:
+            If tempBasePath IsNot Nothing Then
+                System.IO.File.Delete(tempFilePath)
+                System.IO.File.Delete(tempBasePath)
+            End If
             cell.Value = selectedBarcodeType & ": " & processedValue
             cell.Font.Name = "Courier New"
             cell.Font.Size = 8
@@ -776,8 +785,9 @@ InsertFailed:
 
     ''' <summary>
     ''' Pixel sizes are converted to points at 0.75 (72/96), and column width in characters is
-    ''' approximated as points / 7. With 150 x 50 this gives 112.5 x 37.5 points. The row becomes
-    ''' 52.5, then rises to the 60 minimum, and the column becomes (112.5 + 10) / 7 = 17.5. QR codes
+    ''' approximated as points / 5.25 (a character is 7 pixels). With 150 x 50 this gives 112.5 x
+    ''' 37.5 points. The row becomes 52.5, then rises to the 60 minimum, and the column becomes
+    ''' (112.5 + 10) / 5.25 = 23.3, wide enough for the picture. QR codes
     ''' get a square cell of the larger side plus 20 and skip the minimums. The whole row and column
     ''' are resized, so neighbouring cells change too.
     ''' </summary>
@@ -792,13 +802,13 @@ InsertFailed:
 
         cell.EntireRow.RowHeight = pointHeight + paddingHeight
 
-        Dim columnChars As Double = (pointWidth + paddingWidth) / 7.0
+        Dim columnChars As Double = (pointWidth + paddingWidth) / 5.25
         cell.EntireColumn.ColumnWidth = columnChars
 
         If selectedBarcodeType = "QRCode" Then
             Dim dimension As Double = Math.Max(pointHeight, pointWidth) + 20
             cell.EntireRow.RowHeight = dimension
-            cell.EntireColumn.ColumnWidth = dimension / 7.0
+            cell.EntireColumn.ColumnWidth = dimension / 5.25
         End If
 
         If selectedBarcodeType <> "QRCode" Then
@@ -1013,8 +1023,8 @@ L0:
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
 
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
-        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True).Close()
         For Each c As System.Windows.Forms.Control In Me.Controls
             If TypeOf c Is System.Windows.Forms.GroupBox Then
                 For Each cb As System.Windows.Forms.ComboBox In c.Controls.OfType(Of System.Windows.Forms.ComboBox)()
@@ -1184,6 +1194,7 @@ L0:
                     End If
                 Next
             End If
+            RegKey.Close()
         End If
 
     End Sub
