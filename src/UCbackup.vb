@@ -9,7 +9,7 @@ Public Class UCbackup
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
         ' This creates the key on first run so that the open below succeeds.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\BCK")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\BCK").Close()
         Dim createNewSubkey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\BCK", True)
         If createNewSubkey IsNot Nothing Then
             ' Apply stores these flags as "True"/"False" strings, which are converted back here.
@@ -18,6 +18,7 @@ Public Class UCbackup
             roff.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\BCK", "BKUPOFF", True)
             ralwaysbackup.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\BCK", "BKUPALLALWAYS", False)
             rbackuponce.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\BCK", "BKUPONCEONLY", False)
+            createNewSubkey.Close()
         End If
         ' The destination is kept under a different key from the mode flags. A missing value
         ' compares equal to "", so the box is left unchanged.
@@ -43,28 +44,37 @@ Public Class UCbackup
 
             If txtBKdestination.Text <> "" Then
                 If System.IO.Directory.Exists(txtBKdestination.Text) = False Then
-                    MkDir(txtBKdestination.Text)
+                    Try
+                        MkDir(txtBKdestination.Text)
+                    Catch ex As Exception
+                        MsgBox(ex.Message, MsgBoxStyle.Exclamation, LocalizationService.T("Backup"))
+                        Exit Sub
+                    End Try
                 End If
 
 
             End If
             If rbackuponce.Checked = True Then
+                Try
                 ' A workbook that has never been saved has an empty Path, so nothing is copied.
                 If Globals.ThisAddIn.Application.ActiveWorkbook.Path <> "" Then
                     If txtBKdestination.Text <> "" Then
                         ' The name is the base name plus a timestamp, e.g. "Book1.xlsx" becomes
-                        ' "Book1 ddMMMyyyy hhmmss.xlsx".
-                        ft = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now(), "ddMMMyyyy hhmmss")
+                        ' "Book1 ddMMMyyyy HHmmss.xlsx".
+                        ft = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now(), "ddMMMyyyy HHmmss")
                         ' CopyFile copies the file as saved on disk, so edits not yet saved in the
                         ' open workbook are not in the backup. It does not overwrite, so a name
                         ' that already exists makes it throw.
                         My.Computer.FileSystem.CopyFile(Globals.ThisAddIn.Application.ActiveWorkbook.FullName, txtBKdestination.Text & "\" & ft & IO.Path.GetExtension(Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
                     Else
-                        ft = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now(), "ddMMMyyyy hhmmss")
+                        ft = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now(), "ddMMMyyyy HHmmss")
                         ' With no destination set, the copy goes into the workbook's own folder.
                         My.Computer.FileSystem.CopyFile(Globals.ThisAddIn.Application.ActiveWorkbook.FullName, Globals.ThisAddIn.Application.ActiveWorkbook.Path & "\" & ft & IO.Path.GetExtension(Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
                     End If
                 End If
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation, LocalizationService.T("Backup"))
+                End Try
             End If
         End If
     End Sub
