@@ -21,7 +21,7 @@ Public Class UCcalendar
             Dim checkcount As Int64
             Try
                 Dim checkrange = wsRw(xl.ActiveWindow.Selection.address)
-                checkcount = checkrange.Rows.Count * checkrange.Columns.Count
+                checkcount = CLng(checkrange.Rows.Count) * CLng(checkrange.Columns.Count)
             Catch : End Try
             If checkcount > 5000000 Then
                 MsgBox(LocalizationService.T("-You selected a huge range, Please select a smaller range."),
@@ -202,6 +202,7 @@ Public Class UCcalendar
 
         End If
 
+        If key IsNot Nothing Then key.Close()
         txtformat.Text = v_dateformat
         ' get1 reads txtformat again through the TextBox branch, after the default above.
         get1()
@@ -284,6 +285,7 @@ Public Class UCcalendar
 
             End If
         End If
+        If key IsNot Nothing Then key.Close()
     End Sub
 
     Private Sub UCcalendar_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
@@ -312,7 +314,7 @@ Public Class UCcalendar
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
         For Each ctl As Control In Me.Controls
@@ -375,6 +377,7 @@ Public Class UCcalendar
 
         Next
 
+        If key IsNot Nothing Then key.Close()
 
     End Sub
 
@@ -385,7 +388,6 @@ Public Class UCcalendar
         Me.txtformat.Text = "yyyy-MMM-dd"
         v_dateformat = "yyyy-MMM-dd"
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "txtformat", "yyyy-MMM-dd")
-        v_dateformat = "dd-MMM-yyyy"
 
     End Sub
 End Class
