@@ -331,6 +331,7 @@ Public Class UCchangecase
                     End If
                 Next
             End If
+            rk.Close()
         End If
     End Sub
 
@@ -349,8 +350,9 @@ Public Class UCchangecase
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        rk.Close()
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is GroupBox Then
                 For Each cb As CheckBox In ctl.Controls.OfType (Of CheckBox)()
