@@ -56,10 +56,10 @@ Public Class UCchars_numbers
     ''' <summary>
     ''' Removes everything except digits, whitespace, the decimal mark and "/". The lookahead keeps
     ''' a "-" only at the very start and only before a digit, so "-12.5 kg" gives "-12.5" after the
-    ''' trim, while "abc-5" gives "5". A decimal mark or "/" without a digit on both sides is
-    ''' removed too.
+    ''' trim, while "abc-5" gives "5". A decimal mark with no digit after it, and a "/" without a
+    ''' digit on both sides, are removed too.
     ''' </summary>
-    Dim regex_remove_non_numeric As Regex = New Regex("(?!^-\d)[^\d\s" & DecimalMarkPattern() & "/]|(?<!\d)" & DecimalMarkPattern() & "(?!\d)|(?<!\d)/|/(?!\d)")
+    Dim regex_remove_non_numeric As Regex = New Regex("(?!^-\d)[^\d\s" & DecimalMarkPattern() & "/]|" & DecimalMarkPattern() & "(?!\d)|(?<!\d)/|/(?!\d)")
     ''' <summary>
     ''' Keeps letters, combining marks and the plain space only. Line breaks are turned into spaces
     ''' first (see oneCell) so that words on separate lines stay apart.
@@ -68,7 +68,7 @@ Public Class UCchars_numbers
     ''' <summary>
     ''' Same rules as Non-numeric, but letters are also kept and "/" is always removed.
     ''' </summary>
-    Dim regex_remove_non_alpha_numeric As Regex = New Regex("(?!^-\d)[^\p{L}\p{M}\p{Nd}\s" & DecimalMarkPattern() & "]|(?<!\d)" & DecimalMarkPattern() & "(?!\d)")
+    Dim regex_remove_non_alpha_numeric As Regex = New Regex("(?!^-\d)[^\p{L}\p{M}\p{Nd}\s" & DecimalMarkPattern() & "]|" & DecimalMarkPattern() & "(?!\d)")
     ''' <summary>
     ''' \p{Cc} also covers CR, LF and tab. oneCell turns those into spaces before this runs, so they
     ''' are never deleted outright.
@@ -623,6 +623,7 @@ Public Class UCchars_numbers
                     End If
                 Next
             End If
+            rk.Close()
         End If
     End Sub
 
@@ -635,7 +636,7 @@ Public Class UCchars_numbers
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rk As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is GroupBox Then
@@ -689,6 +690,7 @@ Public Class UCchars_numbers
                 Next
             End If
         Next
+        rk.Close()
     End Sub
 
     ''' <summary>
