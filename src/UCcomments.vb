@@ -1009,6 +1009,7 @@ Public Class UCcomments
                 Next
 
             End If
+            regkey1.Close()
         End If
 
     End Sub
@@ -1059,8 +1060,8 @@ Public Class UCcomments
 
         ' Values are written under the names get1 reads: this control's Name followed by the
         ' child's Name. Booleans are stored as text.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
-        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True).Close()
 
         For Each control As Control In Me.Controls
 
