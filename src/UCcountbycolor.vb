@@ -226,6 +226,7 @@ Public Class UCcountbycolor
         regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
         If Not regKey Is Nothing Then
+            regKey.Close()
             ' Settings are restored only when the settings key exists.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "ccolormethod", True) = "" Then
                 ccolormethod.SelectedIndex = 0
@@ -741,9 +742,10 @@ Public Class UCcountbycolor
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim registerKey As Microsoft.Win32.RegistryKey
         registerKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        registerKey.Close()
         For Each ctl As Control In Controls
             ' Process GroupBoxes.
             If TypeOf ctl Is GroupBox Then
