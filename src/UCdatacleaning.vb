@@ -357,8 +357,9 @@ Public Class UCdatacleaning
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         '----Creating subkeys in the HKEY_CURRENT_USER registry key----
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If reg IsNot Nothing Then reg.Close()
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is GroupBox Then
                 '----Save checkbox state into registry----
