@@ -277,9 +277,10 @@ Public Class UCdelete_columns
         If at Is Nothing Then Return
 
         Dim sv As String = If(specificValue, "")
-        Dim accA As New Dictionary(Of Integer, ColAgg)() : Dim tc As Long = 0
+        Dim accA As New Dictionary(Of Integer, ColAgg)() : Dim tc As Long = 0 : Dim hdrRow As Long = 0
         Try
             ' tc stays 0 if the count fails, and ShowProgress then shows nothing.
+            hdrRow = at.Row
             tc = at.Cells.Count
         Catch
         End Try
@@ -294,12 +295,15 @@ Public Class UCdelete_columns
                 ScanKeyboard("") : If get_out Then Exit For
                 Dim rc As Long = area.Rows.Count, cc As Long = area.Columns.Count
                 Dim co0 As Long = area.Column
+                Dim ro0 As Long = area.Row
                 Dim v As Object = Nothing
                 Try
                     ' One COM read per area gives a 1-based 2-D array; a one-cell area gives a
                     ' scalar instead, which oneCell handles.
                     v = area.Value
-                Catch
+                Catch ex As Exception
+                    MsgBox(LocalizationService.T("Error:") & ex.Message, MsgBoxStyle.Critical, LocalizationService.T("Delete columns"))
+                    get_out = True : Exit For
                 End Try
                 Dim oneCell As Boolean = (rc * cc = 1)
                 For dc As Long = 1 To cc
@@ -323,10 +327,14 @@ Public Class UCdelete_columns
                             End Try
                         End If
                         ' Nothing and DBNull read as "", so a blank cell sets HasEmpty and any
-                        ' other cell adds to NonBlank. The match compares text forms, so a number
-                        ' 5 matches the text "5".
+                        ' other cell, except the header row with the header option, adds to
+                        ' NonBlank. The match compares text forms, so a number 5 matches the text "5".
                         Dim sv2 As String = CellStr(vr)
-                        If sv2 = "" Then g.HasEmpty = True Else g.NonBlank += 1
+                        If sv2 = "" Then
+                            g.HasEmpty = True
+                        ElseIf Not (flagHeader > 0 AndAlso ro0 + dr - 1 = hdrRow) Then
+                            g.NonBlank += 1
+                        End If
                         If sv2 = sv Then g.HasMatch = True
                         ln += 1
                     Next
@@ -347,9 +355,9 @@ Public Class UCdelete_columns
         For Each kvp As KeyValuePair(Of Integer, ColAgg) In accA
             Dim match As Boolean = False
             Select Case mode
-                ' With the header option, NonBlank <= 1, so a column with one non-blank cell in
-                ' any scanned row still counts as empty.
-                Case ColPredicate.Empty : match = (kvp.Value.NonBlank <= flagHeader)
+                ' With the header option, the header row is not counted in NonBlank, so a column
+                ' whose only non-blank cell is its header still counts as empty.
+                Case ColPredicate.Empty : match = (kvp.Value.NonBlank = 0)
                 Case ColPredicate.AtLeastOneEmpty : match = kvp.Value.HasEmpty
                 Case ColPredicate.SpecifiedValue : match = kvp.Value.HasMatch
             End Select
@@ -385,7 +393,7 @@ Public Class UCdelete_columns
         Dim seen As New HashSet(Of Integer)()
         Dim tc As Long = 0
         Try
-            tc = at.Columns.Count
+            For Each ar As Excel.Range In at.Areas : tc += ar.Columns.Count : Next
         Catch
         End Try
         Dim st As ExcelState = HardenExcel(xl) : get_out = False
@@ -640,6 +648,7 @@ Public Class UCdelete_columns
                     End If
                 Next
             End If
+            startKey.Close()
         End If
 
 
@@ -781,6 +790,8 @@ Public Class UCdelete_columns
                 Next
             End If
         Next
+        result.Close()
+        startKey.Close()
     End Sub
 
     ''' <summary>
