@@ -123,6 +123,7 @@ Public Class UCexportsheets
 
             End If
 
+            key1.Close()
         End If
 
     End Sub
@@ -135,6 +136,9 @@ Public Class UCexportsheets
 
         Dim thefile As String
         Dim thefileformat As Long
+        Dim exportFailed As Boolean = False
+        Dim prevEvents As Boolean
+        Dim prevCalc As Excel.XlCalculation
         On Error Resume Next
         ' The list is a DropDownList, so Text is empty only when no item is selected.
         If cfileformat.Text = "" Then
@@ -154,8 +158,10 @@ Public Class UCexportsheets
 
                 With Globals.ThisAddIn.Application
                     ' Events are turned off and calculation set to manual for the copy loop. They
-                    ' are switched back on after the loop, so both stay in this state until the
+                    ' are restored to their previous settings after the loop, so both stay in this state until the
                     ' export finishes.
+                    prevEvents = .EnableEvents
+                    prevCalc = .Calculation
                     .EnableEvents = False
                     .Calculation = Excel.XlCalculation.xlCalculationManual
                 End With
@@ -180,6 +186,14 @@ Public Class UCexportsheets
 
                 If (Not System.IO.Directory.Exists(path)) Then
                     MkDir(path)
+                    If (Not System.IO.Directory.Exists(path)) Then
+                        MsgBox(LocalizationService.T("Cannot create the folder ") & path, vbCritical, LocalizationService.T("Export worksheets"))
+                        With Globals.ThisAddIn.Application
+                            .EnableEvents = prevEvents
+                            .Calculation = prevCalc
+                        End With
+                        Exit Sub
+                    End If
                 End If
 
                 For x As Integer = 0 To cklsheets.CheckedItems.Count - 1
@@ -237,7 +251,9 @@ Public Class UCexportsheets
                                 ' The copy holds only the exported sheet, so Sheets(1).Name is
                                 ' that sheet's name. Cases 5 and 6 both write ".txt", so exporting
                                 ' the same sheet in both formats targets the same file name.
+                                Err.Clear()
                                 .SaveAs(path & "\" & .Sheets(1).Name & thefile, thefileformat)
+                                If Err.Number <> 0 Then exportFailed = True
                                 .Close()
 
                                 ' After a SaveAs, this skips the PDF block below so the same
@@ -247,7 +263,9 @@ PDF:
                                 Dim xlTypePDF As Excel.XlFixedFormatType = Excel.XlFixedFormatType.xlTypePDF
                                 ' IgnorePrintAreas:=True exports the whole sheet rather than any
                                 ' print area set on it. From:=1 starts at the first page.
+                                Err.Clear()
                                 newwb.ExportAsFixedFormat(Type:=xlTypePDF, Filename:=path & "\" & newwb.Sheets(1).Name & thefile, Quality:=Excel.XlFixedFormatQuality.xlQualityStandard, IncludeDocProperties:=True, IgnorePrintAreas:=True, From:=1, OpenAfterPublish:=False)
+                                If Err.Number <> 0 Then exportFailed = True
                                 ' Close(False) discards the temporary copy without a save prompt.
                                 ' Only the PDF file remains.
                                 newwb.Close(False)
@@ -257,17 +275,20 @@ PDF:
                     End If
                 Next
 
-                ' The message is shown only when the folder is not opened. Either way, path is the
+                ' The message is shown only when the folder is not opened, or when a sheet could not
+                ' be written. Either way, path is the
                 ' workbook subfolder, not the chosen parent folder.
-                If chkopenfolder.Checked = False Then
+                If exportFailed Then
+                    MsgBox(LocalizationService.T("Some sheets could not be exported to ") & path, MsgBoxStyle.Critical, LocalizationService.T("Export worksheets"))
+                ElseIf chkopenfolder.Checked = False Then
                     MsgBox(LocalizationService.T("You can find the files in ") & path, MsgBoxStyle.Information, LocalizationService.T("Export worksheets"))
                 Else
                     System.Diagnostics.Process.Start(path)
                 End If
 
                 With Globals.ThisAddIn.Application
-                    .EnableEvents = True
-                    .Calculation = Excel.XlCalculation.xlCalculationAutomatic
+                    .EnableEvents = prevEvents
+                    .Calculation = prevCalc
                 End With
 
             End If
@@ -311,7 +332,7 @@ PDF:
         On Error Resume Next
         ' CreateSubKey makes sure the DDF key exists before values are written. SetValue below
         ' writes by full path and does not use the key variable.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
 
         Dim key As Microsoft.Win32.RegistryKey
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -413,6 +434,7 @@ PDF:
 
             End If
         Next
+        key.Close()
     End Sub
 
     Private Sub ResetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResetToolStripMenuItem.Click
@@ -468,7 +490,7 @@ PDF:
         cklsheets.Items.Clear()
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
 
-        For InxSheet As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+        For InxSheet As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             cklsheets.Items.Add(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(InxSheet).Name)
             Dim state = CheckState.Checked
             cklsheets.SetItemCheckState((InxSheet - 1), state)
