@@ -350,13 +350,12 @@ Public Class UCextracttext
             ' number skips duplicates.
             If (Not dupes) Or (dupes And InStr(1, delim2 & extr & delim2, delim2 & this & delim2) = 0) Then
                 pos2 += 1
-                If pos = 0 Then
-                    extr = extr & delim2 & this
-                    delim2 = delim
-                ElseIf pos2 = pos Then
+                If pos2 = pos Then
                     extr = this
                     Exit Do
                 End If
+                extr = extr & delim2 & this
+                delim2 = delim
             End If
             first = last + Len(strbetween2)
         Loop
@@ -421,11 +420,11 @@ L0:
             txtBetween1.Enabled = False
             txtBetween2.Enabled = False
             chkOccurrence.Enabled = False
-            If Not chkOccurrence.Checked Then
+            If chkOccurrence.Checked Then
                 UDOccurrence.Enabled = False
             End If
             chkExractDelimeter.Enabled = False
-            If Not chkExractDelimeter.Checked Then
+            If chkExractDelimeter.Checked Then
                 txtExractDelimeter.Enabled = False
             End If
             chkIgnoreDuplicates.Enabled = False
@@ -527,6 +526,7 @@ L0:
                     End If
                 Next c
             End If
+            rkOpened.Close()
         End If
     End Sub
     Private Sub btnselect2_Click(sender As Object, e As EventArgs) Handles btnselect.Click
@@ -560,9 +560,10 @@ L0:
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rkOpened As Microsoft.Win32.RegistryKey
         rkOpened = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If Not rkOpened Is Nothing Then rkOpened.Close()
         For Each c As System.Windows.Forms.Control In Me.Controls
             If TypeOf (c) Is System.Windows.Forms.GroupBox Then
                 Dim gb As System.Windows.Forms.GroupBox = c
