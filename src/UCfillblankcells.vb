@@ -49,6 +49,7 @@ Public Class UCfillblankcells
         Dim key As RegistryKey
         key = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not key Is Nothing Then
+            key.Close()
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "rBasedonValues", True) = "" Then
                 Me.rBasedonValues.Checked = True
                 Me.rDown.Checked = True
@@ -118,8 +119,9 @@ Public Class UCfillblankcells
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If Not key Is Nothing Then key.Close()
 
         For Each c As Control In Me.Controls
             If TypeOf c Is GroupBox Then
@@ -320,7 +322,7 @@ Public Class UCfillblankcells
         ' The whole formula array is written in one call. Cells that were not filled get back
         ' their own formula text, so their contents do not change. Number formats are copied
         ' afterwards from each run's source cell, so filled cells look like the cell they copied.
-        Try : R.Formula = fmls : Catch : End Try
+        Try : R.Formula = fmls : Catch ex_ As Exception : MsgBox(LocalizationService.T("Error:") & ex_.Message, MsgBoxStyle.Critical, LocalizationService.T("Fill Blank Cells")) : Exit Sub : End Try
 
         For Each run As Tuple(Of Long, Long, String) In formatRuns
             Try
@@ -735,7 +737,7 @@ continue25:
 
         If Not unionR Is Nothing Then
             ' One write sets every blank cell at once.
-            Try : unionR.Value = StrTxtFixedValue : Catch : End Try
+            Try : unionR.Value = StrTxtFixedValue : Catch ex_ As Exception : MsgBox(LocalizationService.T("Error:") & ex_.Message, MsgBoxStyle.Critical, LocalizationService.T("Fill Blank Cells")) : End Try
         End If
     End Sub
 
