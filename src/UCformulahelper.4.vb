@@ -21,6 +21,7 @@ Partial Public Class UCformulahelper
         Else
 
             Dim rng As exc.Range
+            On Error GoTo err1
             ' Application.Range resolves a bare address against the active sheet, and an address
             ' with a sheet name against that sheet. The sheet and workbook names taken below come
             ' from wherever it resolved.
@@ -91,7 +92,7 @@ Partial Public Class UCformulahelper
                             ' arg3 are used as years: cells holding 2020 and 2021 count from the
                             ' first day of 2020 through the last day of 2021. The IsDate checks
                             ' read those addresses on the result cell's sheet.
-                            If IsDate(Globals.ThisAddIn.Application.Workbooks(Wb3).Worksheets(Ws3).Range(txtarg2.Text).Value) = True And IsDate(Globals.ThisAddIn.Application.Workbooks(Wb3).Worksheets(Ws3).Range(txtarg3.Text).Value) = True Then
+                            If range_check(txtarg2.Text) = True AndAlso range_check(txtarg3.Text) = True AndAlso IsDate(Globals.ThisAddIn.Application.Workbooks(Wb3).Worksheets(Ws3).Range(txtarg2.Text).Value) = True AndAlso IsDate(Globals.ThisAddIn.Application.Workbooks(Wb3).Worksheets(Ws3).Range(txtarg3.Text).Value) = True Then
                                 ' COUNTIFS criteria are text, so the operator is quoted and joined
                                 ' to the computed bound with &. The range is tested twice, once
                                 ' per bound, and both bounds must hold.
@@ -1080,7 +1081,7 @@ Partial Public Class UCformulahelper
 
                             ' The lower bound is arg3, and EOMONTH(arg3,0) is the last day of
                             ' arg3's month.
-                            form = "=SUMIFS(" & arg1 & "," & arg2 & "," & Chr(34) & ">=" & Chr(34) & "&" & arg3 & "," & arg2 & "," & Chr(34) & "<" & Chr(34) & "&EOMONTH(" & arg3 & ",0))"
+                            form = "=SUMIFS(" & arg1 & "," & arg2 & "," & Chr(34) & ">=" & Chr(34) & "&" & arg3 & "," & arg2 & "," & Chr(34) & "<=" & Chr(34) & "&EOMONTH(" & arg3 & ",0))"
                             rng(1, 1).Formula = form
                             Exit Sub
                         Case 73 ' SumProduct for month
