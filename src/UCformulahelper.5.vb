@@ -313,8 +313,8 @@ L0:
         On Error Resume Next
         ' Registry.SetValue also creates a missing key, so the settings are written even if this
         ' line fails.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
-        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True).Close()
 
         ' Only top-level controls and the direct children of a GroupBox are saved. Controls inside
         ' panels, or nested deeper in a GroupBox, are not saved.
