@@ -22,8 +22,11 @@ Public Class UCfunctions
     Private Sub txtsearch_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtsearch.TextChanged
         ListBox1.Items.Clear()
         ' The search text becomes part of a Like pattern, so typing *, ?, # or [ acts as a
-        ' wildcard, not as a literal character.
-        ListBox1.Items.AddRange(items.Where(Function(s) LCase(s) Like "*" & LCase(txtsearch.Text) & "*").ToArray)
+        ' wildcard, not as a literal character. An unmatched [ leaves the list empty.
+        Try
+            ListBox1.Items.AddRange(items.Where(Function(s) LCase(s) Like "*" & LCase(txtsearch.Text) & "*").ToArray)
+        Catch ex As ArgumentException
+        End Try
         lblcountformulas.Text = LocalizationService.T("functions: ") & ListBox1.Items.Count
     End Sub
     Private Sub UCfunctions_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
@@ -100,6 +103,7 @@ Public Class UCfunctions
                 txtarg3.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + txtarg3.Name, "")
                 txtarg4.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + txtarg4.Name, "")
             End If
+            key.Close()
         End If
 
     End Sub
@@ -573,7 +577,7 @@ Public Class UCfunctions
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         Dim key As Microsoft.Win32.RegistryKey
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
 
         key = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
@@ -628,6 +632,7 @@ Public Class UCfunctions
             End If
 
         Next
+        key.Close()
     End Sub
 
     Private Sub ResetToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ResetToolStripMenuItem.Click
