@@ -32,6 +32,10 @@ Public Class UCimportfilesnames
             Return
         End If
         If txtfolderpath.Text <> "" Then
+            If Not My.Computer.FileSystem.DirectoryExists(txtfolderpath.Text) Then
+                MsgBox(LocalizationService.T("Folder not found or cannot be read"), MsgBoxStyle.Critical, LocalizationService.T("Import Files Names"))
+                Return
+            End If
             ListFiles(txtfolderpath.Text)
         End If
     End Sub
@@ -154,6 +158,7 @@ Public Class UCimportfilesnames
         Dim rkApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If rkApp Is Nothing Then
         Else
+            rkApp.Close()
             ' An empty saved folder path counts as no saved settings, and every input is cleared.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + "txtfolderpath", True) = "" Then
                 txtfolderpath.Text = ""
@@ -229,8 +234,9 @@ Public Class UCimportfilesnames
     Private Sub RememberMySettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         ' The key is created first, because get1 restores nothing when the key cannot be opened.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rkApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        rkApp.Close()
 
         For Each c As Control In Me.Controls
             If TypeOf c Is GroupBox Then
