@@ -319,7 +319,7 @@ Public Class UCinsertbeforeafter
             For Each sstr In strArray
                 ' Positions count characters of the value before insertion. Any position larger
                 ' than that length is ignored, and 0 inserts at the front.
-                If IsNumeric(sstr) And sstr <= Len(new_value1) Then
+                If IsNumeric(sstr) AndAlso sstr <= Len(new_value1) Then
                     If reset1 = False Then
                         cellValue = Strings.Left(cellValue, sstr) & txtbefore.Text & Mid(cellValue, sstr + 1, Len(cellValue) - sstr)
                         reset1 = True
@@ -530,6 +530,7 @@ Public Class UCinsertbeforeafter
                 Next
             End If
         End If
+        If Not rkSaved Is Nothing Then rkSaved.Close()
     End Sub
 
     Private Sub UCinsertbeforeafter_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
@@ -545,7 +546,7 @@ Public Class UCinsertbeforeafter
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         ' Creating the key first means the next load finds it and reads the saved values.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rkSaved As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         For Each ctrl As Control In Me.Controls
             If TypeOf ctrl Is GroupBox Then
@@ -584,6 +585,7 @@ Public Class UCinsertbeforeafter
                 Next
             End If
         Next
+        If Not rkSaved Is Nothing Then rkSaved.Close()
     End Sub
 
     ''' <summary>
