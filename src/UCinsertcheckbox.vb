@@ -72,7 +72,7 @@ Public Class UCinsertcheckbox
         Label5.Visible = True
         Label5.Text = "Preparing..."
         Label5.Refresh()
-        ' The number of visible cells is the progress denominator in both modes.
+        ' The number of visible cells is the progress denominator in insert mode.
         saa3 = readyrng.Cells.Count
         If insertCheckboxes Then
             For Each rng In readyrng
@@ -89,10 +89,11 @@ Public Class UCinsertcheckbox
                     ' The checkbox takes the cell's position and size, so it covers the cell.
                     ck = ws.CheckBoxes.Add(rng.Left, rng.Top, rng.Width, rng.Height)
 
+                    Err.Clear()
                     ck.Text = rng.Value
                     ' The text moves into the caption rather than being copied. Delete mode writes
                     ' it back.
-                    rng.Value = Nothing
+                    If Err.Number = 0 Then rng.Value = Nothing
                     ssaa = ssaa + 1
 
                     ' The value is truncated to Integer. For example, 37 of 400 cells gives 9.25,
@@ -117,6 +118,7 @@ Public Class UCinsertcheckbox
         If deleteCheckboxes Then
             ' Every checkbox on the sheet is scanned, but only those whose top-left cell lies in
             ' the visible selection are turned back into text.
+            saa3 = ws.CheckBoxes.Count
             For Each ck In ws.CheckBoxes
                 ScanKeyboard("")
                 If Not out Then 'No cancel request
@@ -279,6 +281,7 @@ Public Class UCinsertcheckbox
                 Next
             End If
         End If
+        If Not rkApp Is Nothing Then rkApp.Close()
     End Sub
 
     Private Sub UCinsertcheckbox_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
@@ -295,7 +298,9 @@ Public Class UCinsertcheckbox
         Dim rkApp As Microsoft.Win32.RegistryKey
         ' Creating the key here is what lets get1 find it on the next load.
         rkApp = My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        If Not rkApp Is Nothing Then rkApp.Close()
         rkApp = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If Not rkApp Is Nothing Then rkApp.Close()
 
         Dim ctrl As Control
 
