@@ -222,6 +222,7 @@ Public Class UCinsertempty
                     End If
                 Next
             End If
+            key.Close()
         End If
     End Sub
 
@@ -243,10 +244,11 @@ Public Class UCinsertempty
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         ' Creates the key first so the writes below have a target on first use.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim key As Microsoft.Win32.RegistryKey
         Dim keyPath = "Software\Symetra\Dose for Excel\Settings\DDF"
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(keyPath, True)
+        key.Close()
         For Each c As Control In Me.Controls
             If TypeOf c Is GroupBox Then
                 For Each a As CheckBox In c.Controls.OfType(Of CheckBox)
