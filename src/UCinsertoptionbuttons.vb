@@ -66,8 +66,13 @@ Public Class UCinsertoptionbuttons
         Dim cells As Long
 
         pickedrange = Nothing
-        ' Only visible cells get buttons, and only those count toward progress.
-        pickedrange = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        ' Only visible cells get buttons, and only those count toward progress. A single cell is
+        ' taken as it is, since SpecialCells on one cell searches the whole used range.
+        If ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address).Cells.Count = 1 Then
+            pickedrange = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
+        Else
+            pickedrange = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        End If
         ' Columns are autofitted before any button is placed, so each button is sized to the
         ' widened cell.
         pickedrange.Columns.AutoFit()
@@ -264,6 +269,7 @@ Public Class UCinsertoptionbuttons
 
             End If
 
+            oKey.Close()
         End If
     End Sub
 
@@ -282,7 +288,7 @@ Public Class UCinsertoptionbuttons
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
 
         Dim oKey As Microsoft.Win32.RegistryKey
         oKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -335,6 +341,7 @@ Public Class UCinsertoptionbuttons
 
         Next
 
+        oKey.Close()
     End Sub
 
     ''' <summary>
