@@ -207,6 +207,7 @@ Public Class UCinserttitlerows
 
                 Next ctrl
             End If
+            currentKey1.Close()
         End If
 
 
@@ -237,7 +238,7 @@ Public Class UCinserttitlerows
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
 
         Dim currentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
@@ -284,6 +285,7 @@ Public Class UCinserttitlerows
                 Next ND
             End If
         Next ctrl
+        currentKey.Close()
 
 
     End Sub
@@ -473,6 +475,7 @@ Error_Handling:
                     ' shift down by titleRows.
                     rowsToInsert.Insert()
                 Catch
+                    Exit For
                 End Try
 
                 Try

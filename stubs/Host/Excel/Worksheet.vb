@@ -342,6 +342,17 @@ Namespace Microsoft.Office.Interop.Excel
         ' Inserts (or deletes) the cells of band, shifting the rest down/up (vertical) or right/left.
         Friend Sub ShiftCells(band As Area, vertical As Boolean, insert As Boolean)
             Dim n = If(vertical, band.Rows, band.Cols)
+            If insert Then
+                ' Excel refuses an insert that would push nonblank cells off the sheet.
+                For Each kv In Store_
+                    Dim p = KeyPos(kv.Key)
+                    Dim inLane = If(vertical, p(1) >= band.C1 AndAlso p(1) <= band.C2, p(0) >= band.R1 AndAlso p(0) <= band.R2)
+                    Dim pos = If(vertical, p(0), p(1))
+                    If inLane AndAlso pos >= If(vertical, band.R1, band.C1) AndAlso pos + n > If(vertical, A1.MaxRows, A1.MaxCols) AndAlso kv.Value.HasContent Then
+                        Throw XlErr.Fail("To prevent possible loss of data, Microsoft Excel cannot shift nonblank cells off of the worksheet.")
+                    End If
+                Next
+            End If
             Dim moved As New List(Of KeyValuePair(Of Long, CellData))
             For Each kv In Store_.ToList()
                 Dim p = KeyPos(kv.Key)
