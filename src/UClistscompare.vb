@@ -66,10 +66,10 @@ Public Class UClistscompare
         Label5.Text = "Preparing..."
         Label5.Refresh()
         ' Intersecting with the used range keeps a whole-column selection from scanning a million
-        ' rows. SpecialCells then drops hidden and filtered rows. Wb1 and Ws1 are set only by
-        ' btnselect1_Click, so they must be filled before Apply is pressed.
-        rg1 = Globals.ThisAddIn.Application.Intersect(rng1, Globals.ThisAddIn.Application.Workbooks(Wb1).Worksheets(Ws1).UsedRange).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
-        rg2 = Globals.ThisAddIn.Application.Intersect(rng2, Globals.ThisAddIn.Application.Workbooks(Wb2).Worksheets(Ws2).UsedRange).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        ' rows. SpecialCells then drops hidden and filtered rows. The used range is taken from
+        ' the sheet that each list is on.
+        rg1 = Globals.ThisAddIn.Application.Intersect(rng1, rng1.Worksheet.UsedRange).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        rg2 = Globals.ThisAddIn.Application.Intersect(rng2, rng2.Worksheet.UsedRange).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
 
         count2 = 0 'reset the progress checker variables
         count = 0
@@ -88,10 +88,9 @@ Public Class UClistscompare
         i2 = CLng(rg2.Cells.Count)
         ' n is the number of cells per percent across both passes. For example, with 300 cells in
         ' list 1 and 500 in list 2, n = 8, and after 400 cells ctr2 / n gives 50 %.
-        n = CLng((i1 + i2) / 100)
-        ' x holds the visible values of list 2 in scan order and is sized i2 + 1, so the last slot
-        ' stays Nothing.
-        ReDim Preserve x(i2)
+        n = Math.Max(1L, CLng((i1 + i2) / 100))
+        ' x holds the visible values of list 2 in scan order, one slot per cell.
+        ReDim Preserve x(i2 - 1)
         ' The colour is read once, before the loops. ToOle converts it to the OLE colour value
         ' that Interior.Color expects.
         Dim copy As Color = txtupdatecolor.BackColor
@@ -266,6 +265,7 @@ GFinal:
                 Next
 
             End If
+            rkey.Close()
         End If
     End Sub
 
@@ -288,7 +288,7 @@ GFinal:
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         ' Makes sure the settings key exists before values are written to it.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rkey As Microsoft.Win32.RegistryKey
         rkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         Dim c As Control
@@ -319,6 +319,7 @@ GFinal:
                 Next
             End If
         Next
+        rkey.Close()
 
     End Sub
 
