@@ -466,6 +466,7 @@ Public Class UCmerge
                     End If
                 Next
             End If
+            DFETrg.Close()
         End If
     End Sub
 
@@ -504,8 +505,9 @@ Public Class UCmerge
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim DFETrg As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If DFETrg IsNot Nothing Then DFETrg.Close()
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is GroupBox Then
                 For Each combo As ComboBox In ctl.Controls.OfType(Of ComboBox)()
