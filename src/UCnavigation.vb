@@ -266,7 +266,7 @@ Public Class UCnavigation
                             ' GoTo A leaves both loops at the first chart, since one is enough to
                             ' list the workbook. The name check comes before the scan, so a
                             ' workbook already listed is not scanned again from later windows.
-                            For Each objWS As Microsoft.Office.Interop.Excel.Worksheet In objBK.Sheets
+                            For Each objWS As Microsoft.Office.Interop.Excel.Worksheet In objBK.Worksheets
                                 For Each objchart As Microsoft.Office.Interop.Excel.ChartObject In CType(objWS, Microsoft.Office.Interop.Excel._Worksheet).ChartObjects
                                     lngRet1 = 1
                                     GoTo A
@@ -320,7 +320,7 @@ A:
                         lngRet1 = 0
                         If (Not lstWorkBooks.Contains(objBK.Name)) Then
                             ' GoTo A leaves both loops at the first pivot table found.
-                            For Each objWS As Microsoft.Office.Interop.Excel.Worksheet In objBK.Sheets
+                            For Each objWS As Microsoft.Office.Interop.Excel.Worksheet In objBK.Worksheets
                                 For Each objpivottables As Microsoft.Office.Interop.Excel.PivotTable In CType(objWS, Microsoft.Office.Interop.Excel._Worksheet).PivotTables
                                     lngRet1 = 1
                                     GoTo A
@@ -373,7 +373,7 @@ A:
                         lngRet1 = 0
                         If (Not lstWorkBooks.Contains(objBK.Name)) Then
                             ' GoTo A leaves both loops at the first picture found.
-                            For Each objWS As Microsoft.Office.Interop.Excel.Worksheet In objBK.Sheets
+                            For Each objWS As Microsoft.Office.Interop.Excel.Worksheet In objBK.Worksheets
                                 For Each objpictures In CType(objWS, Microsoft.Office.Interop.Excel._Worksheet).Pictures
                                     lngRet1 = 1
                                     GoTo A
