@@ -170,6 +170,7 @@ Public Class UCremovebyposition
                     End If
                 Next c
             End If
+            rkApp.Close()
         End If
     End Sub
 
@@ -182,8 +183,9 @@ Public Class UCremovebyposition
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         ' The key is created first so that saving also works on the first run.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rkApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        rkApp.Close()
 
         Dim c As Control
         For Each c In Controls
