@@ -23,8 +23,8 @@ Public Class UCremovespaces
     End Sub
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF")
-        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF").Close()
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True).Close()
         For Each c As Control In Me.Controls
             If TypeOf c Is GroupBox Then
                 For Each ch As CheckBox In c.Controls.OfType(Of CheckBox)()
@@ -429,6 +429,7 @@ Public Class UCremovespaces
                 Next
             End If
         End If
+        If Not Registry Is Nothing Then Registry.Close()
     End Sub
     Private Sub UCremovespaces_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
         'July 21
