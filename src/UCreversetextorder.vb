@@ -30,6 +30,7 @@ Public Class UCreversetextorder
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
         If Not key Is Nothing Then
+            key.Close()
 
             ' When the stored rNothing value compares equal to an empty string, defaults are
             ' applied and no other value is read.
@@ -216,9 +217,10 @@ Public Class UCreversetextorder
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         '************remember the settings begin************
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim key As Microsoft.Win32.RegistryKey
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        key.Close()
         Dim c As Control
         For Each c In Me.Controls
             If TypeOf c Is GroupBox Then
