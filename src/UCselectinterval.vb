@@ -25,6 +25,7 @@ Public Class UCselectinterval
         On Error Resume Next
         Dim folder As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If folder IsNot Nothing Then
+            folder.Close()
             ' When no value is stored for the rows radio button, the defaults below are applied
             ' instead of reading the other controls.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Name & "chkrows", True) = "" Then
@@ -134,8 +135,9 @@ Public Class UCselectinterval
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim folder As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        folder.Close()
         For Each chk As Control In Controls
             If TypeOf chk Is GroupBox Then
                 For Each cba As CheckBox In chk.Controls.OfType(Of CheckBox)
@@ -423,7 +425,7 @@ Public Class UCselectinterval
         ' Blank or non-numeric text goes back to "1", which is the control's minimum.
         If Not IsNumeric(UDinterval.Text) Or UDinterval.Text = vbNullString Then UDinterval.Text = "1"
     End Sub
-    Private Sub UDrows_MarginChanged(sender As Object, e As System.EventArgs) Handles UDrows.MarginChanged
+    Private Sub UDrows_MarginChanged(sender As Object, e As System.EventArgs) Handles UDrows.LostFocus
         On Error Resume Next
         If Not IsNumeric(UDrows.Text) Or UDrows.Text = vbNullString Then UDrows.Text = "1"
     End Sub
