@@ -300,17 +300,19 @@ Public Class UCselectspecificcells
             ' --- (5) Single-pass scan building A1 addresses in chunks.
             UpdateLabel("Scanning cells...")
 
-            ' Read all values once.
+            ' Read each area's values once.
             Dim vals As Object = Nothing
-            Try : vals = res1.Value : Catch : End Try
 
-            Dim nRows As Long = res1.Rows.Count
-            Dim nCols As Long = res1.Columns.Count
+            Dim nRows As Long = 0
+            Dim nCols As Long = 0
             ' Block offsets are 1-based, so in a block starting at C5 the cell at rOff 3, cOff 2
             ' maps to worksheet row 7, column 4.
-            Dim firstRow As Long = res1.Row      ' worksheet row of the top-left cell
-            Dim firstCol As Long = res1.Column   ' worksheet column of the left cell
-            Dim total As Long = nRows * nCols
+            Dim firstRow As Long = 0      ' worksheet row of the top-left cell
+            Dim firstCol As Long = 0   ' worksheet column of the left cell
+            Dim total As Long = 0
+            For Each ar As Excel.Range In res1.Areas
+                total += CLng(ar.Rows.Count) * ar.Columns.Count
+            Next
 
             ' Chunking state: matched addresses are buffered and merged into
             ' the union range whenever the buffer exceeds about 4000 chars.
@@ -327,7 +329,14 @@ Public Class UCselectspecificcells
             Dim runStart As Long = 0    ' first worksheet row of the open run
             Dim runEnd As Long = 0      ' last worksheet row of the open run
 
-            ' Single pass over the selected block.
+            ' Single pass over each selected block.
+            For Each area As Excel.Range In res1.Areas
+            vals = Nothing
+            Try : vals = area.Value : Catch : End Try
+            nRows = area.Rows.Count
+            nCols = area.Columns.Count
+            firstRow = area.Row
+            firstCol = area.Column
             For rOff As Long = 1 To nRows
                 ' ESC-cancel check.
                 mprocedures.ScanKeyboard("")
@@ -339,7 +348,7 @@ Public Class UCselectspecificcells
                     Dim v As Object
                     ' A one-cell range returns its value as a scalar, not as a 1-based 2-D array.
                     ' If reading Value failed, vals is Nothing and every cell is treated as empty.
-                    If total = 1 Then
+                    If nRows * nCols = 1 Then
                         v = vals
                     Else
                         Try
@@ -393,6 +402,8 @@ Public Class UCselectspecificcells
                 Next
                 ' Progress is updated once per block row, not once per cell.
                 ShowProgress(cells_done, total, last_done)
+            Next
+            If mprocedures.get_out Then Exit For
             Next
             ' Close the open run and flush any remaining buffered addresses.
             EmitRun(addrChunk, runCol, runStart, runEnd)
@@ -497,7 +508,7 @@ Public Class UCselectspecificcells
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         ' A failed write is skipped, and the remaining values are still written.
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "chkCaseSensitive", chkCaseSensitive.Checked)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "chkSelectEntireRow", chkSelectEntireRow.Checked)
         ' Criterion values past the new count, left from an earlier and longer save, stay in the
@@ -637,9 +648,10 @@ Public Class UCselectspecificcells
     Private Function CompareNumeric(cellValue As Object, criterionText As String, mode As Integer) As Boolean
         Try
             ' IsNumeric also accepts numeric text, so a cell holding the text "12" compares as 12.
+            ' An error cell, whose value arrives as an Integer code, never matches.
             ' An unparsable criterion, or a value beyond the Decimal range, throws into the Catch
             ' and yields False.
-            If Not IsNumeric(cellValue) Then Return False
+            If Not IsNumeric(cellValue) OrElse TypeOf cellValue Is Integer Then Return False
             Dim a As Decimal = CType(cellValue, Decimal)
             Dim b As Decimal = CDec(criterionText)
             Select Case mode
