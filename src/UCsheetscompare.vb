@@ -277,7 +277,7 @@ Public Class UCsheetscompare
       d.Vals = xlUsed.Value
       ' Needs at least two non-empty cells, e.g. a header and one value. Otherwise the sheet
       ' counts as empty.
-      d.Ok = (CLng(xl.WorksheetFunction.CountA(xlUsed)) > 1)
+      d.Ok = (CLng(If(isExternal, CObj(helper), xl).WorksheetFunction.CountA(xlUsed)) > 1)
 
     Catch
       d.Ok = False
@@ -601,11 +601,10 @@ Public Class UCsheetscompare
 
   Private Sub AddChangeRule(ByVal rng As Object, ByVal firstRow As Integer, ByVal kind As String, ByVal oleColor As Integer)
     Try
-      ' The row is relative and the column absolute, so each cell of column B tests its own row.
-      ' With firstRow 5, cell B9 evaluates =$B9="Added".
-      Dim f1 As String = "=$B" & firstRow.ToString() & "=""" & kind & """"
-      ' Type 2 is an expression-based rule (xlExpression).
-      Dim cond As Object = rng.FormatConditions.Add(Type:=2, Formula1:=f1)
+      ' Each cell of column B compares its own value with the kind, e.g. ="Added".
+      Dim f1 As String = "=""" & kind & """"
+      ' Type 1 is a cell-value rule (xlCellValue); operator 3 is xlEqual.
+      Dim cond As Object = rng.FormatConditions.Add(Type:=1, Operator:=3, Formula1:=f1)
       cond.Interior.Color = oleColor
     Catch
     End Try
@@ -813,6 +812,8 @@ Public Class UCsheetscompare
                "align=left x:publishsource=")
 
     xlw.Close(False)
+    xlapp.Quit()
+    ReleaseComObject(xlapp)
 
     Kill(thefile)
 
@@ -913,6 +914,7 @@ Public Class UCsheetscompare
           End If
         Next
       End If
+      reg1.Close()
     End If
   End Sub
 
@@ -997,7 +999,7 @@ Public Class UCsheetscompare
       btnoldbrowse.Tag = ""
       coldsheet.Items.Clear()
       coldsheet.Text = ""
-      For k = 0 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count - 1
+      For k = 0 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count - 1
         coldsheet.Items.Add(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(k + 1).Name)
       Next
     End If
@@ -1017,7 +1019,7 @@ Public Class UCsheetscompare
       btnnewbrowse.Tag = ""
       cnewsheet.Items.Clear()
       cnewsheet.Text = ""
-      For k = 0 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count - 1
+      For k = 0 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count - 1
         cnewsheet.Items.Add(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(k + 1).Name)
       Next
     End If
@@ -1149,6 +1151,7 @@ Public Class UCsheetscompare
       txtnewcolor.BackColor = ColorDialog1.Color
     End If
     Dim reg1 As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\CS", True)
+    If reg1 IsNot Nothing Then reg1.Close()
 
     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CS", "NC", txtnewcolor.BackColor.Name)
     cs_nc_highlightcolor = txtnewcolor.BackColor.Name
@@ -1165,6 +1168,7 @@ Public Class UCsheetscompare
       txtremovedcolor.BackColor = ColorDialog1.Color
     End If
     Dim reg1 As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\CS", True)
+    If reg1 IsNot Nothing Then reg1.Close()
     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CS", "RC", txtremovedcolor.BackColor.Name)
     cs_rc_highlightcolor = txtremovedcolor.BackColor.Name
   End Sub
@@ -1183,7 +1187,7 @@ Public Class UCsheetscompare
   Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
     On Error Resume Next
     ' The key is created first so the SetValue calls below have somewhere to write.
-    My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+    My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
     Dim reg2 As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
     For Each ctrl As Control In Controls
@@ -1226,6 +1230,7 @@ Public Class UCsheetscompare
         Next
       End If
     Next
+    reg2.Close()
   End Sub
 
   Private Sub ResetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResetToolStripMenuItem.Click
