@@ -14,9 +14,10 @@ Public Class UCsortsheets
         ' at the end of this method are still reached.
         On Error Resume Next
         ' Alerts, events and automatic calculation are turned off so that each Move does not fire
-        ' workbook handlers or trigger a recalculation. They are switched back on at the end.
+        ' workbook handlers or trigger a recalculation. They are restored at the end.
         Globals.ThisAddIn.Application.DisplayAlerts = False
         Globals.ThisAddIn.Application.EnableEvents = False
+        Dim prevCalc As Microsoft.Office.Interop.Excel.XlCalculation = Globals.ThisAddIn.Application.Calculation
         Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationManual
 
         If chkalphaascending.Checked Then
@@ -63,13 +64,13 @@ Public Class UCsortsheets
             For i As Integer = 1 To Globals.ThisAddIn.Application.Sheets.Count
                 For j = 1 To Globals.ThisAddIn.Application.Sheets.Count - 1
                     If dateAscending Then
-                        ' CDate parses each sheet name as a date. A name that does not parse
-                        ' raises an error.
-                        If CDate(Globals.ThisAddIn.Application.Sheets(j).Name) > CDate(Globals.ThisAddIn.Application.Sheets(j + 1).Name) Then
+                        ' CDate parses each sheet name as a date. A sheet whose name does not
+                        ' parse moves after the dated sheets, in both orders.
+                        If IsDate(Globals.ThisAddIn.Application.Sheets(j + 1).Name) AndAlso (Not IsDate(Globals.ThisAddIn.Application.Sheets(j).Name) OrElse CDate(Globals.ThisAddIn.Application.Sheets(j).Name) > CDate(Globals.ThisAddIn.Application.Sheets(j + 1).Name)) Then
                             Globals.ThisAddIn.Application.Sheets(j).Move(after:=Globals.ThisAddIn.Application.Sheets(j + 1))
                         End If
                     ElseIf dateDescending Then
-                        If CDate(Globals.ThisAddIn.Application.Sheets(j).Name) < CDate(Globals.ThisAddIn.Application.Sheets(j + 1).Name) Then
+                        If IsDate(Globals.ThisAddIn.Application.Sheets(j + 1).Name) AndAlso (Not IsDate(Globals.ThisAddIn.Application.Sheets(j).Name) OrElse CDate(Globals.ThisAddIn.Application.Sheets(j).Name) < CDate(Globals.ThisAddIn.Application.Sheets(j + 1).Name)) Then
                             Globals.ThisAddIn.Application.Sheets(j).Move(after:=Globals.ThisAddIn.Application.Sheets(j + 1))
                         End If
                     End If
@@ -100,7 +101,7 @@ Public Class UCsortsheets
             Next word
         End If
         Globals.ThisAddIn.Application.DisplayAlerts = True
-        Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+        Globals.ThisAddIn.Application.Calculation = prevCalc
         Globals.ThisAddIn.Application.EnableEvents = True
     End Sub
     ''' <summary>
@@ -235,6 +236,7 @@ Public Class UCsortsheets
                     End If
                 Next
             End If
+            thisKey.Close()
         End If
     End Sub
     ''' <summary>
@@ -301,6 +303,8 @@ Public Class UCsortsheets
                 Next
             End If
         Next
+        thisKey_.Close()
+        thisKey.Close()
     End Sub
 
     ''' <summary>
