@@ -55,7 +55,7 @@ Public Class frmFavorites
         Dim btnFavorites1 As RibbonButton = Globals.Ribbons.Ribbon1.Factory.CreateRibbonButton
         btnFavorites1.Label = "Add Favorites..."
         btnFavorites1.Tag = "Add Favorites..."
-        btnFavorites1.Name = "btnFavorites"
+        btnFavorites1.Name = "btnFavorites1"
         Globals.Ribbons.Ribbon1.mnuFavorites1.Items.Add(btnFavorites1)
         AddHandler btnFavorites1.Click, AddressOf Globals.Ribbons.Ribbon1.btnFavorites1_Click
 
@@ -78,13 +78,13 @@ Public Class frmFavorites
     ''' Favorites or Favorites1 then fills that menu again.
     ''' </summary>
     Public Shared Sub show_hide_tabs()
-        For Each itm As RibbonButton In Globals.Ribbons.Ribbon1.mnuFavorites.Items
+        For Each itm As RibbonControl In New List(Of RibbonControl)(Globals.Ribbons.Ribbon1.mnuFavorites.Items)
             If itm.Name <> "btnFavorites" Then
                 Globals.Ribbons.Ribbon1.mnuFavorites.Items.Remove(itm)
             End If
         Next
         Globals.Ribbons.Ribbon1.Favorites()
-        For Each itm As RibbonButton In Globals.Ribbons.Ribbon1.mnuFavorites1.Items
+        For Each itm As RibbonControl In New List(Of RibbonControl)(Globals.Ribbons.Ribbon1.mnuFavorites1.Items)
             If itm.Name <> "btnFavorites1" Then
                 Globals.Ribbons.Ribbon1.mnuFavorites1.Items.Remove(itm)
             End If
@@ -257,8 +257,8 @@ Public Class frmFavorites
         ' loads skip this block and keep what the user saved.
         Dim rr As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "DOSE", Nothing)
         If rr = "" Then
-            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites")
-            Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", False)
+            My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites").Close()
+            Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", False).Close()
             ' "DOSE" is the value whose absence triggers seeding. Once it exists, the other values
             ' written here are not reset again.
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "DOSE", False)
