@@ -51,6 +51,7 @@ Public Class frmbackup
             ' These two checkboxes are independent. Both, one or neither may be on.
             chkDoseTab.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTP_Favrites_Dose_show", True)
             chkHomeTab.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTP_Favrites_Home_show", False)
+            yourKey.Close()
 
 
         Else
@@ -92,6 +93,7 @@ Public Class frmbackup
             ' Same two-form read as above, for the cross font colour.
             txtHighlightCrossFontcolor.BackColor = ColorTranslator.FromHtml("#" & My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "txtHighlightCrossFontcolor", System.Drawing.Color.Black))
             txtHighlightCrossFontcolor.BackColor = ColorTranslator.FromHtml(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEReadingLayout", "txtHighlightCrossFontcolor", System.Drawing.Color.Black))
+            yourKey1.Close()
 
         Else
 
@@ -375,7 +377,7 @@ Public Class frmbackup
         If Globals.Ribbons.Ribbon1.btnclear.Visible = True Then Globals.Ribbons.Ribbon1.Group1.Visible = True
 
         Globals.Ribbons.Ribbon1.Menu4.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Cell Format", True)
-        If Globals.Ribbons.Ribbon1.mnuformat.Visible = True Then Globals.Ribbons.Ribbon1.Group1.Visible = True
+        If Globals.Ribbons.Ribbon1.Menu4.Visible = True Then Globals.Ribbons.Ribbon1.Group1.Visible = True
         Globals.Ribbons.Ribbon1.btncolorduplicates.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Duplicates", True)
         If Globals.Ribbons.Ribbon1.btncolorduplicates.Visible = True Then Globals.Ribbons.Ribbon1.Group1.Visible = True
         Globals.Ribbons.Ribbon1.btncountbycolor.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Count by Color", True)
@@ -557,6 +559,7 @@ Public Class frmbackup
 
             My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsNodes")
             Dim yourKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", True)
+            If Not yourKey Is Nothing Then yourKey.Close()
 
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "DOSE", True)
 
