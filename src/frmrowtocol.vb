@@ -26,12 +26,15 @@ Public Class frmrowtocol
             Dim sw As StreamWriter
             ' False overwrites any existing file instead of appending.
             sw = New StreamWriter(SaveFileDialog1.FileName, False)
+            Try
             For Each item As ListViewItem In lvrowtocol.Items
                 ' The label is padded to 30 characters and the value to 50. Longer text is not
                 ' cut, so it shifts that line's columns.
                 sw.WriteLine(String.Format("{0,-30}{1,-50}", item.SubItems(0).Text, item.SubItems(1).Text))
             Next
-            sw.Close()
+            Finally
+                sw.Close()
+            End Try
             FileClose(1)
         End If
     End Sub
@@ -122,10 +125,12 @@ Public Class frmrowtocol
                     End If
 
                     Dim itemForeColor As Color = row.ForeColor
-                    e.Graphics.FillRectangle(New SolidBrush(itemBackColor), cellBounds)
+                    Using backBrush As New SolidBrush(itemBackColor), foreBrush As New SolidBrush(itemForeColor), cellFormat As New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+                    e.Graphics.FillRectangle(backBrush, cellBounds)
 
                     e.Graphics.DrawRectangle(Pens.Black, cellBounds)
-                    e.Graphics.DrawString(row.SubItems(j).Text, row.Font, New SolidBrush(itemForeColor), cellBounds, New StringFormat() With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center})
+                    e.Graphics.DrawString(row.SubItems(j).Text, row.Font, foreBrush, cellBounds, cellFormat)
+                    End Using
                 End If
 
                 cellX += columnWidths(j)
