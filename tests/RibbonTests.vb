@@ -434,13 +434,16 @@ Public Class RibbonTests
             {"btnsplit", GetType(UCsplit)},
             {"btnworksheetscompare", GetType(UCsheetscompare)},
             {"btnwriteoutamounts", GetType(UCwrite_out_amounts)}}
-            Dim before = panes.Count
+            ' A second click replaces the pane of the first.
+            For Each p In panes.Where(Function(x) x.Control.GetType() Is kv.Value).ToList()
+                panes.Remove(p)
+            Next
             Click(kv.Key)
-            Assert.True(panes.Count = before + 1, kv.Key & " added " & (panes.Count - before) & " panes")
-            Dim pane = panes(panes.Count - 1)
-            Assert.IsType(kv.Value, pane.Control)
-            Assert.True(pane.Visible, kv.Key)
-            panes.Remove(pane)
+            Click(kv.Key)
+            Dim opened = panes.Where(Function(p) p.Control.GetType() Is kv.Value).ToList()
+            Assert.True(opened.Count = 1, kv.Key & " left " & opened.Count & " panes")
+            Assert.True(opened(0).Visible, kv.Key)
+            panes.Remove(opened(0))
         Next
     End Sub
 
