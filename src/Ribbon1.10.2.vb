@@ -19,6 +19,7 @@ Partial Public Class Ribbon1
         Dim width As Integer
         width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCchars_numbers", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_chars_numbers IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_chars_numbers)
         CTP_chars_numbers = Globals.ThisAddIn.CustomTaskPanes.Add _
                 (New UCchars_numbers(), " ")
 
@@ -40,6 +41,7 @@ Partial Public Class Ribbon1
         Dim width As Integer
         width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsplit", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_split IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_split)
         CTP_split = Globals.ThisAddIn.CustomTaskPanes.Add _
                   (New UCsplit(), " ")
         CTP_split.Visible = False

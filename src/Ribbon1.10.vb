@@ -200,6 +200,7 @@ Partial Public Class Ribbon1
         ' example 230 → 240. IIf evaluates both branches, so UCcomments.f is read even when w > 0.
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcomments", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_comments IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_comments)
         CTP_comments = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcomments(), " ")
         ' The pane stays hidden while width and dock position are set.
         CTP_comments.Visible = False

@@ -102,6 +102,7 @@ Partial Public Class Ribbon1
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
         ' Width and dock position are set while the pane is hidden, so it is shown only once,
         ' already sized and docked.
+        If CTP_selectinterval IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectinterval)
         CTP_selectinterval = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectinterval, " ")
         CTP_selectinterval.Visible = False
         ' IIf evaluates both arguments, so Label3 is read even when a saved width exists. Default
@@ -127,6 +128,7 @@ Partial Public Class Ribbon1
 
         panel_width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectspecificcells", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_selectspecificcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectspecificcells)
         CTP_selectspecificcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectspecificcells, " ")
         CTP_selectspecificcells.Visible = False
         CTP_selectspecificcells.Width = IIf(panel_width > 0, panel_width, UCselectspecificcells.f.Label3.Width + UCselectspecificcells.f.Label3.Width / 23)
@@ -185,6 +187,7 @@ Partial Public Class Ribbon1
 
         panel_width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertempty", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_insertempty IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertempty)
         CTP_insertempty = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertempty, " ")
         CTP_insertempty.Visible = False
         CTP_insertempty.Width = IIf(panel_width > 0, panel_width, UCinsertempty.f.Label3.Width + UCinsertempty.f.Label3.Width / 23)
@@ -212,6 +215,7 @@ Partial Public Class Ribbon1
         panel_width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCrandomgenerator", Nothing)
         ucrandom = New UCrandomgenerator
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_randomgenerator IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_randomgenerator)
         CTP_randomgenerator = Globals.ThisAddIn.CustomTaskPanes.Add(ucrandom, " ")
         CTP_randomgenerator.Visible = False
         CTP_randomgenerator.Width = IIf(panel_width > 0, panel_width, UCrandomgenerator.f.Label3.Width + UCrandomgenerator.f.Label3.Width / 23)
@@ -236,6 +240,7 @@ Partial Public Class Ribbon1
 
         panel_width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcalendar", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If myCustomTaskPane IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(myCustomTaskPane)
         myCustomTaskPane = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcalendar, " ")
 
         myCustomTaskPane.Visible = False
@@ -261,6 +266,7 @@ Partial Public Class Ribbon1
 
         panel_width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinserttitlerows", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_inserttitlerows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_inserttitlerows)
         CTP_inserttitlerows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinserttitlerows(), " ")
 
         CTP_inserttitlerows.Visible = False

@@ -314,6 +314,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCremovebyposition", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_remove_by_position IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_remove_by_position)
             CTP_remove_by_position = Globals.ThisAddIn.CustomTaskPanes.Add(New UCremovebyposition, " ")
             CTP_remove_by_position.Visible = False
             CTP_remove_by_position.Width = IIf(w>0, w, UCremovebyposition.f.Label1.Width+UCremovebyposition.f.Label1.Width/23)
@@ -335,6 +336,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCreversetextorder", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_reverse_text_order IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_reverse_text_order)
             CTP_reverse_text_order = Globals.ThisAddIn.CustomTaskPanes.Add(New UCreversetextorder, " ")
             CTP_reverse_text_order.Visible = False
             CTP_reverse_text_order.Width = IIf(w>0, w, UCreversetextorder.f.Label1.Width+UCreversetextorder.f.Label1.Width/23)
@@ -356,6 +358,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCshadeeveryotherrow", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_shadeeveryotherrow IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_shadeeveryotherrow)
             CTP_shadeeveryotherrow = Globals.ThisAddIn.CustomTaskPanes.Add(New UCshadeeveryotherrow, " ")
             CTP_shadeeveryotherrow.Visible = False
             CTP_shadeeveryotherrow.Width = IIf(w>0, w, UCshadeeveryotherrow.f.Label1.Width+UCshadeeveryotherrow.f.Label1.Width/23)
@@ -378,6 +381,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCduplicatesformat", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_duplicatesformat IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_duplicatesformat)
             CTP_duplicatesformat = Globals.ThisAddIn.CustomTaskPanes.Add(New UCduplicatesformat, " ")
             CTP_duplicatesformat.Visible = False
             CTP_duplicatesformat.Width = IIf(w>0, w, UCduplicatesformat.f.Label3.Width+UCduplicatesformat.f.Label3.Width/23)
@@ -399,6 +403,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCconverthyperlinks", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_converthyperlinks IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_converthyperlinks)
             CTP_converthyperlinks = Globals.ThisAddIn.CustomTaskPanes.Add(New UCconverthyperlinks, " ")
             CTP_converthyperlinks.Visible = False
             CTP_converthyperlinks.Width = IIf(w>0, w, UCconverthyperlinks.f.Label3.Width+UCconverthyperlinks.f.Label3.Width/23)
@@ -442,6 +447,7 @@ Partial Public Class Ribbon1
         Dim width As Integer
         width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertbeforeafter", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_insertbeforeafter IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertbeforeafter)
         CTP_insertbeforeafter = Globals.ThisAddIn.CustomTaskPanes.Add _
                (New UCinsertbeforeafter(), " ")
         CTP_insertbeforeafter.Visible = False
@@ -590,6 +596,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_countbycolor IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_countbycolor)
             CTP_countbycolor = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcountbycolor, " ")
             CTP_countbycolor.Visible = False
             CTP_countbycolor.Width = IIf(v > 0, v, UCcountbycolor.f.Label3.Width + (UCcountbycolor.f.Label3.Width / 23))
@@ -614,6 +621,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_write_out_amounts IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_write_out_amounts)
             CTP_write_out_amounts = Globals.ThisAddIn.CustomTaskPanes.Add(New UCwrite_out_amounts, " ")
             CTP_write_out_amounts.Visible = False
             CTP_write_out_amounts.Width = IIf(v > 0, v, UCwrite_out_amounts.f.Label3.Width + (UCwrite_out_amounts.f.Label3.Width / 23))
@@ -647,6 +655,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_merge IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_merge)
             CTP_merge = Globals.ThisAddIn.CustomTaskPanes.Add(New UCmerge, " ")
             ' The pane is kept hidden while its width and dock position are set, so it first
             ' appears already sized and docked.
@@ -657,8 +666,7 @@ Partial Public Class Ribbon1
             CTP_merge.Width = IIf(v > 0, v, UCmerge.f.Label3.Width + (UCmerge.f.Label3.Width / 23))
             ' All panes share CTP_dock_position, so they dock on the same side.
             CTP_merge.DockPosition = CTP_dock_position
-            ' Each click adds a new pane to CustomTaskPanes and replaces the reference held in
-            ' CTP_merge. Panes from earlier clicks are not removed here.
+            ' The pane of an earlier click was removed before this one was added.
             CTP_merge.Visible = True
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
@@ -684,7 +692,8 @@ Partial Public Class Ribbon1
         With Globals.ThisAddIn.Application
             ' The cursor value set here is put back at the end of the block.
             .Cursor = 2
-            ' Each click adds a new pane and replaces the reference held in CTP_cellformat.
+            ' The pane of an earlier click is removed, and the new pane replaces it in CTP_cellformat.
+            If CTP_cellformat IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_cellformat)
             CTP_cellformat = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcellformat(), " ")
             ' The pane stays hidden while it is sized and docked, so it first appears at its final
             ' width and position.

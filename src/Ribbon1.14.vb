@@ -36,6 +36,7 @@ Partial Public Class Ribbon1
         ' Same pattern as the functions pane, with its own saved-width value name.
         Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCformulahelper", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
+        If CTP_formula_helper IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_formula_helper)
         CTP_formula_helper = Globals.ThisAddIn.CustomTaskPanes.Add(New UCformulahelper, " ") : CTP_formula_helper.Visible = False
         CTP_formula_helper.Width = IIf(ucl > 0, ucl, UCformulahelper.f.Label3.Width + UCformulahelper.f.Label3.Width / 23)
         CTP_formula_helper.DockPosition = CTP_dock_position : CTP_formula_helper.Visible = True
@@ -51,6 +52,7 @@ Partial Public Class Ribbon1
         ' Same pattern as the functions pane, with its own saved-width value name.
         Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdatacleaning", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
+        If CTP_datacleaning IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_datacleaning)
         CTP_datacleaning = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdatacleaning, " ") : CTP_datacleaning.Visible = False
         CTP_datacleaning.Width = IIf(ucl > 0, ucl, UCdatacleaning.f.Label3.Width + UCdatacleaning.f.Label3.Width / 23)
         CTP_datacleaning.DockPosition = CTP_dock_position : CTP_datacleaning.Visible = True
@@ -66,6 +68,7 @@ Partial Public Class Ribbon1
         ' Same pattern as the functions pane, with its own saved-width value name.
         Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsheetscompare", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
+        If CTP_sheetscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sheetscompare)
         CTP_sheetscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsheetscompare, " ") : CTP_sheetscompare.Visible = False
         CTP_sheetscompare.Width = IIf(ucl > 0, ucl, UCsheetscompare.f.Label3.Width + UCsheetscompare.f.Label3.Width / 23)
         CTP_sheetscompare.DockPosition = CTP_dock_position : CTP_sheetscompare.Visible = True
@@ -96,6 +99,7 @@ Partial Public Class Ribbon1
         ' Same pattern as the functions pane, with its own saved-width value name.
         Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UClistscompare", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
+        If CTP_listscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_listscompare)
         CTP_listscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New UClistscompare, " ") : CTP_listscompare.Visible = False
         CTP_listscompare.Width = IIf(ucl > 0, ucl, UClistscompare.f.Label3.Width + UClistscompare.f.Label3.Width / 23)
         CTP_listscompare.DockPosition = CTP_dock_position : CTP_listscompare.Visible = True
@@ -142,6 +146,7 @@ Partial Public Class Ribbon1
         ' Same pattern as the functions pane, with its own saved-width value name.
         Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCextracttext", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
+        If CTP_extracttext IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_extracttext)
         CTP_extracttext = Globals.ThisAddIn.CustomTaskPanes.Add(New UCextracttext, " ") : CTP_extracttext.Visible = False
         CTP_extracttext.Width = IIf(ucl > 0, ucl, UCextracttext.f.Label3.Width + UCextracttext.f.Label3.Width / 23)
         CTP_extracttext.DockPosition = CTP_dock_position : CTP_extracttext.Visible = True
@@ -157,6 +162,7 @@ Partial Public Class Ribbon1
         ' Same pattern as the functions pane, with its own saved-width value name.
         Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCBarcode", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
+        If CTP_barcode IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_barcode)
         CTP_barcode = Globals.ThisAddIn.CustomTaskPanes.Add(New UCBarcode, " ") : CTP_barcode.Visible = False
         CTP_barcode.Width = IIf(ucl > 0, ucl, UCBarcode.f.Label3.Width + UCBarcode.f.Label3.Width / 23)
         CTP_barcode.DockPosition = CTP_dock_position : CTP_barcode.Visible = True

@@ -280,6 +280,7 @@ Partial Public Class Ribbon1
 
         With Globals.ThisAddIn.Application
             .Cursor = Excel.XlMousePointer.xlWait
+            If CTP_exportsheets IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_exportsheets)
             CTP_exportsheets = Globals.ThisAddIn.CustomTaskPanes.Add(New UCexportsheets, " ")
             CTP_exportsheets.Visible = False
             CTP_exportsheets.Width = IIf(readValue > 0, readValue, UCexportsheets.f.Label3.Width + (UCexportsheets.f.Label3.Width / 23))
@@ -303,6 +304,7 @@ Partial Public Class Ribbon1
 
         With Globals.ThisAddIn.Application
             .Cursor = Excel.XlMousePointer.xlWait
+            If CTP_backup IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_backup)
             CTP_backup = Globals.ThisAddIn.CustomTaskPanes.Add(New UCbackup, " ")
             CTP_backup.Visible = False
             CTP_backup.Width = IIf(readValue > 0, readValue, UCbackup.f.Label3.Width + (UCbackup.f.Label3.Width / 23))
@@ -377,6 +379,7 @@ Partial Public Class Ribbon1
 
         With Globals.ThisAddIn.Application
             .Cursor = Excel.XlMousePointer.xlWait
+            If CTP_sortsheets IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sortsheets)
             CTP_sortsheets = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsortsheets, " ")
             CTP_sortsheets.Visible = False
             CTP_sortsheets.Width = IIf(readValue > 0, readValue, UCsortsheets.f.Label3.Width + (UCsortsheets.f.Label3.Width / 23))
@@ -401,6 +404,7 @@ Partial Public Class Ribbon1
 
         With Globals.ThisAddIn.Application
             .Cursor = Excel.XlMousePointer.xlWait
+            If CTP_navigation IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_navigation)
             CTP_navigation = Globals.ThisAddIn.CustomTaskPanes.Add(New UCnavigation, " ")
             CTP_navigation.Visible = False
             CTP_navigation.Width = IIf(readValue > 0, readValue, UCnavigation.f.Label3.Width + (UCnavigation.f.Label3.Width / 23))

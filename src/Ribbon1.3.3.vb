@@ -189,6 +189,7 @@ Partial Public Class Ribbon1
             width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCformulahelper", Nothing)
             Globals.ThisAddIn.Application.Cursor = excel.XlMousePointer.xlWait
 
+            If CTP_formula_helper IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_formula_helper)
             CTP_formula_helper = Globals.ThisAddIn.CustomTaskPanes.Add(New UCformulahelper, " ")
             CTP_formula_helper.Visible = False
             ' This follows the same steps as btnfunctions_Click, with the saved width kept under
@@ -210,6 +211,7 @@ Partial Public Class Ribbon1
             width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdatacleaning", Nothing)
             Globals.ThisAddIn.Application.Cursor = excel.XlMousePointer.xlWait
 
+            If CTP_datacleaning IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_datacleaning)
             CTP_datacleaning = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdatacleaning, " ")
             CTP_datacleaning.Visible = False
             ' This follows the same steps as btnfunctions_Click, with the saved width kept under
@@ -230,6 +232,7 @@ Partial Public Class Ribbon1
             width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsheetscompare", Nothing)
             Globals.ThisAddIn.Application.Cursor = excel.XlMousePointer.xlWait
 
+            If CTP_sheetscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sheetscompare)
             CTP_sheetscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsheetscompare, " ")
             CTP_sheetscompare.Visible = False
             ' This follows the same steps as btnfunctions_Click, with the saved width kept under
@@ -267,6 +270,7 @@ Partial Public Class Ribbon1
             width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UClistscompare", Nothing)
             Globals.ThisAddIn.Application.Cursor = excel.XlMousePointer.xlWait
 
+            If CTP_listscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_listscompare)
             CTP_listscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New UClistscompare, " ")
             CTP_listscompare.Visible = False
             ' This follows the same steps as btnfunctions_Click, with the saved width kept under
@@ -331,6 +335,7 @@ Partial Public Class Ribbon1
             width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCextracttext", Nothing)
             Globals.ThisAddIn.Application.Cursor = excel.XlMousePointer.xlWait
 
+            If CTP_extracttext IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_extracttext)
             CTP_extracttext = Globals.ThisAddIn.CustomTaskPanes.Add(New UCextracttext, " ")
             CTP_extracttext.Visible = False
             ' This follows the same steps as btnfunctions_Click, with the saved width kept under

@@ -86,6 +86,7 @@ Partial Public Class Ribbon1
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCrowtocol", Nothing)
         With Globals.ThisAddIn.Application
             .Cursor = 2
+            If CTP_row_to_col IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_row_to_col)
             CTP_row_to_col = Globals.ThisAddIn.CustomTaskPanes.Add(New UCrowtocol(), " ")
             CTP_row_to_col.Visible = False
             CTP_row_to_col.Width = IIf(winDimension > 0, winDimension, UCrowtocol.f.Label3.Width + UCrowtocol.f.Label3.Width / 23)
@@ -130,6 +131,7 @@ Partial Public Class Ribbon1
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCexportsheets", Nothing)
         With Globals.ThisAddIn.Application
             .Cursor = 2
+            If CTP_exportsheets IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_exportsheets)
             CTP_exportsheets = Globals.ThisAddIn.CustomTaskPanes.Add(New UCexportsheets(), " ")
             CTP_exportsheets.Visible = False
             CTP_exportsheets.Width = IIf(winDimension > 0, winDimension, UCexportsheets.f.Label3.Width + UCexportsheets.f.Label3.Width / 23)
@@ -149,6 +151,7 @@ Partial Public Class Ribbon1
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCbackup", Nothing)
         With Globals.ThisAddIn.Application
             .Cursor = 2
+            If CTP_backup IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_backup)
             CTP_backup = Globals.ThisAddIn.CustomTaskPanes.Add(New UCbackup(), " ")
             CTP_backup.Visible = False
             CTP_backup.Width = IIf(winDimension > 0, winDimension, UCbackup.f.Label3.Width + UCbackup.f.Label3.Width / 23)
@@ -213,6 +216,7 @@ Partial Public Class Ribbon1
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsortsheets", Nothing)
         With Globals.ThisAddIn.Application
             .Cursor = 2
+            If CTP_sortsheets IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sortsheets)
             CTP_sortsheets = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsortsheets(), " ")
             CTP_sortsheets.Visible = False
             CTP_sortsheets.Width = IIf(winDimension > 0, winDimension, UCsortsheets.f.Label3.Width + UCsortsheets.f.Label3.Width / 23)
@@ -232,6 +236,7 @@ Partial Public Class Ribbon1
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCnavigation", Nothing)
         With Globals.ThisAddIn.Application
             .Cursor = 2
+            If CTP_navigation IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_navigation)
             CTP_navigation = Globals.ThisAddIn.CustomTaskPanes.Add(New UCnavigation(), " ")
             CTP_navigation.Visible = False
             CTP_navigation.Width = IIf(winDimension > 0, winDimension, UCnavigation.f.Label3.Width + UCnavigation.f.Label3.Width / 23)

@@ -20,6 +20,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_comments IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_comments)
             CTP_comments = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcomments, " ")
             CTP_comments.Visible = False
             CTP_comments.Width = IIf(v > 0, v, UCcomments.f.Label3.Width + (UCcomments.f.Label3.Width / 23))
@@ -82,6 +83,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_importfilesnames IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_importfilesnames)
             CTP_importfilesnames = Globals.ThisAddIn.CustomTaskPanes.Add(New UCimportfilesnames, " ")
             CTP_importfilesnames.Visible = False
             CTP_importfilesnames.Width = IIf(v > 0, v, UCimportfilesnames.f.Label3.Width + (UCimportfilesnames.f.Label3.Width / 23))
@@ -107,6 +109,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_formula_helper IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_formula_helper)
             CTP_formula_helper = Globals.ThisAddIn.CustomTaskPanes.Add(New UCformulahelper, " ")
             CTP_formula_helper.Visible = False
             CTP_formula_helper.Width = IIf(v > 0, v, UCformulahelper.f.Label3.Width + (UCformulahelper.f.Label3.Width / 23))
@@ -158,6 +161,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_functions IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_functions)
             CTP_functions = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfunctions, " ")
             CTP_functions.Visible = False
             CTP_functions.Width = IIf(v > 0, v, UCfunctions.f.Label3.Width + (UCfunctions.f.Label3.Width / 23))

@@ -107,6 +107,7 @@ Partial Public Class Ribbon1
             ' A missing value converts to 0, which selects the computed default width below.
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectinterval", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_selectinterval IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectinterval)
             CTP_selectinterval = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectinterval, " ")
             ' The pane is kept hidden while its width and dock position are set, and shown once
             ' they are in place.
@@ -129,6 +130,7 @@ Partial Public Class Ribbon1
             Dim my_Width As Integer
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectspecificcells", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_selectspecificcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectspecificcells)
             CTP_selectspecificcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectspecificcells, " ")
             CTP_selectspecificcells.Visible = False
             CTP_selectspecificcells.Width = IIf(my_Width > 0, my_Width, UCselectspecificcells.f.Label3.Width + UCselectspecificcells.f.Label3.Width / 23)
@@ -182,6 +184,7 @@ Partial Public Class Ribbon1
             Dim my_Width As Integer
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertempty", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_insertempty IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertempty)
             CTP_insertempty = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertempty, " ")
             CTP_insertempty.Visible = False
             CTP_insertempty.Width = IIf(my_Width > 0, my_Width, UCinsertempty.f.Label3.Width + UCinsertempty.f.Label3.Width / 23)
@@ -200,6 +203,7 @@ Partial Public Class Ribbon1
             Dim my_Width As Integer
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCrandomgenerator", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_randomgenerator IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_randomgenerator)
             CTP_randomgenerator = Globals.ThisAddIn.CustomTaskPanes.Add(New UCrandomgenerator, " ")
             CTP_randomgenerator.Visible = False
             CTP_randomgenerator.Width = IIf(my_Width > 0, my_Width, UCrandomgenerator.f.Label3.Width + UCrandomgenerator.f.Label3.Width / 23)
@@ -218,6 +222,7 @@ Partial Public Class Ribbon1
             Dim my_Width As Integer
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcalendar", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If myCustomTaskPane IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(myCustomTaskPane)
             myCustomTaskPane = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcalendar, " ")
             myCustomTaskPane.Visible = False
             myCustomTaskPane.Width = IIf(my_Width > 0, my_Width, UCcalendar.f.Label3.Width + UCcalendar.f.Label3.Width / 23)

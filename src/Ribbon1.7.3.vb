@@ -63,6 +63,7 @@ Partial Public Class Ribbon1
 
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsheetscompare", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_sheetscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sheetscompare)
         CTP_sheetscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsheetscompare, " ")
         CTP_sheetscompare.Visible = False
         CTP_sheetscompare.Width = IIf(width_pane > 0, width_pane, UCsheetscompare.f.Label3.Width + UCsheetscompare.f.Label3.Width / 23)
@@ -193,6 +194,7 @@ Partial Public Class Ribbon1
         End If
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectinterval", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_selectinterval IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectinterval)
         CTP_selectinterval = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectinterval, " ")
         CTP_selectinterval.Visible = False
         CTP_selectinterval.Width = IIf(width_pane > 0, width_pane, UCselectinterval.f.Label3.Width + UCselectinterval.f.Label3.Width / 23)
@@ -210,6 +212,7 @@ Partial Public Class Ribbon1
         End If
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectspecificcells", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_selectspecificcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectspecificcells)
         CTP_selectspecificcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectspecificcells, " ")
         CTP_selectspecificcells.Visible = False
         CTP_selectspecificcells.Width = IIf(width_pane > 0, width_pane, UCselectspecificcells.f.Label3.Width + UCselectspecificcells.f.Label3.Width / 23)
@@ -257,6 +260,7 @@ Partial Public Class Ribbon1
         End If
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertempty", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_insertempty IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertempty)
         CTP_insertempty = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertempty, " ")
         CTP_insertempty.Visible = False
         CTP_insertempty.Width = IIf(width_pane > 0, width_pane, UCinsertempty.f.Label3.Width + UCinsertempty.f.Label3.Width / 23)
@@ -274,6 +278,7 @@ Partial Public Class Ribbon1
         End If
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCrandomgenerator", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_randomgenerator IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_randomgenerator)
         CTP_randomgenerator = Globals.ThisAddIn.CustomTaskPanes.Add(New UCrandomgenerator, " ")
         CTP_randomgenerator.Visible = False
         CTP_randomgenerator.Width = IIf(width_pane > 0, width_pane, UCrandomgenerator.f.Label3.Width + UCrandomgenerator.f.Label3.Width / 23)

@@ -50,6 +50,7 @@ Partial Public Class Ribbon1
         lastwidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCfillblankcells", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_fillblankcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_fillblankcells)
         CTP_fillblankcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfillblankcells, " ")
         CTP_fillblankcells.Visible = False
         CTP_fillblankcells.Width = IIf(lastwidth > 0, lastwidth, UCfillblankcells.f.Label3.Width + UCfillblankcells.f.Label3.Width / 23)
@@ -70,6 +71,7 @@ Partial Public Class Ribbon1
         lastwidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertcheckbox", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_insertchecboxes IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertchecboxes)
         CTP_insertchecboxes = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertcheckbox, " ")
         CTP_insertchecboxes.Visible = False
         CTP_insertchecboxes.Width = IIf(lastwidth > 0, lastwidth, UCinsertcheckbox.f.Label3.Width + UCinsertcheckbox.f.Label3.Width / 23)
@@ -90,6 +92,7 @@ Partial Public Class Ribbon1
         lastwidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertoptionbuttons", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_insertoptionbuttons IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertoptionbuttons)
         CTP_insertoptionbuttons = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertoptionbuttons, " ")
         CTP_insertoptionbuttons.Visible = False
         CTP_insertoptionbuttons.Width = IIf(lastwidth > 0, lastwidth, UCinsertoptionbuttons.f.Label3.Width + UCinsertoptionbuttons.f.Label3.Width / 23)
@@ -110,6 +113,7 @@ Partial Public Class Ribbon1
         lastwidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdeleterows", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_delete_rows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_rows)
         CTP_delete_rows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleterows, " ")
         CTP_delete_rows.Visible = False
         ' The fallback width here comes from Label1, not Label3.
@@ -131,6 +135,7 @@ Partial Public Class Ribbon1
         lastwidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdelete_columns", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_delete_columns IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_columns)
         CTP_delete_columns = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdelete_columns, " ")
         CTP_delete_columns.Visible = False
         CTP_delete_columns.Width = IIf(lastwidth > 0, lastwidth, UCdelete_columns.f.Label1.Width + UCdelete_columns.f.Label1.Width / 23)
@@ -151,6 +156,7 @@ Partial Public Class Ribbon1
         lastwidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdeleteillustrations", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_deleteillustrations IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_deleteillustrations)
         CTP_deleteillustrations = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleteillustrations, " ")
         CTP_deleteillustrations.Visible = False
         CTP_deleteillustrations.Width = IIf(lastwidth > 0, lastwidth, UCdeleteillustrations.f.Label3.Width + UCdeleteillustrations.f.Label3.Width / 23)
@@ -266,6 +272,7 @@ Partial Public Class Ribbon1
         lastwidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCremovespaces", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_remove_spaces IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_remove_spaces)
         CTP_remove_spaces = Globals.ThisAddIn.CustomTaskPanes.Add(New UCremovespaces, " ")
         CTP_remove_spaces.Visible = False
         CTP_remove_spaces.Width = IIf(lastwidth > 0, lastwidth, UCremovespaces.f.Label1.Width + UCremovespaces.f.Label1.Width / 23)

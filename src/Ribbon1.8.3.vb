@@ -232,6 +232,7 @@ Partial Public Class Ribbon1
         End If
         addin_width = Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdeleterows", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_delete_rows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_rows)
         CTP_delete_rows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleterows, " ")
         CTP_delete_rows.Visible = False
         ' This pane sizes itself from Label1, not Label3, and a missing stored width falls
@@ -252,6 +253,7 @@ Partial Public Class Ribbon1
         End If
         addin_width = Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdelete_columns", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_delete_columns IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_columns)
         CTP_delete_columns = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdelete_columns, " ")
         CTP_delete_columns.Visible = False
         CTP_delete_columns.Width = IIf(addin_width > 0, addin_width, UCdelete_columns.f.Label1.Width + UCdelete_columns.f.Label1.Width / 23)
@@ -270,6 +272,7 @@ Partial Public Class Ribbon1
         End If
         addin_width = Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdeleteillustrations", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_deleteillustrations IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_deleteillustrations)
         CTP_deleteillustrations = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleteillustrations, " ")
         CTP_deleteillustrations.Visible = False
         CTP_deleteillustrations.Width = IIf(addin_width > 0, addin_width, UCdeleteillustrations.f.Label3.Width + UCdeleteillustrations.f.Label3.Width / 23)

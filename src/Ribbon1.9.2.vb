@@ -179,6 +179,7 @@ Partial Public Class Ribbon1
         End If
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCextracttext", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_extracttext IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_extracttext)
         CTP_extracttext = Globals.ThisAddIn.CustomTaskPanes.Add(New Dose_for_Excel.UCextracttext, " ")
             CTP_extracttext.Visible = False
             CTP_extracttext.Width = IIf(w > 0, w, UCextracttext.f.Label3.Width + UCextracttext.f.Label3.Width / 23)

@@ -240,6 +240,7 @@ Partial Public Class Ribbon1
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCrowtocol", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_row_to_col IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_row_to_col)
         CTP_row_to_col = Globals.ThisAddIn.CustomTaskPanes.Add(New UCrowtocol(), " ")
 
         ' Width and dock position are set while the pane is hidden, and it is shown only once both
@@ -282,6 +283,7 @@ Partial Public Class Ribbon1
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCexportsheets", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_exportsheets IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_exportsheets)
         CTP_exportsheets = Globals.ThisAddIn.CustomTaskPanes.Add(New UCexportsheets(), " ")
 
         CTP_exportsheets.Visible = False
@@ -300,6 +302,7 @@ Partial Public Class Ribbon1
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCbackup", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_backup IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_backup)
         CTP_backup = Globals.ThisAddIn.CustomTaskPanes.Add(New UCbackup(), " ")
 
         CTP_backup.Visible = False
@@ -346,6 +349,7 @@ Partial Public Class Ribbon1
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsortsheets", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_sortsheets IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sortsheets)
         CTP_sortsheets = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsortsheets(), " ")
 
         CTP_sortsheets.Visible = False
@@ -364,6 +368,7 @@ Partial Public Class Ribbon1
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCnavigation", Nothing)
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_navigation IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_navigation)
         CTP_navigation = Globals.ThisAddIn.CustomTaskPanes.Add(New UCnavigation(), " ")
 
         CTP_navigation.Visible = False
