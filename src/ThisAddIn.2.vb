@@ -124,8 +124,8 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     ''' <summary>
-    ''' Backs up the workbook only when the BCK key exists and BKUPALLALWAYS is True. Any failure,
-    ''' including a failed copy, is skipped and the open continues.
+    ''' Backs up the workbook only when the BCK key exists and BKUPALLALWAYS is True. A failed
+    ''' backup is reported in a message; any other failure is skipped. The open continues.
     ''' </summary>
     Private Sub Application_WorkbookOpen(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles Application.WorkbookOpen
         On Error Resume Next
@@ -139,13 +139,14 @@ Public NotInheritable Class ThisAddIn
         If scriptregistry IsNot Nothing Then 'Check if the key already exists.
             ' A missing value reads as False, so no backup is made unless the value has been set.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\BCK", "BKUPALLALWAYS", False) = True Then
+                Err.Clear()
                 ' The folder comes from a separate key. When it is missing or empty, the backup is
                 ' written beside the workbook instead.
                 backupfolder = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DSE", "BKD", Nothing)
                 If backupfolder <> "" Then
                     ' The name is the base name, a space, then day, abbreviated month, four-digit
                     ' year, a space and hhmmss. Two opens within the same second give the same
-                    ' name, and that copy fails silently.
+                    ' name, and that copy fails.
                     backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy hhmmss")
                     ' The extension is taken from FullName, so the backup keeps the workbook's own
                     ' file type.
@@ -154,6 +155,7 @@ Public NotInheritable Class ThisAddIn
                     backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy hhmmss")
                     My.Computer.FileSystem.CopyFile(Globals.ThisAddIn.Application.ActiveWorkbook.FullName, Globals.ThisAddIn.Application.ActiveWorkbook.Path & "\" & backupfile & System.IO.Path.GetExtension(Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
                 End If
+                If Err.Number <> 0 Then MsgBox("Backup could not be created: " & Err.Description, MsgBoxStyle.Critical, "Backup")
             End If
             scriptregistry.Close()
         End If
