@@ -56,9 +56,8 @@ Partial Public Class Ribbon1
         Dim s As String = CStr(v)
         If String.IsNullOrEmpty(s) Then Return 0
 
-        ' Only spaces separate words, so tabs or line breaks do not split them. Repeated spaces
-        ' count once.
-        Return s.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries).Length
+        ' Spaces, tabs and line breaks separate words. Repeated separators count once.
+        Return s.Split(New Char() {" "c, ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Length
     End Function
 
     Private Function CharCount(v As Object) As Long
