@@ -124,6 +124,8 @@ Partial Public Class Ribbon1
                 ' Value is the stored value, so a number such as 12.5 becomes "12.5" and counts as
                 ' one word.
                 tmp = c.Value
+                ' Line breaks and tabs inside the cell separate words just like spaces.
+                tmp = Replace(Replace(Replace(tmp, vbCr, " "), vbLf, " "), vbTab, " ")
                 tmp = Trim(tmp)
                 ' Non-blank text starts at one word, and each pass below adds one per remaining
                 ' space run: "one two three" gives 1, then 2, then 3.
