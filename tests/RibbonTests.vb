@@ -74,6 +74,14 @@ Public Class RibbonTests
     End Sub
 
     <Fact>
+    Public Sub CharsCountIsZeroWhenEverySelectedCellIsHidden()
+        Dim ws = NewSheet({"one"}, {"two"}, {"three"})
+        ws.Range("A2:A3").EntireRow.Hidden = True
+        ws.Range("A2:A3").Select()
+        Assert.Equal({"Characters : 0"}, Click("btncountchars"))
+    End Sub
+
+    <Fact>
     Public Sub CountingOutsideTheUsedCellsSaysZero()
         Dim ws = NewSheet({"one two"})
         ws.Range("D5:E6").Select()
@@ -130,6 +138,15 @@ Public Class RibbonTests
         Assert.Null(ws.Range("A1").Value)
         Click("btnclear")
         Assert.True(Enumerable.Range(1, 5).All(Function(r) Not CBool(ws.Rows(r).Hidden)))
+    End Sub
+
+    <Fact>
+    Public Sub FilterKeepsAZeroInA1()
+        Dim ws = NewSheet({0, "N"}, {"Oslo", 1}, {"Rome", 2}, {"Oslo", 3})
+        ws.Range("A2").Select()
+        Click("btnfilter")
+        Assert.Equal({False, False, True, False}, Enumerable.Range(1, 4).Select(Function(r) CBool(ws.Rows(r).Hidden)))
+        Assert.Equal("0", CStr(ws.Range("A1").Value))
     End Sub
 
     ' ---- Delete empty sheets ----
