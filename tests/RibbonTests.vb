@@ -256,6 +256,18 @@ Public Class RibbonTests
         Assert.All(left, Sub(c) Assert.Equal(0, c.CodeModule.CountOfLines))
     End Sub
 
+    <Fact>
+    Public Sub RemoveAllMacrosWithoutTrustedAccessSaysTheProjectIsProtected()
+        Dim ws = NewSheet()
+        Dim security = "Software\Microsoft\Office\" & Host.Application.Version & "\Excel\Security"
+        Registry.SetValue("HKEY_CURRENT_USER\" & security, "AccessVBOM", 0, RegistryValueKind.DWord)
+        Try
+            Assert.Equal({"The VB Project in " & ws.Parent.Name & "workbook is either protected or has no components"}, Click("btnRemoveallMacro"))
+        Finally
+            Registry.CurrentUser.DeleteSubKey(security, False)
+        End Try
+    End Sub
+
     ' ---- Batch delete check boxes / option buttons ----
 
     <Fact>
