@@ -21,7 +21,8 @@ Public Class UCduplicatesformat
         On Error Resume Next
 
         ' Events and calculation stay off while cells are recoloured. Every exit path below must
-        ' set them back to True and automatic.
+        ' set them back to True and to the calculation mode saved in calcMode.
+        Dim calcMode As XlCalculation = Globals.ThisAddIn.Application.Calculation
         Globals.ThisAddIn.Application.EnableEvents = False
         Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationManual
 
@@ -43,7 +44,7 @@ Public Class UCduplicatesformat
         If (Globals.ThisAddIn.Application.WorksheetFunction.CountA(acheck) = 0) Then
             MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Change Case"))
             Globals.ThisAddIn.Application.EnableEvents = True
-            Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.Calculation = calcMode
             Exit Sub
         End If
         ' The backup is taken before any fill changes, so the copy keeps the original colours.
@@ -75,7 +76,7 @@ Public Class UCduplicatesformat
         If r1.Areas.Count = 0 Or r1.Cells.Count = 0 Then
             r1 = Nothing
             Globals.ThisAddIn.Application.EnableEvents = True
-            Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.Calculation = calcMode
             Exit Sub
         End If
         paletteName = PaletteDropDown.Text
@@ -197,7 +198,7 @@ Public Class UCduplicatesformat
                                                             Label5.Text = "Finalizing..."
                                                             Label5.Refresh()
                                                             ' DoEvents lets "Finalizing..." paint before
-                                                            ' Cleanup, which turns automatic calculation and
+                                                            ' Cleanup, which restores calculation and turns
                                                             ' events back on right after.
                                                             System.Windows.Forms.Application.DoEvents()
                                                             Globals.ThisAddIn.Application.EnableEvents = False
@@ -253,8 +254,8 @@ Public Class UCduplicatesformat
         End If
 
 Cleanup:
-        ' The statics are zeroed so the next click starts from 0 %. Calculation always ends in
-        ' automatic mode, whatever it was before the run.
+        ' The statics are zeroed so the next click starts from 0 %. Calculation goes back to the
+        ' mode it had before the run.
         cc = 0
         acheck = Nothing
         r1 = Nothing
@@ -264,7 +265,7 @@ Cleanup:
         ccp = 0
         cn = 0
         Label5.Visible = False
-        Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
+        Globals.ThisAddIn.Application.Calculation = calcMode
         Globals.ThisAddIn.Application.EnableEvents = True
 
     End Sub
@@ -273,6 +274,7 @@ Cleanup:
     Private Sub matchedValues()
         On Error Resume Next
 
+        Dim calcMode As XlCalculation = Globals.ThisAddIn.Application.Calculation
         Globals.ThisAddIn.Application.EnableEvents = False
         Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationManual
 
@@ -290,7 +292,7 @@ Cleanup:
         If (Globals.ThisAddIn.Application.WorksheetFunction.CountA(acheck) = 0) Then
             MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Change Case"))
             Globals.ThisAddIn.Application.EnableEvents = True
-            Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.Calculation = calcMode
             Exit Sub
         End If
         If chkbackupsheet.Checked = True Then Call CopySheet()
@@ -315,7 +317,7 @@ Cleanup:
         If r1.Areas.Count = 0 Or r1.Cells.Count = 0 Then
             r1 = Nothing
             Globals.ThisAddIn.Application.EnableEvents = True
-            Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.Calculation = calcMode
             Exit Sub
         End If
         paletteName = PaletteDropDown.Text
@@ -514,7 +516,7 @@ Cleanup:
         ccp = 0
         cn = 0
         Label5.Visible = False
-        Globals.ThisAddIn.Application.Calculation = XlCalculation.xlCalculationAutomatic
+        Globals.ThisAddIn.Application.Calculation = calcMode
         Globals.ThisAddIn.Application.EnableEvents = True
 
     End Sub
