@@ -53,7 +53,8 @@ Partial Public Class Ribbon1
         End If
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-        ' Calculation is set to manual for the loop and set back to automatic at the end.
+        ' Calculation is set to manual for the loop and set back to the user's mode at the end.
+        Dim calcMode As Excel.XlCalculation = Globals.ThisAddIn.Application.Calculation
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         With Rng
             ' This is the last cell of the range. Using it as Find's After start makes the search
@@ -160,7 +161,7 @@ Partial Public Class Ribbon1
                 MsgBox("Seleccione más de una celda NON-BLANCO", MsgBoxStyle.Critical, "Selección invalida")
             End If
         End If
-        Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic 'Return to the default option
+        Globals.ThisAddIn.Application.Calculation = calcMode
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
         wnd.Hide()
         ' The progress bar is reset so the next run starts at zero.
