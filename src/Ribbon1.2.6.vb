@@ -145,9 +145,6 @@ Partial Public Class Ribbon1
                                 ' Only the first cell of each duplicate group gets a new index.
                                 ' Later cells in the group copy its color, which is already set
                                 ' because both the loop and Find go in row order.
-                                Calc.Interior.ColorIndex = j
-                                j = j + 1
-
                                 ' Palette indexes run from 1 to 56. Starting at 3, at most 54
                                 ' groups get their own color before this stop.
                                 If j > 56 Then
@@ -178,6 +175,8 @@ Partial Public Class Ribbon1
                                     ' calculation, the cursor and the progress window.
                                     Exit For
                                 Else
+                                    Calc.Interior.ColorIndex = j
+                                    j = j + 1
 
                                     ' Goes straight to the progress step for this cell.
                                     GoTo NoColorMsg
@@ -200,10 +199,6 @@ Partial Public Class Ribbon1
 
                                 ' This Find sets LookIn and SearchOrder itself, so the settings
                                 ' from the last Find are not reused.
-                                Calc.Interior.ColorIndex = j
-
-                                j = j + 1
-
                                 If j > 56 Then
                                     Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
                                     If readValue2 = "english" Or readValue2 = "" Then
@@ -228,6 +223,8 @@ Partial Public Class Ribbon1
 
                                     Exit For
                                 Else
+                                    Calc.Interior.ColorIndex = j
+                                    j = j + 1
                                     GoTo NoColorMsg
                                 End If
 
