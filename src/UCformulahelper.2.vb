@@ -9,8 +9,11 @@ Partial Public Class UCformulahelper
         ListBox1.Items.Clear()
         ' Both sides are lower-cased, so matching ignores case. The text sits between "*"
         ' wildcards, so an empty search matches every item. The characters ?, # and [ typed in the
-        ' search act as Like pattern characters.
-        ListBox1.Items.AddRange(items.Where(Function(s) LCase(s) Like "*" & LCase(txtsearch.Text) & "*").ToArray)
+        ' search act as Like pattern characters; an unmatched [ leaves the list empty.
+        Try
+            ListBox1.Items.AddRange(items.Where(Function(s) LCase(s) Like "*" & LCase(txtsearch.Text) & "*").ToArray)
+        Catch ex As ArgumentException
+        End Try
         lblcountformulas.Text = LocalizationService.T("formulas: ") & ListBox1.Items.Count
     End Sub
 
