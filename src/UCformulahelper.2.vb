@@ -112,6 +112,7 @@ Partial Public Class UCformulahelper
                 txtarg4.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & txtarg4.Name, "")
 
             End If
+            re.Close()
         End If
     End Sub
 
