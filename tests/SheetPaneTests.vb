@@ -72,6 +72,22 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub ExportIntoAFolderHoldingAFileOfTheWorkbookNameSaysTheFolderCannotBeMade()
+        Dim ws = NewSheet({"x"})
+        Dim dir = TempDir()
+        File.WriteAllText(Path.Combine(dir, ws.Parent.Name), "")
+        Registry.SetValue(DSE, "LD", dir)
+        Dim uc As New UCexportsheets
+        CTP_exportsheets = Open(uc)
+        uc.cfileformat.SelectedIndex = 4
+        uc.chkopenfolder.Checked = False
+        Using d As New Dialogs(Function(f, s) DialogResult.OK)
+            uc.btnexport.PerformClick()
+            Assert.Equal("Cannot create the folder " & dir & "\" & ws.Parent.Name, d.Seen.Last())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportWithoutAFormatAsksForOne()
         NewSheet({"x"})
         Dim uc As New UCexportsheets
