@@ -145,6 +145,22 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub FilesListerWithAMissingFolderSaysSoAndLeavesTheSheet()
+        Dim ws = NewSheet({"keep"})
+        ws.Range("A1").Select()
+        Dim uc As New UCimportfilesnames
+        CTP_importfilesnames = Open(uc)
+        uc.txtfolderpath.Text = Path.Combine(TempDir(), "gone")
+        uc.chkfilestypes.Checked = True
+        uc.chkbackupsheet.Checked = False
+        Using d As New Dialogs()
+            uc.btnimport.PerformClick()
+            Assert.Equal({"Folder not found or cannot be read"}, d.Seen)
+        End Using
+        Assert.Equal({"keep", Nothing}, Col(ws, "A1:B1"))
+    End Sub
+
+    <Fact>
     Public Sub FilesListerWithoutAFolderAsksForIt()
         NewSheet()
         Dim uc As New UCimportfilesnames
