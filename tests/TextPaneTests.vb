@@ -165,6 +165,25 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub ExtractTextOccurrenceSkipsDuplicatesWhenAsked()
+        Dim ws = NewSheet({"[a][a][b]"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCextracttext)
+        uc.txtTitlesRange.Text = "A1"
+        uc.txtResultRange.Text = "B1"
+        uc.rBetween.Checked = True
+        uc.txtBetween1.Text = "["
+        uc.txtBetween2.Text = "]"
+        uc.chkOccurrence.Checked = True
+        uc.UDOccurrence.Value = 2
+        uc.chkExractDelimeter.Checked = False
+        uc.chkIgnoreDuplicates.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnok.PerformClick()
+        Assert.Equal("b", ws.Range("B1").Value)
+    End Sub
+
+    <Fact>
     Public Sub ExtractTextChecksItsBoxes()
         Dim ws = NewSheet({"a-b"})
         ws.Range("A1").Select()
