@@ -219,6 +219,22 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub AddTextAtListedPositionsSkipsAnEmptyEntry()
+        Dim ws = NewSheet({"abcdef"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCinsertbeforeafter)
+        uc.rText.Checked = True
+        uc.txtbefore.Text = "-"
+        uc.rSpecify.Checked = True
+        uc.txtSpecify.Text = "2,,4"
+        uc.chkemptycells.Checked = False
+        uc.chkSkipNonText.Checked = False
+        uc.chkbackupsheet.Checked = False
+        uc.btnok.PerformClick()
+        Assert.Equal("ab-cd-ef", ws.Range("A1").Value)
+    End Sub
+
+    <Fact>
     Public Sub AddTextNumbersCellsTopToBottomWithItsSeparator()
         Dim ws = NewSheet({"a", "b"}, {"c", "d"})
         ws.Range("A1:B2").Select()
