@@ -325,6 +325,20 @@ Public Class ToolPaneTests
     End Sub
 
     <Fact>
+    Public Sub FormulaHelperCountsBetweenTypedYears()
+        Dim ws = NewSheet({"x"})
+        Dim uc = Open(New UCformulahelper)
+        uc.txtsearch.Text = ""
+        uc.ListBox1.SelectedItem = "count cells between dates"
+        uc.txtarg1.Text = "A1:A3"
+        uc.txtarg2.Text = "2020"
+        uc.txtarg3.Text = "2021"
+        uc.txtFormulaCell.Text = "B1"
+        Assert.Empty(Press(uc.btngenerate))
+        Assert.Equal("=COUNTIFS(A1:A3,"">=""&DATE(2020,1,1),A1:A3,""<=""&DATE(2021,12,31))", ws.Range("B1").Formula)
+    End Sub
+
+    <Fact>
     Public Sub FormulaHelperShowsAndLabelsTheArgumentsOfTheChosenRecipe()
         NewSheet()
         Dim uc = Open(New UCformulahelper)
