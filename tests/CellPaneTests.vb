@@ -199,6 +199,33 @@ Public Class CellPaneTests
     End Sub
 
     <Fact>
+    Public Sub SelectSpecificCellsScansEveryAreaOfTheSelection()
+        Dim ws = NewSheet({"x", Nothing, "x"}, {"y", Nothing, "x"})
+        ws.Range("A1:A2,C1:C2").Select()
+        Dim uc = Open(New UCselectspecificcells)
+        Criterion(uc, 0, 0, "x")
+        uc.chkSelectEntireRow.Checked = False
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"3 matched cell(s)"}, d.Seen)
+        End Using
+        Assert.Equal("$A$1,$C$1:$C$2", Selected())
+    End Sub
+
+    <Fact>
+    Public Sub SelectSpecificCellsLeavesErrorCellsOutOfANumericComparison()
+        Dim ws = NewSheet({5}, {"=1/0"}, {12})
+        ws.Range("A1:A3").Select()
+        Dim uc = Open(New UCselectspecificcells)
+        Criterion(uc, 0, 4, "10")
+        uc.chkSelectEntireRow.Checked = False
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+        End Using
+        Assert.Equal("$A$1", Selected())
+    End Sub
+
+    <Fact>
     Public Sub SelectSpecificCellsWithAnEmptyCriterionSaysFillInCriteria()
         Dim ws = NewSheet({1})
         ws.Range("A1").Select()
@@ -336,6 +363,19 @@ Public Class CellPaneTests
         uc.btninsert.PerformClick()
         Assert.Equal(New Object() {"Name", "a", "b", "Name", "c", "d", "Name", Nothing}, Col(ws, "A1:A8"))
         Assert.Equal(New Object() {"Qty", 1.0, 2.0, "Qty", 3.0, 4.0, "Qty", Nothing}, Col(ws, "B1:B8"))
+    End Sub
+
+    <Fact>
+    Public Sub InsertTitleRowsWritesNothingWhenTheRowsCannotBeInserted()
+        Dim ws = NewSheet({"Name"}, {"a"}, {"b"}, {"c"}, {"d"})
+        ' A value in the sheet's last row: Excel refuses to insert rows that would push it off.
+        ws.Cells(1048576, 1).Value = "end"
+        Dim uc = Open(New UCinserttitlerows)
+        uc.txtTitlesRange.Text = ws.Range("A1").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
+        uc.txtInsertRange.Text = ws.Range("A2:A5").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
+        uc.UDinterval.Value = 2
+        uc.btninsert.PerformClick()
+        Assert.Equal(New Object() {"Name", "a", "b", "c", "d", Nothing}, Col(ws, "A1:A6"))
     End Sub
 
     <Fact>
