@@ -217,6 +217,27 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub SortSheetsByDatePutsUndatedSheetsLastAndKeepsManualCalculation()
+        Dim ws = NewSheet()
+        Dim wb As Excel.Workbook = ws.Parent
+        ws.Name = "2024-03-01"
+        wb.Worksheets.Add(After:=wb.Worksheets(1)).Name = "Notes"
+        wb.Worksheets.Add(After:=wb.Worksheets(2)).Name = "2023-12-24"
+        Host.Application.Calculation = Excel.XlCalculation.xlCalculationManual
+        Try
+            Dim uc As New UCsortsheets
+            CTP_sortsheets = Open(uc)
+            uc.chkdate.Checked = True
+            uc.chkdateascending.Checked = True
+            uc.btnok.PerformClick()
+            Assert.Equal({"2023-12-24", "2024-03-01", "Notes"}, SheetNames(wb))
+            Assert.Equal(Excel.XlCalculation.xlCalculationManual, Host.Application.Calculation)
+        Finally
+            Host.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SortSheetsRemembersItsOptionsUntilReset()
         NewSheet()
         Dim uc As New UCsortsheets
@@ -353,6 +374,16 @@ Public Class SheetPaneTests
         uc.btnOK.PerformClick()
         Assert.Equal(ColorTranslator.ToOle(Color.Yellow), CInt(ws.Range("A1").Interior.Color))
         Assert.Equal(ole, CInt(ws.Range("A3").Interior.Color))
+    End Sub
+
+    <Fact>
+    Public Sub CompareListsLeavesABlankCellOfList1UncolouredWhenList2HasNoBlank()
+        Dim ws = NewSheet({"Pen", Nothing, "Ink"}, {Nothing, Nothing, "Pen"}, {"Ink", Nothing, "Cup"}, {"Cup"})
+        Dim uc = PickedLists()
+        uc.cCondition.SelectedIndex = 1
+        uc.btnOK.PerformClick()
+        Dim ole = ColorTranslator.ToOle(uc.txtupdatecolor.BackColor)
+        Assert.Equal({True, False, True, True}, Enumerable.Range(1, 4).Select(Function(r) CInt(ws.Cells(r, 1).Interior.Color) = ole).ToArray())
     End Sub
 
     <Fact>
