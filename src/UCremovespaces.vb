@@ -142,8 +142,9 @@ Public Class UCremovespaces
         Dim vis As Excel.Range = Nothing
         Try
             ' Only visible cells are processed, so rows hidden by a filter keep their text.
-            ' SpecialCells throws when no cell qualifies, and the range is then left as it was.
-            vis = intersect.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+            ' SpecialCells throws when no cell qualifies, and the range is then left as it was. A
+            ' single cell is left as it is, since SpecialCells on one cell searches the whole used range.
+            If CDbl(intersect.CountLarge) > 1 Then vis = intersect.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
         Catch ex As Exception
         End Try
         If vis IsNot Nothing Then intersect = vis
