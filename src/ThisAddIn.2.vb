@@ -145,14 +145,14 @@ Public NotInheritable Class ThisAddIn
                 backupfolder = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DSE", "BKD", Nothing)
                 If backupfolder <> "" Then
                     ' The name is the base name, a space, then day, abbreviated month, four-digit
-                    ' year, a space and hhmmss. Two opens within the same second give the same
+                    ' year, a space and HHmmss. Two opens within the same second give the same
                     ' name, and that copy fails.
-                    backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy hhmmss")
+                    backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy HHmmss")
                     ' The extension is taken from FullName, so the backup keeps the workbook's own
                     ' file type.
                     My.Computer.FileSystem.CopyFile(Globals.ThisAddIn.Application.ActiveWorkbook.FullName, backupfolder & "\" & backupfile & System.IO.Path.GetExtension(Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
                 Else
-                    backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy hhmmss")
+                    backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy HHmmss")
                     My.Computer.FileSystem.CopyFile(Globals.ThisAddIn.Application.ActiveWorkbook.FullName, Globals.ThisAddIn.Application.ActiveWorkbook.Path & "\" & backupfile & System.IO.Path.GetExtension(Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
                 End If
                 If Err.Number <> 0 Then MsgBox("Backup could not be created: " & Err.Description, MsgBoxStyle.Critical, "Backup")
