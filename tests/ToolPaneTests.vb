@@ -40,6 +40,21 @@ Public Class ToolPaneTests
     End Sub
 
     <Fact>
+    Public Sub BarcodesInNeighbouringColumnsStayInsideTheirOwnColumn()
+        Dim ws = NewSheet({"A-100", "B-200"})
+        Dim uc = Open(New UCBarcode)
+        uc.txtSourceRange.Text = "A1:B1"
+        uc.txtDestinationRange.Text = "D1"
+        uc.cmbBarcodeType.SelectedItem = "Code128"
+        uc.nudWidth.Value = 150
+        uc.chkShowText.Checked = False
+        Assert.Equal({"Barcodes generated successfully!"}, Press(uc.btnGenerate))
+        Dim first = ws.Shapes.Item(1)
+        Assert.Equal(CDbl(ws.Range("D1").Left) + 2, CDbl(first.Left))
+        Assert.True(first.Left + first.Width <= CDbl(ws.Range("E1").Left))
+    End Sub
+
+    <Fact>
     Public Sub BarcodeWithAnEmptySourceSaysSpecifySource()
         NewSheet({"1"})
         Dim uc = Open(New UCBarcode)
