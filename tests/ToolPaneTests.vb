@@ -121,6 +121,18 @@ Public Class ToolPaneTests
         Assert.Null(ws.Range("A1").Value)
     End Sub
 
+    <Fact>
+    Public Sub CalendarOnTheWholeSheetSaysSelectASmallerRange()
+        Dim ws = NewSheet()
+        ws.Cells.Select()
+        Dim uc = Open(New UCcalendar)
+        Using d As New Dialogs()
+            PickDay(uc.MonthCalendar1, New Date(2024, 3, 5))
+            Assert.Equal({"-You selected a huge range, Please select a smaller range."}, d.Seen)
+        End Using
+        Assert.Null(ws.Range("A1").Value)
+    End Sub
+
     ' ---- Insert Random Data ----
 
     <Fact>
