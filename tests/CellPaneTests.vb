@@ -417,6 +417,19 @@ Public Class CellPaneTests
     End Sub
 
     <Fact>
+    Public Sub DeleteColumnsUnderHeadersKeepsAColumnWithABlankHeaderAndAValue()
+        Dim ws = NewSheet({"Id", Nothing, "Qty"}, {1, "late", 5}, {2, Nothing, 6})
+        ws.Range("A1:C3").Select()
+        Dim uc = Open(New UCdelete_columns)
+        uc.rbselection.Checked = True
+        uc.rbemptycols.Checked = True
+        uc.chkWithHeader.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {1.0, "late", 5.0}, Col(ws, "A2:C2"))
+    End Sub
+
+    <Fact>
     Public Sub DeleteColumnsWithASpecifiedValueOnTheWholeSheet()
         Dim ws = NewSheet({"a", "x", "b", "x"}, {1, 2, 3, 4})
         ws.Range("A1").Select()
