@@ -108,6 +108,19 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub RemoveNonNumericDropsADecimalMarkThatNoDigitFollows()
+        Dim ws = NewSheet({"Rooms 3. and 4."}, {"Dose .5 ml"})
+        ws.Range("A1:A2").Select()
+        Dim uc = Open(New UCchars_numbers)
+        For Each cb In {uc.chknumbers, uc.chkchars, uc.chkNonAlpha, uc.chkNonPrinting, uc.chkallnoncharsnumbers, uc.chkCustom, uc.chkbackupsheet}
+            cb.Checked = False
+        Next
+        uc.chkNonNumeric.Checked = True
+        uc.btnremove.PerformClick()
+        Assert.Equal(New Object() {"3 4", 0.5}, Col(ws, "A1:A2"))
+    End Sub
+
+    <Fact>
     Public Sub RemoveCharactersChecksItsOptions()
         Dim ws = NewSheet({"abc"})
         ws.Range("A1").Select()
