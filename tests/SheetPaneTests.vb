@@ -441,6 +441,25 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub BackupOnceWhoseCopyNameIsTakenSaysSoAndKeepsTheOldCopy()
+        Dim dir = TempDir(), dest = TempDir()
+        SavedBook(dir)
+        ' Copies named for this second and the next ones are already in the folder.
+        For s = 0 To 9
+            File.WriteAllText(Path.Combine(dest, "Budget " & Format(Now.AddSeconds(s), "ddMMMyyyy HHmmss") & ".csv"), "old")
+        Next
+        Dim uc As New UCbackup
+        CTP_backup = Open(uc)
+        uc.rbackuponce.Checked = True
+        uc.txtBKdestination.Text = dest
+        Using d As New Dialogs()
+            uc.btnok.PerformClick()
+            Assert.Equal(2, d.Seen.Count)
+        End Using
+        Assert.All(Directory.GetFiles(dest), Sub(f) Assert.Equal("old", File.ReadAllText(f)))
+    End Sub
+
+    <Fact>
     Public Sub BackupAnsweredNoChangesNothing()
         Dim dir = TempDir()
         SavedBook(dir)
