@@ -128,7 +128,8 @@ Public Class UCinsertcheckbox
                     End If
                     aa = 1
 
-                    If Globals.ThisAddIn.Application.Intersect(ck.TopLeftCell, readyrng) IsNot Nothing Then
+                    ' With a shape selected there is no range, and no check box is turned back.
+                    If readyrng IsNot Nothing AndAlso Globals.ThisAddIn.Application.Intersect(ck.TopLeftCell, readyrng) IsNot Nothing Then
                         ' The caption is copied back before Delete, because the shape cannot be
                         ' read after it is deleted.
                         ck.TopLeftCell.Value = ck.Text

@@ -219,6 +219,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Public Function Intersect(Arg1 As Range, Arg2 As Range, Optional Arg3 As Object = Nothing, Optional Arg4 As Object = Nothing) As Range
+            If Arg1 Is Nothing OrElse Arg2 Is Nothing Then Throw XlErr.Fail("Invalid procedure call or argument")
             Dim acc = Arg1
             For Each other In New Object() {Arg2, Arg3, Arg4}
                 If Not Has(other) Then Continue For
