@@ -293,6 +293,20 @@ Public Class ToolPaneTests
     End Sub
 
     <Fact>
+    Public Sub DeletingCheckBoxesWhileACheckBoxIsSelectedKeepsThemAll()
+        Dim ws = NewSheet({"Apples"}, {"Pears"})
+        Dim boxes = Open(New UCinsertcheckbox)
+        CTP_insertchecboxes = Globals.ThisAddIn.CustomTaskPanes(Globals.ThisAddIn.CustomTaskPanes.Count - 1)
+        ws.Range("A1:A2").Select()
+        boxes.chkInsertCheckboxes.Checked = True
+        boxes.btnok.PerformClick()
+        ws.CheckBoxes(1).Select()
+        boxes.chkDeleteCheckboxes.Checked = True
+        boxes.btnok.PerformClick()
+        Assert.Equal(2, ws.CheckBoxes.Count)
+    End Sub
+
+    <Fact>
     Public Sub OptionButtonsOnMoreThan5000CellsSaySelectLess()
         Dim ws = NewSheet()
         ws.Range("A1:B2501").Select()
