@@ -369,6 +369,12 @@ Partial Public Class Ribbon1
                     ' For Cell Format, the favorite is a submenu rather than a single button. The
                     ' edit entry comes first, followed by one button per CKA value.
                     Dim menu2 As RibbonMenu = Factory.CreateRibbonMenu
+                    ' The submenu takes Menu4's label, image and tips before any CKA value is read,
+                    ' so it keeps them even when the CKA key is missing or empty.
+                    menu2.Label = Menu4.Label
+                    menu2.Image = Menu4.Image
+                    menu2.ScreenTip = Menu4.ScreenTip
+                    menu2.SuperTip = Menu4.SuperTip
                     menu2.Items.Add(btn)
                     Dim key2 As RegistryKey
                     ' CKA is read separately from the favorites key. If it is absent, the submenu
@@ -387,12 +393,6 @@ Partial Public Class Ribbon1
                             ' be read gives Nothing as the label.
                             button2.Label = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CKA", valueName2, Nothing)
                             button2.Tag = valueName2
-                            ' The submenu takes Menu4's label, image and tips only inside this
-                            ' loop. With no CKA values, it is added without them.
-                            menu2.Label = Menu4.Label
-                            menu2.Image = Menu4.Image
-                            menu2.ScreenTip = Menu4.ScreenTip
-                            menu2.SuperTip = Menu4.SuperTip
                             menu2.Items.Add(button2)
                             ' All CKA buttons share one handler. Name, Tag and Label are the only
                             ' per-button values set, and Name and Tag both hold the CKA value
