@@ -306,6 +306,17 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub ReverseTextOrderOnOneSelectedCellChangesOnlyThatCell()
+        Dim ws = NewSheet({"a,b,c"}, {"x,y"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCreversetextorder)
+        uc.rComma.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"c,b,a", "x,y"}, Col(ws, "A1:A2"))
+    End Sub
+
+    <Fact>
     Public Sub ReverseTextOrderOnABlankSelectionGivesItsMessage()
         Dim ws = NewSheet({"abc"})
         ws.Range("D4").Select()
