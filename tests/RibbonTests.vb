@@ -397,6 +397,36 @@ Public Class RibbonTests
     End Sub
 
     <Fact>
+    Public Sub ACellFormatFavouriteWithNoSavedButtonsShowsALabelledSubmenu()
+        Const CKA = "Software\Symetra\Dose for Excel\Settings\CKA"
+        Dim ribbon = DirectCast(Host.Ribbons.Single(), Ribbon1)
+        Dim before = Registry.GetValue(FAVORITES, "Cell Format", Nothing)
+        Dim saved As New Dictionary(Of String, Object)
+        Using k = Registry.CurrentUser.OpenSubKey(CKA)
+            If k IsNot Nothing Then saved = k.GetValueNames().ToDictionary(Function(n) n, Function(n) k.GetValue(n))
+        End Using
+        Registry.CurrentUser.DeleteSubKeyTree(CKA, False)
+        Registry.SetValue(FAVORITES, "Cell Format", "True")
+        Dim added As New List(Of Tuple(Of RibbonMenu, RibbonControl))
+        Try
+            For Each m In {ribbon.mnuFavorites, ribbon.mnuFavorites1}
+                Dim had = m.Items.ToList()
+                If m Is ribbon.mnuFavorites Then ribbon.Favorites() Else ribbon.Favorites1()
+                added.AddRange(m.Items.Except(had).Select(Function(i) Tuple.Create(m, i)))
+            Next
+            Assert.Equal({ribbon.Menu4.Label, ribbon.Menu4.Label}, added.Select(Function(a) a.Item2).OfType(Of RibbonMenu)().Select(Function(sm) sm.Label))
+        Finally
+            For Each a In added
+                a.Item1.Items.Remove(a.Item2)
+            Next
+            If before Is Nothing Then Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue("Cell Format") Else Registry.SetValue(FAVORITES, "Cell Format", before)
+            For Each kv In saved
+                Registry.SetValue("HKEY_CURRENT_USER\" & CKA, kv.Key, kv.Value)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AfterTheRibbonLoadsEachFavouritesMenuOpensAddFavoritesAndHoldsTheSavedFavourites()
         Dim load = Host.Ribbons.Single()
         Dim ribbon = Globals.Ribbons.Ribbon1
