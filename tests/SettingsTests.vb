@@ -347,6 +347,12 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub StoreGivesBackADateLookingValueUnchanged()
+        SafeStore.SaveMap("settings-test", New Dictionary(Of String, SafeStore.RegValue) From {{"since", New SafeStore.RegValue("2024-01-15T10:30:00", "String")}})
+        Assert.Equal("2024-01-15T10:30:00", SafeStore.LoadMap("settings-test")("since").Data)
+    End Sub
+
+    <Fact>
     Public Sub GuardKeepsTheBackupWhenMoreThanHalfTheValuesAreGone()
         Dim key = SettingsMigration.NewRoot & "\DCMT"
         Registry.CurrentUser.DeleteSubKeyTree(key, False)
