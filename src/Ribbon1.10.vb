@@ -43,7 +43,7 @@ Partial Public Class Ribbon1
 
         Dim visible As Range = Nothing
         Try
-            visible = va.SpecialCells(XlCellType.xlCellTypeVisible)
+            visible = If(va.Cells.Count = 1, va, va.SpecialCells(XlCellType.xlCellTypeVisible))
         Catch
             ' non visible
         End Try

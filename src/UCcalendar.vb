@@ -46,7 +46,8 @@ Public Class UCcalendar
                 ' Only visible cells are written, so filtered or hidden rows keep their values.
                 ' SpecialCells throws when nothing is visible, leaving Nothing and writing
                 ' nothing.
-                rngSelection = wsRw(xl.ActiveWindow.Selection.Address).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+                Dim picked As Excel.Range = wsRw(xl.ActiveWindow.Selection.Address)
+                rngSelection = If(picked.Cells.Count = 1, picked, picked.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
             Catch : End Try
 
             If rngSelection IsNot Nothing AndAlso rngSelection.Cells.Count <> 0 Then

@@ -122,7 +122,8 @@ Public Class UCextracttext
                     ' rows, and SpecialCells(visible) skips filtered or hidden rows. It throws
                     ' when nothing is visible, which leaves rngUnion as Nothing and nothing is
                     ' written.
-                    rngUnion = xl1.Intersect(rng1, xl1.ActiveSheet.UsedRange).SpecialCells(XlCellType.xlCellTypeVisible)
+                    Dim inUse As Range = xl1.Intersect(rng1, xl1.ActiveSheet.UsedRange)
+                    rngUnion = If(inUse.Cells.Count = 1, inUse, inUse.SpecialCells(XlCellType.xlCellTypeVisible))
                 Catch
                 End Try
                 If Not rngUnion Is Nothing AndAlso rngUnion.Cells.Count <> 0 Then
