@@ -93,6 +93,13 @@ Public Class ToolPaneTests
         Assert.Equal(New Date(2024, 3, 5), CDate(ws.Range("A3").Value))
         Assert.Equal("yyyy-MM-dd", ws.Range("A3").NumberFormat)
         Assert.Null(ws.Range("A2").Value)
+        ' One selected cell is the only cell written, though Excel's SpecialCells on one cell
+        ' looks at the whole used range.
+        ws.Range("B1").Value = "keep"
+        ws.Range("A1").Select()
+        PickDay(uc.MonthCalendar1, New Date(2024, 3, 6))
+        Assert.Equal(New Date(2024, 3, 6), CDate(ws.Range("A1").Value))
+        Assert.Equal({"keep", New Date(2024, 3, 5)}, {ws.Range("B1").Value, CDate(ws.Range("A3").Value)})
     End Sub
 
     <Fact>
