@@ -691,7 +691,7 @@ Partial Public Class Ribbon1
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcellformat", Nothing)
         With Globals.ThisAddIn.Application
             ' The cursor value set here is put back at the end of the block.
-            .Cursor = 2
+            .Cursor = Excel.XlMousePointer.xlWait
             ' The pane of an earlier click is removed, and the new pane replaces it in CTP_cellformat.
             If CTP_cellformat IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_cellformat)
             CTP_cellformat = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcellformat(), " ")
@@ -704,7 +704,7 @@ Partial Public Class Ribbon1
             ' All panes share one dock position, CTP_dock_position.
             CTP_cellformat.DockPosition = CTP_dock_position
             CTP_cellformat.Visible = True
-            .Cursor = -4143
+            .Cursor = Excel.XlMousePointer.xlDefault
         End With
     End Sub
 End Class

@@ -85,14 +85,14 @@ Partial Public Class Ribbon1
         ' plus 1/23 of it.
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCrowtocol", Nothing)
         With Globals.ThisAddIn.Application
-            .Cursor = 2
+            .Cursor = Excel.XlMousePointer.xlWait
             If CTP_row_to_col IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_row_to_col)
             CTP_row_to_col = Globals.ThisAddIn.CustomTaskPanes.Add(New UCrowtocol(), " ")
             CTP_row_to_col.Visible = False
             CTP_row_to_col.Width = IIf(winDimension > 0, winDimension, UCrowtocol.f.Label3.Width + UCrowtocol.f.Label3.Width / 23)
             CTP_row_to_col.DockPosition = CTP_dock_position
             CTP_row_to_col.Visible = True
-            .Cursor = -4143
+            .Cursor = Excel.XlMousePointer.xlDefault
         End With
     End Sub
 
@@ -130,14 +130,14 @@ Partial Public Class Ribbon1
 
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCexportsheets", Nothing)
         With Globals.ThisAddIn.Application
-            .Cursor = 2
+            .Cursor = Excel.XlMousePointer.xlWait
             If CTP_exportsheets IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_exportsheets)
             CTP_exportsheets = Globals.ThisAddIn.CustomTaskPanes.Add(New UCexportsheets(), " ")
             CTP_exportsheets.Visible = False
             CTP_exportsheets.Width = IIf(winDimension > 0, winDimension, UCexportsheets.f.Label3.Width + UCexportsheets.f.Label3.Width / 23)
             CTP_exportsheets.DockPosition = CTP_dock_position
             CTP_exportsheets.Visible = True
-            .Cursor = -4143
+            .Cursor = Excel.XlMousePointer.xlDefault
         End With
     End Sub
 
@@ -150,14 +150,14 @@ Partial Public Class Ribbon1
         End If
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCbackup", Nothing)
         With Globals.ThisAddIn.Application
-            .Cursor = 2
+            .Cursor = Excel.XlMousePointer.xlWait
             If CTP_backup IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_backup)
             CTP_backup = Globals.ThisAddIn.CustomTaskPanes.Add(New UCbackup(), " ")
             CTP_backup.Visible = False
             CTP_backup.Width = IIf(winDimension > 0, winDimension, UCbackup.f.Label3.Width + UCbackup.f.Label3.Width / 23)
             CTP_backup.DockPosition = CTP_dock_position
             CTP_backup.Visible = True
-            .Cursor = -4143
+            .Cursor = Excel.XlMousePointer.xlDefault
         End With
     End Sub
 
@@ -215,14 +215,14 @@ Partial Public Class Ribbon1
         End If
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsortsheets", Nothing)
         With Globals.ThisAddIn.Application
-            .Cursor = 2
+            .Cursor = Excel.XlMousePointer.xlWait
             If CTP_sortsheets IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sortsheets)
             CTP_sortsheets = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsortsheets(), " ")
             CTP_sortsheets.Visible = False
             CTP_sortsheets.Width = IIf(winDimension > 0, winDimension, UCsortsheets.f.Label3.Width + UCsortsheets.f.Label3.Width / 23)
             CTP_sortsheets.DockPosition = CTP_dock_position
             CTP_sortsheets.Visible = True
-            .Cursor = -4143
+            .Cursor = Excel.XlMousePointer.xlDefault
         End With
     End Sub
 
@@ -235,14 +235,14 @@ Partial Public Class Ribbon1
         End If
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCnavigation", Nothing)
         With Globals.ThisAddIn.Application
-            .Cursor = 2
+            .Cursor = Excel.XlMousePointer.xlWait
             If CTP_navigation IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_navigation)
             CTP_navigation = Globals.ThisAddIn.CustomTaskPanes.Add(New UCnavigation(), " ")
             CTP_navigation.Visible = False
             CTP_navigation.Width = IIf(winDimension > 0, winDimension, UCnavigation.f.Label3.Width + UCnavigation.f.Label3.Width / 23)
             CTP_navigation.DockPosition = CTP_dock_position
             CTP_navigation.Visible = True
-            .Cursor = -4143
+            .Cursor = Excel.XlMousePointer.xlDefault
         End With
     End Sub
 
