@@ -2,7 +2,7 @@ Imports Dose_for_Excel
 Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
-''' The cell and selection panes (issue 6): each pane is made as its ribbon handler makes it, its
+''' The cell and selection panes: each pane is made as its ribbon handler makes it, its
 ''' controls are set, its button is pressed, and the sheet is read.
 ''' </summary>
 Public Class CellPaneTests

@@ -6,7 +6,7 @@ Imports Dose_for_Excel.Licensing
 Imports Microsoft.Office.Tools.Ribbon
 
 ''' <summary>
-''' Licensing and registration (issue 4): the register form against the licence-server stand-in
+''' Licensing and registration: the register form against the licence-server stand-in
 ''' (which always refuses), the state at load and on a gated tool, and the rules the state rests on.
 ''' </summary>
 Public Class LicensingTests

@@ -4,7 +4,7 @@ Imports Dose_for_Excel
 Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
-''' The ribbon's own jobs (issue 3): each button is found by name on the loaded ribbon and clicked
+''' The ribbon's own jobs: each button is found by name on the loaded ribbon and clicked
 ''' on a sheet typed here, behind the licence gate (reading_layout is set for the click only).
 ''' </summary>
 Public Class RibbonTests

@@ -7,7 +7,7 @@ Imports Microsoft.VisualStudio.Tools.Applications.Runtime
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Settings, favourites, the update check and the settings kept at start-up (issue 9). Each form is
+''' Settings, favourites, the update check and the settings kept at start-up. Each form is
 ''' opened as its ribbon handler opens it (New, then ShowDialog) and acted on while it is open.
 ''' </summary>
 Public Class SettingsTests

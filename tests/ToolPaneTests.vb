@@ -3,7 +3,7 @@ Imports Dose_for_Excel
 Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
-''' The tool panes (issue 8): barcode, date picker, random data, check boxes, option buttons,
+''' The tool panes: barcode, date picker, random data, check boxes, option buttons,
 ''' functions and formula helper. Each pane is made as its ribbon handler makes it, its controls are
 ''' set, its button is pressed, and the sheet is read.
 ''' </summary>
