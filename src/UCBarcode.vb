@@ -40,7 +40,7 @@ Public Class UCBarcode
     Private validationMode As String = "DoNotVerify"
 
     ''' <summary>
-    ''' Localization runs first, then defaults, then LoadSettings, then get1, so saved settings win
+    ''' Localization runs first, then defaults, then LoadSettings, then LoadRememberedSettings, so saved settings win
     ''' over defaults. Errors at any step are skipped.
     ''' </summary>
     Private Sub UCBarcode_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -76,7 +76,7 @@ Public Class UCBarcode
         chkShowText.Checked = True
 
         LoadSettings()
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     Private Sub btnGenerate_Click(sender As Object, e As EventArgs) Handles btnGenerate.Click
@@ -1126,7 +1126,7 @@ L0:
     ''' chkShowText entry decides whether anything was saved, and an empty value means defaults.
     ''' Values come back as strings and convert on assignment.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
 
         On Error Resume Next
         Dim RegKey As Microsoft.Win32.RegistryKey

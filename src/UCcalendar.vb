@@ -205,8 +205,8 @@ Public Class UCcalendar
 
         If key IsNot Nothing Then key.Close()
         txtformat.Text = v_dateformat
-        ' get1 reads txtformat again through the TextBox branch, after the default above.
-        get1()
+        ' LoadRememberedSettings reads txtformat again through the TextBox branch, after the default above.
+        LoadRememberedSettings()
 
 
     End Sub
@@ -214,7 +214,7 @@ Public Class UCcalendar
     ''' Restores saved values to direct child controls and to controls inside group boxes. Each
     ''' value name is Me.Name plus the control name, the same scheme that RememberMySettings writes.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not key Is Nothing Then
@@ -311,7 +311,7 @@ Public Class UCcalendar
     End Sub
 
     ''' <summary>
-    ''' Writes every child control value under the same names that get1 reads.
+    ''' Writes every child control value under the same names that LoadRememberedSettings reads.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next

@@ -274,7 +274,7 @@ Public Class UCchangecase
         On Error Resume Next
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     ''' <summary>
@@ -282,7 +282,7 @@ Public Class UCchangecase
     ''' control name, for example "UCchangecase" + "chkbackupsheet". A missing check or radio value
     ''' reads as True.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not rk Is Nothing Then
@@ -346,7 +346,7 @@ Public Class UCchangecase
 
     ''' <summary>
     ''' Creates the key first so that the writes have a target. The value names must match the ones
-    ''' get1 reads, so renaming a control loses its stored setting.
+    ''' LoadRememberedSettings reads, so renaming a control loses its stored setting.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next

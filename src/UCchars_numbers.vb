@@ -561,14 +561,14 @@ Public Class UCchars_numbers
         ' These defaults apply when no stored index overrides them.
         cNumeric.SelectedIndex = 0
         cAlpha.SelectedIndex = 0
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     ''' <summary>
     ''' Each setting is stored under Me.Name plus the control name, the same key that
     ''' RememberMySettings writes. Renaming a control therefore loses its saved value.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rk As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not rk Is Nothing Then

@@ -909,9 +909,9 @@ Public Class UCcomments
 
         ' Saved range text is always empty, because Remember clears both range boxes before
         ' saving.
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
 
         Dim regkey1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -1058,7 +1058,7 @@ Public Class UCcomments
         txtRange1.Text = ""
         txtRange2.Text = ""
 
-        ' Values are written under the names get1 reads: this control's Name followed by the
+        ' Values are written under the names LoadRememberedSettings reads: this control's Name followed by the
         ' child's Name. Booleans are stored as text.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True).Close()

@@ -560,11 +560,11 @@ ErrorHandler:
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
         txtResultRange.Text = ""
-        get1()
+        LoadRememberedSettings()
         RefreshUiState()
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkSubKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         ' Settings are stored as values named Me.Name plus the control name under this key. The
@@ -645,7 +645,7 @@ ErrorHandler:
     Private Sub RememberMySettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
 
-        ' The key is created first so the later reads in get1 find it.
+        ' The key is created first so the later reads in LoadRememberedSettings find it.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
         Dim rkSubKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 

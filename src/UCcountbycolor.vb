@@ -218,9 +218,9 @@ Public Class UCcountbycolor
         End With
         Me.Controls.Add(myListView)
         ListView1.Visible = False
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim regKey As Microsoft.Win32.RegistryKey
         regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -750,7 +750,7 @@ Public Class UCcountbycolor
             ' Process GroupBoxes.
             If TypeOf ctl Is GroupBox Then
                 For Each o As ComboBox In ctl.Controls.OfType(Of ComboBox)()
-                    ' Values are named after the pane name plus the control name. get1 reads the
+                    ' Values are named after the pane name plus the control name. LoadRememberedSettings reads the
                     ' same names back, so renaming a control loses its saved value.
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & o.Name, CStr(o.SelectedIndex))
                 Next

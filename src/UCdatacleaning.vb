@@ -274,7 +274,7 @@ Public Class UCdatacleaning
         On Error Resume Next
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1() 'getting settings from the registry in the Sub RememberMySettingsToolStripMenuItem_Click
+        LoadRememberedSettings() 'getting settings from the registry in the Sub RememberMySettingsToolStripMenuItem_Click
     End Sub
 
     ''' <summary>
@@ -282,7 +282,7 @@ Public Class UCdatacleaning
     ''' apply. Keys are Me.Name joined with the control name, the same keys
     ''' RememberMySettingsToolStripMenuItem_Click writes.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         '----Getting UI settings from the registry-----
         On Error Resume Next
         '---setting checkbox checked or unchecked-----
@@ -352,7 +352,7 @@ Public Class UCdatacleaning
 
     ''' <summary>
     ''' Saves every check box, radio, text box and number box, inside group boxes and at the top
-    ''' level, under the keys get1 reads.
+    ''' level, under the keys LoadRememberedSettings reads.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
@@ -407,7 +407,7 @@ Public Class UCdatacleaning
     End Sub
 
     ''' <summary>
-    ''' Deleting the stored values, chktrim included, makes get1 fall back to the defaults next
+    ''' Deleting the stored values, chktrim included, makes LoadRememberedSettings fall back to the defaults next
     ''' time. DeleteValue raises an error for a missing value, and On Error Resume Next carries on
     ''' past it.
     ''' </summary>

@@ -568,13 +568,13 @@ Public Class UCdelete_columns
     Private Sub UCdeleterows_Load(sender As Object, e As EventArgs) _
       Handles MyBase.Load
         On Error Resume Next
-        ' f keeps the most recently loaded panel. get1 runs after the defaults so saved values
+        ' f keeps the most recently loaded panel. LoadRememberedSettings runs after the defaults so saved values
         ' override them.
         f = Me : LocalizationService.Instance.ApplyTo(Me)
         rbselection.Checked = True
         If rbidenticalcols.Checked = False Then chkIdentiaclIgnoreHeaders.Enabled = False
 
-        get1()
+        LoadRememberedSettings()
     End Sub
     Dim fnt As Font
     Public Shared f As UCdelete_columns
@@ -583,7 +583,7 @@ Public Class UCdelete_columns
     ''' only when the settings key exists; missing check and radio values default to True, text to
     ''' "".
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim startKey = Registry.CurrentUser.OpenSubKey(
  "Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -728,7 +728,7 @@ Public Class UCdelete_columns
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        ' Creates the key if needed, then writes the same value names get1 reads.
+        ' Creates the key if needed, then writes the same value names LoadRememberedSettings reads.
         Dim result = My.Computer.Registry.CurrentUser.CreateSubKey(
    "Software\Symetra\Dose for Excel\Settings\DDF")
         Dim startKey = Registry.CurrentUser.OpenSubKey(
@@ -795,7 +795,7 @@ Public Class UCdelete_columns
     End Sub
 
     ''' <summary>
-    ''' UI defaults are set first, then stored values are removed, so get1 later finds no
+    ''' UI defaults are set first, then stored values are removed, so LoadRememberedSettings later finds no
     ''' rbemptycols value and applies defaults.
     ''' </summary>
     Private Sub ResetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResetToolStripMenuItem.Click

@@ -13,7 +13,7 @@ Public Class UCdeleteillustrations
         On Error Resume Next
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     ''' <summary>
@@ -80,7 +80,7 @@ Public Class UCdeleteillustrations
         Return l
     End Function
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         If Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF") Is Nothing Then Exit Sub
         For Each c As Control In Settable()

@@ -25,7 +25,7 @@ Public Class UCdeleterows
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
         defaultColor = txtcolor.BackColor
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     Private Function CellStr(o As Object) As String
@@ -192,7 +192,7 @@ Public Class UCdeleterows
         Return l
     End Function
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         If Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF") Is Nothing Then Exit Sub
         For Each c As Control In Settable()

@@ -605,7 +605,7 @@ Cleanup:
         palettesDictionary.Add(LocalizationService.T("Soft Colors"), softColors)
         palettesDictionary.Add(LocalizationService.T("Bright Colors"), brightColors)
         palettesDictionary.Add(LocalizationService.T("Pastel Colors"), pastelColors)
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     ''' <summary>
@@ -614,7 +614,7 @@ Cleanup:
     ''' current value for numeric boxes. Booleans stored by SetValue as "True"/"False" text turn
     ''' back into Booleans on assignment.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim regkey As RegistryKey
         regkey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)

@@ -11,7 +11,7 @@ Public Class UCexportsheets
         ' Holds the most recently loaded pane instance for shared access.
         f = Me
 
-        ' Index 0 (xlsx) is the default until get1 restores a saved choice.
+        ' Index 0 (xlsx) is the default until LoadRememberedSettings restores a saved choice.
         cfileformat.SelectedIndex = 0
         LocalizationService.Instance.ApplyTo(Me)
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet      ' worksheet in question
@@ -25,9 +25,9 @@ Public Class UCexportsheets
         Next
         ' This runs after the defaults and the sheet list are set, so stored settings override the
         ' defaults.
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
 
         Dim key1 As RegistryKey

@@ -456,9 +456,9 @@ L0:
         ToolTip1.SetToolTip(Me.pOccurrencetoExtract, LocalizationService.T("Specify what position matched to extract"))
         ToolTip1.SetToolTip(Me.PExtractDelimeter, LocalizationService.T("Specify a delimeter which separate the extracted text like '-'"))
         ToolTip1.SetToolTip(Me.pIgnoreDuplicates, LocalizationService.T("Ignore the duplicates of extracted text occurrences"))
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkOpened As Microsoft.Win32.RegistryKey = Nothing
         rkOpened = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)

@@ -37,14 +37,14 @@ Public Class UCfillblankcells
         ' This shared reference lets other code reach the open pane.
         UCfillblankcells.f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
     ''' <summary>
     ''' Settings are read only when the key exists. Value names are Me.Name followed by the control
     ''' name, for example "UCfillblankcellsrDown". A stored value that fails to convert leaves its
     ''' control as it was.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim key As RegistryKey
         key = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -115,7 +115,7 @@ Public Class UCfillblankcells
 
     ''' <summary>
     ''' Saves controls on the pane itself and one level inside group boxes, using the same value
-    ''' names that get1 reads.
+    ''' names that LoadRememberedSettings reads.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next

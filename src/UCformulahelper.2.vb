@@ -57,10 +57,10 @@ Partial Public Class UCformulahelper
         press4 = 0
         ' This runs after the items snapshot, so a restored search text filters the full formula
         ' list rather than an empty one.
-        get1()
+        LoadRememberedSettings()
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         ' If this key is missing, nothing is restored and the fields keep the hidden state set in
         ' Load.
@@ -119,7 +119,7 @@ Partial Public Class UCformulahelper
     Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox1.SelectedIndexChanged
         On Error Resume Next
         ' Every selection change clears the arguments, including the selection made while
-        ' restoring settings; get1 restores the arguments after the index.
+        ' restoring settings; LoadRememberedSettings restores the arguments after the index.
         txtarg1.Text = ""
         txtarg2.Text = ""
         txtarg3.Text = ""

@@ -65,9 +65,9 @@ Public Class UCfunctions
         press4 = 0
 
 
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim key As Microsoft.Win32.RegistryKey
 
@@ -582,7 +582,7 @@ Public Class UCfunctions
         key = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
 
-        ' Each value name is the pane name plus the control name, the same key get1 reads. ListBox
+        ' Each value name is the pane name plus the control name, the same key LoadRememberedSettings reads. ListBox
         ' indexes are stored as strings.
         For Each control As Control In Me.Controls
 

@@ -147,13 +147,13 @@ Public Class UCimportfilesnames
         ' f refers to the most recently loaded instance of this pane.
         f = Me
         LocalizationService.Instance.ApplyTo(Me) ' apply localization
-        get1()
+        LoadRememberedSettings()
     End Sub
     ''' <summary>
     ''' Restores the saved inputs for this pane. If no settings key exists, the inputs are left
     ''' unchanged.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If rkApp Is Nothing Then
@@ -233,7 +233,7 @@ Public Class UCimportfilesnames
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        ' The key is created first, because get1 restores nothing when the key cannot be opened.
+        ' The key is created first, because LoadRememberedSettings restores nothing when the key cannot be opened.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rkApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         rkApp.Close()

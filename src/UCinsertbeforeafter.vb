@@ -463,10 +463,10 @@ Public Class UCinsertbeforeafter
         ToolTip1.SetToolTip(pInfoSN, LocalizationService.T("ToolTip_SN_InsertBeforeAfter"))
         ' Settings are loaded before RefreshUiState, so the enabled state matches the restored
         ' values.
-        get1()
+        LoadRememberedSettings()
         RefreshUiState()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkSaved As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not rkSaved Is Nothing Then

@@ -173,7 +173,7 @@ Public Class UCinsertcheckbox
         ' Shared reference to the last loaded pane, so other code can reach it.
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
 
 
     End Sub
@@ -181,7 +181,7 @@ Public Class UCinsertcheckbox
     ''' Restores options saved by RememberMySettings. Value names are Me.Name plus the control name.
     ''' Nothing happens when the settings key does not exist.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         ' registering form settings
         On Error Resume Next
         Dim rkApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -298,7 +298,7 @@ Public Class UCinsertcheckbox
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         Dim rkApp As Microsoft.Win32.RegistryKey
-        ' Creating the key here is what lets get1 find it on the next load.
+        ' Creating the key here is what lets LoadRememberedSettings find it on the next load.
         rkApp = My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
         If Not rkApp Is Nothing Then rkApp.Close()
         rkApp = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)

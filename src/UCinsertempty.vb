@@ -164,10 +164,10 @@ Public Class UCinsertempty
         ' Shared handle to the most recently loaded instance of this pane.
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim key As Microsoft.Win32.RegistryKey
         Dim keyPath = "Software\Symetra\Dose for Excel\Settings\DDF"

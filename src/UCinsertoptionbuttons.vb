@@ -195,7 +195,7 @@ Public Class UCinsertoptionbuttons
 
         LocalizationService.Instance.ApplyTo(Me) ' whole tree
 
-        Call get1()
+        Call LoadRememberedSettings()
 
     End Sub
 
@@ -204,7 +204,7 @@ Public Class UCinsertoptionbuttons
     ''' Settings load only if the settings key already exists. Each value is named by this control's
     ''' Name followed by the child control's Name, matching what RememberMySettings writes.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim oKey As Microsoft.Win32.RegistryKey
         oKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -283,7 +283,7 @@ Public Class UCinsertoptionbuttons
     End Sub
 
     ''' <summary>
-    ''' Value names here must stay identical to those read in get1, or saved settings will not be
+    ''' Value names here must stay identical to those read in LoadRememberedSettings, or saved settings will not be
     ''' restored.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click

@@ -137,12 +137,12 @@ Public Class UCinserttitlerows
         ' Apply localization
         LocalizationService.Instance.ApplyTo(Me)
 
-        get1()
+        LoadRememberedSettings()
 
 
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
 
         ' A value that fails to load is skipped, and the remaining controls still load.
         On Error Resume Next

@@ -212,9 +212,9 @@ GFinal:
 
         WbCurrentName = Globals.ThisAddIn.Application.ActiveWorkbook.Name
         WsCurrentName = Globals.ThisAddIn.Application.ActiveSheet.Name
-        Get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub Get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkey As Microsoft.Win32.RegistryKey
         rkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -300,7 +300,7 @@ GFinal:
                 'textboxes
                 For Each tb In c.Controls.OfType(Of TextBox)()
                     ' Color.Name is a known colour name, or the hex ARGB value for a custom
-                    ' colour. Get1 reads it back through FromHtml.
+                    ' colour. LoadRememberedSettings reads it back through FromHtml.
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + tb.Name, tb.BackColor.Name)
                 Next
                 'comboboxes

@@ -400,9 +400,9 @@ Public Class UCmerge
         ' Holds the most recently loaded panel in a shared field.
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        ' Default mode, applied before get1 so saved settings can replace it.
+        ' Default mode, applied before LoadRememberedSettings so saved settings can replace it.
         cmergetype.SelectedIndex = 2
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     ''' <summary>
@@ -410,7 +410,7 @@ Public Class UCmerge
     ''' RememberMySettings writes. Only direct children and children of group boxes are visited. On
     ''' Error Resume Next leaves a control unchanged when its read fails.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim DFETrg As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If DFETrg IsNot Nothing Then
@@ -501,7 +501,7 @@ Public Class UCmerge
     End Sub
 
     ''' <summary>
-    ''' Value names must match the ones get1 reads, or saved settings are not restored.
+    ''' Value names must match the ones LoadRememberedSettings reads, or saved settings are not restored.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next

@@ -360,7 +360,7 @@ Public Class UCrandomgenerator
         ' characters are spaces, about 16% per position.
         If chkspace.Checked = True Then letters = letters & "     "
         If chk09.Checked = True Then letters = letters & "0123456789"
-        ' chksymbols is hidden in the designer, but get1 can still check it from saved settings.
+        ' chksymbols is hidden in the designer, but LoadRememberedSettings can still check it from saved settings.
         If chksymbols.Checked = True Then letters = letters & "{[-;|}-_)~+{(#?=>$,]&/`^.:%*<\"
         ' Checked before CopySheet, so no backup is made when no character set is chosen.
         If letters = "" Then
@@ -618,9 +618,9 @@ Public Class UCrandomgenerator
                 lcustom.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DCL", valueName, Nothing))
             Next
         End If
-        ' Defaults to TRUE / FALSE; get1 may replace it from saved settings.
+        ' Defaults to TRUE / FALSE; LoadRememberedSettings may replace it from saved settings.
         cboolean.SelectedIndex = 0
-        get1()
+        LoadRememberedSettings()
 
     End Sub
 
@@ -629,7 +629,7 @@ Public Class UCrandomgenerator
     ''' "UCrandomgeneratorchkunique". Nothing changes when the settings key does not exist, so the
     ''' designer defaults stay.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim myregad As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If myregad Is Nothing Then
@@ -880,7 +880,7 @@ Public Class UCrandomgenerator
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        ' Saves the same values get1 reads. The key is created first so the next load finds it.
+        ' Saves the same values LoadRememberedSettings reads. The key is created first so the next load finds it.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
         Dim myregad As RegistryKey
         myregad = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)

@@ -109,10 +109,10 @@ Public Class UCremovebyposition
         f = Me
         ' Text is localized before the saved settings are applied.
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 

@@ -29,7 +29,7 @@ Public Class UCremovespaces
             If TypeOf c Is GroupBox Then
                 For Each ch As CheckBox In c.Controls.OfType(Of CheckBox)()
                     ' Each value is named Me.Name & control name, for example
-                    ' "UCremovespacesrbleading". get1 and Reset use the same names.
+                    ' "UCremovespacesrbleading". LoadRememberedSettings and Reset use the same names.
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\" & "DDF", Me.Name & ch.Name, ch.Checked)
                 Next
                 For Each RB As RadioButton In c.Controls.OfType(Of RadioButton)()
@@ -374,9 +374,9 @@ Public Class UCremovespaces
         ' f always points to the most recently loaded instance.
         f = Me 'global class object for external reuse (same as the class name).
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         ' The key exists only once settings have been remembered. Without it, the designer
         ' defaults stay in place.

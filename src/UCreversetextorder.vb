@@ -13,7 +13,7 @@ Public Class UCreversetextorder
     Private Sub UCreversetextorder_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
 
     End Sub
 
@@ -21,7 +21,7 @@ Public Class UCreversetextorder
     ''' Reads saved options from the DDF key. Value names are this control's Name followed by the
     ''' child's Name, e.g. "UCreversetextorderrSpace". Nothing is read when the key does not exist.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         ' A stored value that cannot be converted skips only that assignment and leaves the
         ' control as it was.
         On Error Resume Next
@@ -211,7 +211,7 @@ Public Class UCreversetextorder
     End Sub
 
     ''' <summary>
-    ''' Writes the same value names that get1 reads. Booleans and text are written through
+    ''' Writes the same value names that LoadRememberedSettings reads. Booleans and text are written through
     ''' Registry.SetValue.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click

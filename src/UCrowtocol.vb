@@ -103,10 +103,10 @@ emptycol:
         ' The shared field holds the most recently loaded pane.
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim reg As RegistryKey
         Dim value As String
@@ -205,7 +205,7 @@ emptycol:
         On Error Resume Next
         Dim reg As RegistryKey
 
-        ' Creating the key here lets get1 find it on the next load, since get1 exits when the key
+        ' Creating the key here lets LoadRememberedSettings find it on the next load, since LoadRememberedSettings exits when the key
         ' is absent.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
 

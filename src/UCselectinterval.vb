@@ -10,14 +10,14 @@ Public Class UCselectinterval
         f = Me
 
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
 
     End Sub
     ''' <summary>
     ''' Restores saved values. Each registry value name is the control's Name followed by the child
     ''' control's name. Nothing is read unless the settings key exists.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
 
 
         ' A stored value that cannot be converted to the control's type is skipped, and that
@@ -131,7 +131,7 @@ Public Class UCselectinterval
     End Sub
     ''' <summary>
     ''' Writes every checkbox, radio button, text box and up-down value under the same names that
-    ''' get1 reads.
+    ''' LoadRememberedSettings reads.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next

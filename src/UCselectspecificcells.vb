@@ -58,10 +58,10 @@ Public Class UCselectspecificcells
             chkSelectEntireRow.Text = LocalizationService.T("Select entire row of matches")
         Catch
         End Try
-        ' get1 may replace the rows and the checkbox states, so it runs before the empty-row
+        ' LoadRememberedSettings may replace the rows and the checkbox states, so it runs before the empty-row
         ' seeding.
-        get1()
-        ' get1() restores rows from registry. If nothing was saved (or the saved
+        LoadRememberedSettings()
+        ' LoadRememberedSettings() restores rows from registry. If nothing was saved (or the saved
         ' CriteriaCount resolved to 0), seed a single empty first row.
         If rows.Count = 0 Then
             AddCriterionRow(Nothing, 0, "")
@@ -436,7 +436,7 @@ Public Class UCselectspecificcells
     End Sub
 
     ' Restores the saved options and criterion rows from the registry.
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         Dim countVal As Object
         Dim count As Integer
         Dim bak As List(Of CriterionRow)
@@ -512,7 +512,7 @@ Public Class UCselectspecificcells
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "chkCaseSensitive", chkCaseSensitive.Checked)
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "chkSelectEntireRow", chkSelectEntireRow.Checked)
         ' Criterion values past the new count, left from an earlier and longer save, stay in the
-        ' registry. get1 reads only indexes 0 to CriteriaCount - 1.
+        ' registry. LoadRememberedSettings reads only indexes 0 to CriteriaCount - 1.
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "CriteriaCount", rows.Count)
         For i As Integer = 0 To rows.Count - 1
             Dim r As CriterionRow = rows(i)

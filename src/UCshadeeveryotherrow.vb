@@ -16,7 +16,7 @@ Public Class UCshadeeveryotherrow
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
         defaultColor = txtcolor.BackColor
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
@@ -88,7 +88,7 @@ Public Class UCshadeeveryotherrow
     ''' Restores what Remember my settings saved, under Me.Name plus the control name. Nothing is
     ''' read unless the settings key exists.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         If Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF") Is Nothing Then Exit Sub
         rbcolumns.Checked = CBool(My.Computer.Registry.GetValue(DDF, Name & rbcolumns.Name, False))

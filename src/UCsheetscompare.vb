@@ -844,10 +844,10 @@ Public Class UCsheetscompare
     OpenFileDialog1.Filter = "Excel files (*.xlsx)|*.xlsx|Excel files (*.xls)|*.xls|All files (*.*)|*.*"
     OpenFileDialog1.FilterIndex = 1
     OpenFileDialog1.RestoreDirectory = True
-    get1()
+    LoadRememberedSettings()
   End Sub
 
-  Private Sub get1()
+  Private Sub LoadRememberedSettings()
     On Error Resume Next
     ' Only checked for existence. If the key is missing, the designer defaults stay.
     Dim reg1 As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)

@@ -178,14 +178,14 @@ Public Class UCsortsheets
             de = ""
         Next
         ' Saved settings are restored only after the combo is filled.
-        get1()
+        LoadRememberedSettings()
     End Sub
     ''' <summary>
     ''' Restores the options saved by "Remember my settings" only when the settings key exists.
     ''' Values are named after this control's Name followed by the child control's name, for example
     ''' "UCsortsheetschkdate".
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim thisKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If thisKey IsNot Nothing Then
@@ -260,7 +260,7 @@ Public Class UCsortsheets
     End Sub
 
     ''' <summary>
-    ''' The key is created here because get1 restores nothing when the key is missing. Boolean
+    ''' The key is created here because LoadRememberedSettings restores nothing when the key is missing. Boolean
     ''' values are written as their string form and converted back on restore.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click

@@ -398,13 +398,13 @@ LocalizationService.Instance.ApplyTo(Me)
 ' An index is set before saved settings are read, so the delimiter has a valid value when nothing
 ' was saved.
 cdelimiter.SelectedIndex = 0
-get1()
+LoadRememberedSettings()
 End Sub
 ''' <summary>
 ''' Each stored value is named by the pane's Name followed by the control's Name, so renaming a
 ''' control leaves its saved value unread. Nothing is loaded when the settings key does not exist.
 ''' </summary>
-Private Sub get1()
+Private Sub LoadRememberedSettings()
 On Error Resume Next
 		Dim rk1 As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 If rk1 IsNot Nothing Then
@@ -484,7 +484,7 @@ Dim rk1 As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Softwa
 For Each ctrl As Control In Me.Controls
 If TypeOf ctrl Is GroupBox Then
 For Each ctrl1 As CheckBox In ctrl.Controls.OfType(Of CheckBox)()
-    ' Boolean states are stored as the strings "True" and "False", which get1 turns back with
+    ' Boolean states are stored as the strings "True" and "False", which LoadRememberedSettings turns back with
     ' CBool.
     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & ctrl1.Name, ctrl1.Checked)
 Next
@@ -522,7 +522,7 @@ Next
 End Sub
 
 ''' <summary>
-''' Sets the same defaults get1 uses when nothing is saved, then deletes each stored value. A value
+''' Sets the same defaults LoadRememberedSettings uses when nothing is saved, then deletes each stored value. A value
 ''' that was never saved makes DeleteValue throw, and On Error Resume Next skips it.
 ''' </summary>
 Private Sub ResetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResetToolStripMenuItem.Click

@@ -433,14 +433,14 @@ Finish:
         ' f gives other code access to the loaded pane instance.
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        ' get1 may refill this from the registry, but the saved value is always "" because saving
+        ' LoadRememberedSettings may refill this from the registry, but the saved value is always "" because saving
         ' clears it first.
         txtResultRange.Text = ""
-        get1()
+        LoadRememberedSettings()
 
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim Key1 As RegistryKey
         ' Settings live in the DDF key as one value per control, named pane name plus control
@@ -558,7 +558,7 @@ L0:
         ' Cleared before saving, so a result range is never restored.
         txtResultRange.Text = ""
 
-        ' Creates the key if missing; get1 reads nothing while the key does not exist.
+        ' Creates the key if missing; LoadRememberedSettings reads nothing while the key does not exist.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
         Dim Key As RegistryKey
         Key = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
