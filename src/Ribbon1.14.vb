@@ -13,7 +13,7 @@ Partial Public Class Ribbon1
         If reading_layout = False Then
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
         End If
-        Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCfunctions", Nothing)
+        Dim savedWidth As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCfunctions", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
         ' The pane stays hidden until width and dock position are set, so it first appears at its
         ' final size and place. The single-space title keeps the pane header blank.
@@ -22,7 +22,7 @@ Partial Public Class Ribbon1
         ' IIf evaluates both branches, so f.Label3 is read even when a saved width exists. The
         ' default is the label width plus about a twenty-third, e.g. 250 + 250/23 = 260.87, stored
         ' as 261.
-        CTP_functions.Width = IIf(ucl > 0, ucl, UCfunctions.f.Label3.Width + UCfunctions.f.Label3.Width / 23)
+        CTP_functions.Width = IIf(savedWidth > 0, savedWidth, UCfunctions.f.Label3.Width + UCfunctions.f.Label3.Width / 23)
         CTP_functions.DockPosition = CTP_dock_position : CTP_functions.Visible = True
         PaneChrome.Attach(CTP_functions)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
@@ -34,11 +34,11 @@ Partial Public Class Ribbon1
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
         End If
         ' Same pattern as the functions pane, with its own saved-width value name.
-        Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCformulahelper", Nothing)
+        Dim savedWidth As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCformulahelper", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
         If CTP_formula_helper IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_formula_helper)
         CTP_formula_helper = Globals.ThisAddIn.CustomTaskPanes.Add(New UCformulahelper, " ") : CTP_formula_helper.Visible = False
-        CTP_formula_helper.Width = IIf(ucl > 0, ucl, UCformulahelper.f.Label3.Width + UCformulahelper.f.Label3.Width / 23)
+        CTP_formula_helper.Width = IIf(savedWidth > 0, savedWidth, UCformulahelper.f.Label3.Width + UCformulahelper.f.Label3.Width / 23)
         CTP_formula_helper.DockPosition = CTP_dock_position : CTP_formula_helper.Visible = True
         PaneChrome.Attach(CTP_formula_helper)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
@@ -50,11 +50,11 @@ Partial Public Class Ribbon1
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
         End If
         ' Same pattern as the functions pane, with its own saved-width value name.
-        Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdatacleaning", Nothing)
+        Dim savedWidth As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdatacleaning", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
         If CTP_datacleaning IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_datacleaning)
         CTP_datacleaning = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdatacleaning, " ") : CTP_datacleaning.Visible = False
-        CTP_datacleaning.Width = IIf(ucl > 0, ucl, UCdatacleaning.f.Label3.Width + UCdatacleaning.f.Label3.Width / 23)
+        CTP_datacleaning.Width = IIf(savedWidth > 0, savedWidth, UCdatacleaning.f.Label3.Width + UCdatacleaning.f.Label3.Width / 23)
         CTP_datacleaning.DockPosition = CTP_dock_position : CTP_datacleaning.Visible = True
         PaneChrome.Attach(CTP_datacleaning)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
@@ -66,11 +66,11 @@ Partial Public Class Ribbon1
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
         End If
         ' Same pattern as the functions pane, with its own saved-width value name.
-        Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsheetscompare", Nothing)
+        Dim savedWidth As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsheetscompare", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
         If CTP_sheetscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sheetscompare)
         CTP_sheetscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsheetscompare, " ") : CTP_sheetscompare.Visible = False
-        CTP_sheetscompare.Width = IIf(ucl > 0, ucl, UCsheetscompare.f.Label3.Width + UCsheetscompare.f.Label3.Width / 23)
+        CTP_sheetscompare.Width = IIf(savedWidth > 0, savedWidth, UCsheetscompare.f.Label3.Width + UCsheetscompare.f.Label3.Width / 23)
         CTP_sheetscompare.DockPosition = CTP_dock_position : CTP_sheetscompare.Visible = True
         PaneChrome.Attach(CTP_sheetscompare)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
@@ -97,11 +97,11 @@ Partial Public Class Ribbon1
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
         End If
         ' Same pattern as the functions pane, with its own saved-width value name.
-        Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UClistscompare", Nothing)
+        Dim savedWidth As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UClistscompare", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
         If CTP_listscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_listscompare)
         CTP_listscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New UClistscompare, " ") : CTP_listscompare.Visible = False
-        CTP_listscompare.Width = IIf(ucl > 0, ucl, UClistscompare.f.Label3.Width + UClistscompare.f.Label3.Width / 23)
+        CTP_listscompare.Width = IIf(savedWidth > 0, savedWidth, UClistscompare.f.Label3.Width + UClistscompare.f.Label3.Width / 23)
         CTP_listscompare.DockPosition = CTP_dock_position : CTP_listscompare.Visible = True
         PaneChrome.Attach(CTP_listscompare)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
@@ -144,11 +144,11 @@ Partial Public Class Ribbon1
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
         End If
         ' Same pattern as the functions pane, with its own saved-width value name.
-        Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCextracttext", Nothing)
+        Dim savedWidth As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCextracttext", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
         If CTP_extracttext IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_extracttext)
         CTP_extracttext = Globals.ThisAddIn.CustomTaskPanes.Add(New UCextracttext, " ") : CTP_extracttext.Visible = False
-        CTP_extracttext.Width = IIf(ucl > 0, ucl, UCextracttext.f.Label3.Width + UCextracttext.f.Label3.Width / 23)
+        CTP_extracttext.Width = IIf(savedWidth > 0, savedWidth, UCextracttext.f.Label3.Width + UCextracttext.f.Label3.Width / 23)
         CTP_extracttext.DockPosition = CTP_dock_position : CTP_extracttext.Visible = True
         PaneChrome.Attach(CTP_extracttext)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
@@ -160,11 +160,11 @@ Partial Public Class Ribbon1
             Dim f As New frmregister : f.ShowDialog() : Exit Sub
         End If
         ' Same pattern as the functions pane, with its own saved-width value name.
-        Dim ucl As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCBarcode", Nothing)
+        Dim savedWidth As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCBarcode", Nothing)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
         If CTP_barcode IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_barcode)
         CTP_barcode = Globals.ThisAddIn.CustomTaskPanes.Add(New UCBarcode, " ") : CTP_barcode.Visible = False
-        CTP_barcode.Width = IIf(ucl > 0, ucl, UCBarcode.f.Label3.Width + UCBarcode.f.Label3.Width / 23)
+        CTP_barcode.Width = IIf(savedWidth > 0, savedWidth, UCBarcode.f.Label3.Width + UCBarcode.f.Label3.Width / 23)
         CTP_barcode.DockPosition = CTP_dock_position : CTP_barcode.Visible = True
         PaneChrome.Attach(CTP_barcode)
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
