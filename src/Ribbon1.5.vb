@@ -10,10 +10,10 @@ Partial Public Class Ribbon1
     ''' </summary>
     Sub Favorites1() 'Populates the favorite menu
         ' Opened read-only. When the key is missing, the method ends with the menu unchanged.
-        Dim roots2 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", False)
+        Dim favoritesKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", False)
         Dim FavoriteNames As String()
-        If roots2 IsNot Nothing Then
-            FavoriteNames = roots2.GetValueNames()
+        If favoritesKey IsNot Nothing Then
+            FavoriteNames = favoritesKey.GetValueNames()
             ' Menu order follows the order GetValueNames returns, not the order of the checks
             ' below. A value name that matches none of the checks builds a button that is never
             ' added.
@@ -365,11 +365,11 @@ Partial Public Class Ribbon1
                     menu.Items.Add(favorite)
                     ' User-defined buttons come from the CKA key. Each value name becomes a
                     ' button's Name and Tag, and the value's data becomes its label.
-                    Dim roots8 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\CKA", False)
+                    Dim userButtonsKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\CKA", False)
                     Dim CKANames As String()
                     ' A missing CKA key leaves the submenu holding only the shortcut.
-                    If roots8 Is Nothing = False Then
-                        CKANames = roots8.GetValueNames()
+                    If userButtonsKey Is Nothing = False Then
+                        CKANames = userButtonsKey.GetValueNames()
                         For Each CN As String In CKANames
                             Dim arr8() As String = Split(",", CN)
                             Dim RibbonCKAbutton As Microsoft.Office.Tools.Ribbon.RibbonButton = Factory.CreateRibbonButton
@@ -386,7 +386,7 @@ Partial Public Class Ribbon1
                             ' data set here.
                             AddHandler RibbonCKAbutton.Click, AddressOf RibbonButton_Click
                         Next
-                        roots8.Close()
+                        userButtonsKey.Close()
                     End If
                     ' The submenu goes into the favorites menu, not the shortcut. The shortcut
                     ' sits inside the submenu as its first item, above the user buttons.
@@ -587,7 +587,7 @@ Partial Public Class Ribbon1
                     AddHandler favorite.Click, AddressOf btnsettings_Click
                 End If
             Next
-            roots2.Close()
+            favoritesKey.Close()
         End If
 
     End Sub
