@@ -38,8 +38,8 @@ Public Class frmbackup
         ' only when the key can be neither created nor opened. A value that is missing inside an
         ' existing key falls back to the GetValue default instead.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\CTPdockpos")
-        Dim yourKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\CTPdockpos", True)
-        If Not yourKey Is Nothing Then
+        Dim dockPositionKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\CTPdockpos", True)
+        If Not dockPositionKey Is Nothing Then
 
             ' Booleans are stored as the strings "True" and "False" and converted back implicitly
             ' here. Setting a RadioButton's Checked to True unchecks its sibling in the group box.
@@ -51,7 +51,7 @@ Public Class frmbackup
             ' These two checkboxes are independent. Both, one or neither may be on.
             chkDoseTab.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTP_Favrites_Dose_show", True)
             chkHomeTab.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\CTPdockpos", "CTP_Favrites_Home_show", False)
-            yourKey.Close()
+            dockPositionKey.Close()
 
 
         Else
@@ -558,8 +558,8 @@ Public Class frmbackup
 
 
             My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsNodes")
-            Dim yourKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", True)
-            If Not yourKey Is Nothing Then yourKey.Close()
+            Dim tabsNodesKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", True)
+            If Not tabsNodesKey Is Nothing Then tabsNodesKey.Close()
 
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "DOSE", True)
 
