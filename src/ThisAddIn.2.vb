@@ -133,10 +133,10 @@ Public NotInheritable Class ThisAddIn
         If Globals.ThisAddIn.Application.ActiveWorkbook.Path = "" Then  '////////// AGGIUNTO 11/01/2020
             Exit Sub
         End If
-        Dim scriptregistry As Microsoft.Win32.RegistryKey
+        Dim backupKey As Microsoft.Win32.RegistryKey
         Dim backupfolder, backupfile As String
-        scriptregistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\BCK", True)
-        If scriptregistry IsNot Nothing Then 'Check if the key already exists.
+        backupKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\BCK", True)
+        If backupKey IsNot Nothing Then 'Check if the key already exists.
             ' A missing value reads as False, so no backup is made unless the value has been set.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\BCK", "BKUPALLALWAYS", False) = True Then
                 Err.Clear()
@@ -157,7 +157,7 @@ Public NotInheritable Class ThisAddIn
                 End If
                 If Err.Number <> 0 Then MsgBox("Backup could not be created: " & Err.Description, MsgBoxStyle.Critical, "Backup")
             End If
-            scriptregistry.Close()
+            backupKey.Close()
         End If
     End Sub
 
