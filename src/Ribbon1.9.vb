@@ -420,8 +420,7 @@ Partial Public Class Ribbon1
         If reading_layout = False Then
             Dim newproperties As New frmregister : newproperties.ShowDialog() : Exit Sub
         End If
-        Dim TMP As Long = CountOverSelection(AddressOf WordCount)
-        MsgBox(LocalizationService.T("Words : ") & CType(TMP, String), MsgBoxStyle.Information, LocalizationService.T("Words Count"))
+        MsgBox(LocalizationService.T("Words : ") & CountOverSelection(AddressOf WordCount), MsgBoxStyle.Information, LocalizationService.T("Words Count"))
     End Sub
 
 End Class
