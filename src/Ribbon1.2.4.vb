@@ -99,11 +99,11 @@ Partial Public Class Ribbon1
             Else
                 ' Defaults turn both the Dose ribbon and the reporter tab on. The next load reads
                 ' these same values back.
-                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "EnableRibbonCustomizationUI", CBool(False))
-                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "MrgVewBar", CBool(True))
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "EnableRibbonCustomizationUI", False)
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "MrgVewBar", True)
                 ribbonCustomizationEnabled = False
-                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "ViewDoseRibbon", CBool(True))
-                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "DoseReporterTab", CBool(True))
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "ViewDoseRibbon", True)
+                Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Excel\Options", "DoseReporterTab", True)
                 viewRibbon = True
                 Group3.Visible = True
                 reporterTab = True
