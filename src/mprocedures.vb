@@ -224,7 +224,7 @@ Module mprocedures
 
     Public Sub ScanKeyboard_chatgpt(Optional ByVal readValue3 As String = "")
         'Check if Esc has been pressed
-        If CBool(GetAsyncKeyState(27) And &H8000) Then
+        If CBool(GetAsyncKeyState(Keys.Escape) And &H8000) Then
             get_out_chatgpt = True
             Dim acurrentApp As Excel.Application = TryCast(GetSafeExcelApp(), Excel.Application)
             ' TryCast gives Nothing if the late-bound object is not an Excel.Application, so the
@@ -247,7 +247,7 @@ Module mprocedures
         get_out = False
         out = False
         '##########  Check if Esc has been pressed
-        If CBool(GetAsyncKeyState(27) And &H8000) Then
+        If CBool(GetAsyncKeyState(Keys.Escape) And &H8000) Then
             get_out = True
             out = True
             acurrentApp = TryCast(GetSafeExcelApp(), Excel.Application)
