@@ -1,10 +1,10 @@
-Imports syxOffice = Microsoft.Office.Interop.Excel
+Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
 ''' Simple per-cell state.
 ''' </summary>
 Friend Class CellContext
-    Public Area As syxOffice.Range
+    Public Area As Excel.Range
     Public Row As Integer
     Public Col As Integer
     Public Value As Object
@@ -12,7 +12,7 @@ Friend Class CellContext
     Public AreaFormat As Object
     Public ResultFormat As String
     Public Function Shown() As String
-        Dim c = DirectCast(Area.Cells(Row, Col), syxOffice.Range)
+        Dim c = DirectCast(Area.Cells(Row, Col), Excel.Range)
         Dim raw = CStr(Value)
         ' Show the raw value when the format is General.
         ' The area format is used when it is a single string,
