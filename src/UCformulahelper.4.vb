@@ -1,4 +1,4 @@
-Imports exc = Microsoft.Office.Interop.Excel
+Imports Excel = Microsoft.Office.Interop.Excel
 
 Partial Public Class UCformulahelper
     Inherits UserControl
@@ -15,12 +15,12 @@ Partial Public Class UCformulahelper
             MsgBox(LocalizationService.T(ChrW(45) & "Result range is missing."), vbCritical, LocalizationService.T("Formula Helper"))
             ' Leaving by this path sets calculation to automatic and turns events on, whatever
             ' state they were in, so recalculation and events are not left off.
-            Globals.ThisAddIn.Application.Calculation = exc.XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
             Globals.ThisAddIn.Application.EnableEvents = True
             Exit Sub
         Else
 
-            Dim rng As exc.Range
+            Dim rng As Excel.Range
             On Error GoTo err1
             ' Application.Range resolves a bare address against the active sheet, and an address
             ' with a sheet name against that sheet. The sheet and workbook names taken below come
@@ -44,7 +44,7 @@ Partial Public Class UCformulahelper
             ' msg is shared state that the checks only fill in. Clearing it here keeps a message
             ' from an earlier click from stopping this one.
             msg = ""
-            Dim r1 As exc.Range = Globals.ThisAddIn.Application.Workbooks(Wb2).Worksheets(Ws2).Range(txtFormulaCell.Text)
+            Dim r1 As Excel.Range = Globals.ThisAddIn.Application.Workbooks(Wb2).Worksheets(Ws2).Range(txtFormulaCell.Text)
             If ListBox1.SelectedItem Is Nothing Then
                 MsgBox(LocalizationService.T("Please select a formula"), vbCritical, LocalizationService.T("Formula Helper"))
             Else
@@ -2480,7 +2480,7 @@ err1:
     ''' formula bare; a number or a word gives False and is quoted.</summary>
     Private Function range_check(ByVal arg As String) As Boolean
         Try
-            Dim rng As exc.Range = Globals.ThisAddIn.Application.Range(arg)
+            Dim rng As Excel.Range = Globals.ThisAddIn.Application.Range(arg)
             Return rng IsNot Nothing
         Catch
             Return False
