@@ -290,15 +290,15 @@ Public Class UCcountbycolor
 
     Private Sub CountByColor(ByVal src As ColorSource, ByVal mode As ColorMode)
         Dim xl = Globals.ThisAddIn.Application
-        Dim wbActive As Microsoft.Office.Interop.Excel.Worksheet = Nothing
-        Try : wbActive = xl.ActiveSheet : Catch : End Try
-        If wbActive Is Nothing Then Exit Sub
+        Dim activeWs As Microsoft.Office.Interop.Excel.Worksheet = Nothing
+        Try : activeWs = xl.ActiveSheet : Catch : End Try
+        If activeWs Is Nothing Then Exit Sub
 
-        Dim z As Microsoft.Office.Interop.Excel.Range = ResolveInput(xl, wbActive)
+        Dim z As Microsoft.Office.Interop.Excel.Range = ResolveInput(xl, activeWs)
         If z Is Nothing Then Exit Sub
 
-        Dim americanMode = PlainWork(xl, z)
-        If americanMode Is Nothing Then Exit Sub
+        Dim workRange = PlainWork(xl, z)
+        If workRange Is Nothing Then Exit Sub
 
         '=============================================================================
         '                                                                     PRECHECK
@@ -307,7 +307,7 @@ Public Class UCcountbycolor
 
         ' Rule-1- No Merged cell
         Dim mergeState As Object = Nothing
-        Try : mergeState = americanMode.MergeCells : Catch : End Try
+        Try : mergeState = workRange.MergeCells : Catch : End Try
         ' Only a True Boolean from MergeCells blocks the run.
         If Not mergeState Is Nothing AndAlso TypeOf mergeState Is Boolean AndAlso CBool(mergeState) = True Then mystring &= LocalizationService.T("-This utility cannot apply to a range with merged cells.") & vbCrLf
 
@@ -315,7 +315,7 @@ Public Class UCcountbycolor
         Dim acount As Long = 0
         ' CountA counts non-blank cells. A failed call leaves 0 and blocks the run like an empty
         ' range.
-        Try : acount = xl.WorksheetFunction.CountA(americanMode) : Catch : End Try
+        Try : acount = xl.WorksheetFunction.CountA(workRange) : Catch : End Try
         If acount = 0 Then mystring &= LocalizationService.T("-Please select NON-Blank cells.") & vbCrLf
 
         If Not mystring = "" Then
@@ -330,17 +330,17 @@ Public Class UCcountbycolor
         Dim bCol As Boolean = (src = ColorSource.Background)
 
         ' APPLY THE CONDITIONAL LOGICALITY -
-        Dim cfAll As Microsoft.Office.Interop.Excel.Range = CFCells(americanMode)
+        Dim cfAll As Microsoft.Office.Interop.Excel.Range = CFCells(workRange)
         Dim isCF As Boolean = (cfAll IsNot Nothing)
 
         ' -----------------
         '   CONSTANT =>   
-        Dim tempContentBox As Microsoft.Office.Interop.Excel.Range = ContentBox(xl, wbActive, americanMode, cfAll)
-        If tempContentBox Is Nothing Then tempContentBox = americanMode
+        Dim tempContentBox As Microsoft.Office.Interop.Excel.Range = ContentBox(xl, activeWs, workRange, cfAll)
+        If tempContentBox Is Nothing Then tempContentBox = workRange
 
-        Dim avr As Microsoft.Office.Interop.Excel.Range = VisibleOf(tempContentBox)
-        If avr Is Nothing Then Exit Sub
-        Dim walkRange As Microsoft.Office.Interop.Excel.Range = avr
+        Dim visibleArea As Microsoft.Office.Interop.Excel.Range = VisibleOf(tempContentBox)
+        If visibleArea Is Nothing Then Exit Sub
+        Dim walkRange As Microsoft.Office.Interop.Excel.Range = visibleArea
         ' -----------------
 
         ' If ConditionalOnly is selected and no conditional formatting exists in range
@@ -353,7 +353,7 @@ Public Class UCcountbycolor
             Dim cfVisible As Microsoft.Office.Interop.Excel.Range = Nothing
             ' In ConditionalOnly mode, only visible cells that also carry conditional formatting
             ' are walked.
-            Try : cfVisible = xl.Intersect(avr, cfAll) : Catch : End Try
+            Try : cfVisible = xl.Intersect(visibleArea, cfAll) : Catch : End Try
             If cfVisible Is Nothing Then
                 MsgBox(LocalizationService.T("-No conditional formatting was found in the selected range."), MsgBoxStyle.Information, LocalizationService.T("Count by Color"))
                 Exit Sub
@@ -441,7 +441,7 @@ Public Class UCcountbycolor
                     Dim stdColour As Integer = 0
                     Dim stdHave As Boolean = False
                     ' In Both mode, a CF cell skips the standard read. stdHave stays False, so
-                    ' diferPref is False and the displayed colour is always counted.
+                    ' cfChangesColour is False and the displayed colour is always counted.
                     If Not (inCond AndAlso mode = ColorMode.Both) Then
                         Try
                             If bCol Then
@@ -474,16 +474,16 @@ Public Class UCcountbycolor
 
                     ' -- FIltring the cells based on Color Mode Selection --
                     If haveEff Then
-                        ' diferPref is True only when conditional formatting actually changes the
+                        ' cfChangesColour is True only when conditional formatting actually changes the
                         ' cell's colour. ConditionalOnly counts just those cells. StandardOnly
                         ' counts all others, and for them eff equals the standard colour.
-                        Dim diferPref As Boolean = (inCond AndAlso stdHave AndAlso (stdColour <> eff))
+                        Dim cfChangesColour As Boolean = (inCond AndAlso stdHave AndAlso (stdColour <> eff))
 
                         Dim use As Boolean = True
                         If mode = ColorMode.ConditionalOnly Then
-                            use = diferPref
+                            use = cfChangesColour
                         ElseIf mode = ColorMode.StandardOnly Then
-                            use = Not diferPref
+                            use = Not cfChangesColour
                         End If
 
                         If use Then
