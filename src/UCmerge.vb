@@ -227,15 +227,15 @@ Public Class UCmerge
         ' The array must have the same Rows x 1 shape as the target range so a single Value
         ' assignment fills it. Rows skipped by a cancel stay Nothing and are written as empty
         ' cells.
-        Dim bloom_temp(0 To Rows - 1, 0 To 0) As Object
+        Dim mergedRows(0 To Rows - 1, 0 To 0) As Object
 
         UpdateLabel("Reading data...")
         Dim wrote As Boolean = False
         Dim lastPct As Integer = 0
 
         If Rows = 1 AndAlso Cols = 1 Then
-            bloom_temp(0, 0) = CellStr(rngSrc.Value)
-            If bloom_temp(0, 0).ToString <> "" Then wrote = True
+            mergedRows(0, 0) = CellStr(rngSrc.Value)
+            If mergedRows(0, 0).ToString <> "" Then wrote = True
         Else
             Dim arr As Object = rngSrc.Value
             Dim sb As New System.Text.StringBuilder
@@ -252,7 +252,7 @@ Public Class UCmerge
                     Next
                 End If
                 Dim s As String = sb.ToString()
-                bloom_temp(r - 1, 0) = s
+                mergedRows(r - 1, 0) = s
                 ' Any non-empty row counts, so the column is inserted even if most results are
                 ' blank.
                 If s <> "" Then wrote = True
@@ -267,7 +267,7 @@ Public Class UCmerge
 
         If wrote Then
             ws.Columns(tcol + 1).Insert
-            ws.Range(ws.Cells(trow, tcol + 1), ws.Cells(trow + Rows - 1, tcol + 1)).Value = bloom_temp
+            ws.Range(ws.Cells(trow, tcol + 1), ws.Cells(trow + Rows - 1, tcol + 1)).Value = mergedRows
         Else
             MsgBox(LocalizationService.T("Nothing to merge"), vbCritical, LocalizationService.T("Merge values"))
         End If
@@ -283,15 +283,15 @@ Public Class UCmerge
         Dim trow As Long = rngSrc.Row + Rows - 1  ' last source row
         Dim tcol As Long = rngSrc.Column          ' first target column
         ' One row by Cols columns, matching the target row range for a single write.
-        Dim DFgamma(0 To 0, 0 To Cols - 1) As Object
+        Dim mergedColumns(0 To 0, 0 To Cols - 1) As Object
 
         UpdateLabel("Reading data...")
         Dim wrote As Boolean = False
         Dim lastPct As Integer = 0
 
         If Rows = 1 AndAlso Cols = 1 Then
-            DFgamma(0, 0) = CellStr(rngSrc.Value)
-            If DFgamma(0, 0).ToString <> "" Then wrote = True
+            mergedColumns(0, 0) = CellStr(rngSrc.Value)
+            If mergedColumns(0, 0).ToString <> "" Then wrote = True
         Else
             Dim arr As Object = rngSrc.Value
             Dim sb As New System.Text.StringBuilder
@@ -308,7 +308,7 @@ Public Class UCmerge
                     Next
                 End If
                 Dim s As String = sb.ToString()
-                DFgamma(0, c - 1) = s
+                mergedColumns(0, c - 1) = s
                 If s <> "" Then wrote = True
                 ShowProgress(c, Cols, lastPct)
             Next
@@ -322,7 +322,7 @@ Public Class UCmerge
         If wrote Then
             ' Inserting a whole row shifts everything below it, across all columns.
             ws.Rows(trow + 1).Insert
-            ws.Range(ws.Cells(trow + 1, tcol), ws.Cells(trow + 1, tcol + Cols - 1)).Value = DFgamma
+            ws.Range(ws.Cells(trow + 1, tcol), ws.Cells(trow + 1, tcol + Cols - 1)).Value = mergedColumns
         Else
             MsgBox(LocalizationService.T("Nothing to merge"), vbCritical, LocalizationService.T("Merge values"))
         End If
@@ -412,8 +412,8 @@ Public Class UCmerge
     ''' </summary>
     Private Sub LoadRememberedSettings()
         On Error Resume Next
-        Dim DFETrg As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
-        If DFETrg IsNot Nothing Then
+        Dim settingsKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If settingsKey IsNot Nothing Then
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "rbmergevalues", True) = "" Then
                 Me.rbmergevalues.Checked = True
                 txtseparate.Text = ""
@@ -466,7 +466,7 @@ Public Class UCmerge
                     End If
                 Next
             End If
-            DFETrg.Close()
+            settingsKey.Close()
         End If
     End Sub
 
@@ -506,8 +506,8 @@ Public Class UCmerge
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
-        Dim DFETrg As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
-        If DFETrg IsNot Nothing Then DFETrg.Close()
+        Dim settingsKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If settingsKey IsNot Nothing Then settingsKey.Close()
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is GroupBox Then
                 For Each combo As ComboBox In ctl.Controls.OfType(Of ComboBox)()
@@ -569,15 +569,15 @@ Public Class UCmerge
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is GroupBox Then
                 For Each ctlGRP As Control In ctl.Controls.OfType(Of Control)()
-                    Dim DFETrg As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
-                    DFETrg.DeleteValue(Me.Name & ctlGRP.Name)
-                    DFETrg.Close()
+                    Dim settingsKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+                    settingsKey.DeleteValue(Me.Name & ctlGRP.Name)
+                    settingsKey.Close()
                 Next
             End If
             For Each ct As Control In Me.Controls.OfType(Of Control)()
-                Dim DFETrg As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
-                DFETrg.DeleteValue(Me.Name & ct.Name)
-                DFETrg.Close()
+                Dim settingsKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+                settingsKey.DeleteValue(Me.Name & ct.Name)
+                settingsKey.Close()
             Next
         Next
 
