@@ -126,7 +126,7 @@ Public Class UCfunctions
                                         AddressOf FunctionRule, True)
     End Sub
     Private Function ReadArguments() As Boolean
-        Dim inv As CultureInfo = CultureInfo.CurrentCulture
+        Dim culture As CultureInfo = CultureInfo.CurrentCulture
         Dim num As NumberStyles = NumberStyles.AllowLeadingWhite Or NumberStyles.AllowTrailingWhite Or _
                                   NumberStyles.AllowLeadingSign Or NumberStyles.AllowDecimalPoint Or _
                                   NumberStyles.AllowThousands Or NumberStyles.AllowExponent
@@ -134,21 +134,21 @@ Public Class UCfunctions
             Case 1, 16, 23, 27, 45 ' add, div, log, mult, subs
                 ' Parsed with the current culture. Thousands separators, a sign and an exponent
                 ' are accepted, so "1,5e3" or "1.5e3" work depending on locale.
-                Return Double.TryParse(txtarg1.Text.Trim, num, inv, argNumber)
+                Return Double.TryParse(txtarg1.Text.Trim, num, culture, argNumber)
             Case 8, 9, 10, 37, 38, 39 ' add days/months/years, digits to round
                 ' The date offsets and round digits may be negative. They must be whole numbers in
                 ' the current culture.
-                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, inv, argInt1)
+                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, culture, argInt1)
             Case 22, 32, 33, 36 ' left, remove from left, remove from right, right
                 ' The character counts must be 0 or more, since Substring throws on a negative
                 ' length.
-                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, inv, argInt1) AndAlso _
+                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, culture, argInt1) AndAlso _
                        argInt1 >= 0
             Case 25 ' mid(start, count)
                 ' The Mid start is 1-based, so it must be at least 1. The count must be 0 or more.
-                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, inv, argInt1) AndAlso _
+                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, culture, argInt1) AndAlso _
                        argInt1 >= 1 AndAlso _
-                       Integer.TryParse(txtarg2.Text.Trim, NumberStyles.Integer, inv, argInt2) AndAlso _
+                       Integer.TryParse(txtarg2.Text.Trim, NumberStyles.Integer, culture, argInt2) AndAlso _
                        argInt2 >= 0
             Case Else
                 ' Functions without arguments always pass.
