@@ -75,15 +75,15 @@ Public Class UCchangecase
                             Exit Sub
                         End If
 
-                        Dim usableNulls As Microsoft.Office.Interop.Excel.Range = Nothing
+                        Dim visibleCells As Microsoft.Office.Interop.Excel.Range = Nothing
                         Try
                             ' Keeps only visible cells, so filtered or hidden rows stay untouched.
                             ' If this throws, for example because no cell is visible, the whole
                             ' intersect is used instead.
-                            usableNulls = If(inter.Cells.Count = 1, inter, inter.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible, Missing.Value))
+                            visibleCells = If(inter.Cells.Count = 1, inter, inter.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible, Missing.Value))
                         Catch
                         End Try
-                        If Not usableNulls Is Nothing Then inter = usableNulls
+                        If Not visibleCells Is Nothing Then inter = visibleCells
                         ' The backup is taken before any cell is written.
                         If chkbackupsheet.Checked = True Then mprocedures.CopySheet()
                         Dim totalCells As Long = 0
