@@ -75,17 +75,17 @@ Public Class UCremovespaces
         For Each c As Control In Me.Controls
             If TypeOf c Is GroupBox Then
                 For Each Controll As Control In c.Controls.OfType(Of Control)()
-                    Dim Registry As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
+                    Dim settingsKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
                     ' DeleteValue throws when the value was never stored. On Error Resume Next
                     ' lets the loop continue.
-                    Registry.DeleteValue(Me.Name & Controll.Name)
-                    Registry.Close()
+                    settingsKey.DeleteValue(Me.Name & Controll.Name)
+                    settingsKey.Close()
                 Next
             End If
             For Each Controll As Control In Me.Controls.OfType(Of Control)()
-                Dim Registry As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
-                Registry.DeleteValue(Me.Name & Controll.Name)
-                Registry.Close()
+                Dim settingsKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
+                settingsKey.DeleteValue(Me.Name & Controll.Name)
+                settingsKey.Close()
             Next
         Next
     End Sub
@@ -380,8 +380,8 @@ Public Class UCremovespaces
         On Error Resume Next
         ' The key exists only once settings have been remembered. Without it, the designer
         ' defaults stay in place.
-        Dim Registry As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
-        If Not Registry Is Nothing Then
+        Dim settingsKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
+        If Not settingsKey Is Nothing Then
             ' Only the Leading option's stored value is tested here. Every other control is
             ' restored in the Else branch.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\" & "DDF", Me.Name & "rbleading", True) = "" Then
@@ -430,7 +430,7 @@ Public Class UCremovespaces
                 Next
             End If
         End If
-        If Not Registry Is Nothing Then Registry.Close()
+        If Not settingsKey Is Nothing Then settingsKey.Close()
     End Sub
     Private Sub UCremovespaces_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
         'July 21
