@@ -64,17 +64,17 @@ Public Class UCinsertcheckbox
         ' column's fitted width.
         readyrng.Columns.AutoFit()
         Dim rng As Excel.Range
-        ' These are also static. saa1 and saa2 are cleared here, but ssaa is cleared only at the
+        ' These are also static. lastShownPct and pct are cleared here, but doneCount is cleared only at the
         ' end, so the count depends on that reset.
-        Static saa1, saa2, ssaa As Integer
-        saa2 = 0
-        saa1 = 0
-        Dim saa3 As Long = 0
+        Static lastShownPct, pct, doneCount As Integer
+        pct = 0
+        lastShownPct = 0
+        Dim totalCount As Long = 0
         Label5.Visible = True
         Label5.Text = "Preparing..."
         Label5.Refresh()
         ' The number of visible cells is the progress denominator in insert mode.
-        saa3 = readyrng.Cells.Count
+        totalCount = readyrng.Cells.Count
         If insertCheckboxes Then
             For Each rng In readyrng
                 ' Checked once per item. After Escape the loop stops, and cells already done keep
@@ -95,17 +95,17 @@ Public Class UCinsertcheckbox
                     ' The text moves into the caption rather than being copied. Delete mode writes
                     ' it back.
                     If Err.Number = 0 Then rng.Value = Nothing
-                    ssaa = ssaa + 1
+                    doneCount = doneCount + 1
 
                     ' The value is truncated to Integer. For example, 37 of 400 cells gives 9.25,
                     ' stored as 9.
-                    saa2 = (ssaa / saa3) * 100
+                    pct = (doneCount / totalCount) * 100
                     ' The label is repainted only after a gain of at least 5 points or at 100.
                     ' With 200 cells that means every 10 cells.
-                    If saa2 - saa1 >= 5 Or saa2 = 100 Then
-                        Label5.Text = CInt((ssaa / saa3) * 100) & " % (Press 'ESC' to cancel)"
+                    If pct - lastShownPct >= 5 Or pct = 100 Then
+                        Label5.Text = CInt((doneCount / totalCount) * 100) & " % (Press 'ESC' to cancel)"
                         Label5.Refresh()
-                        saa1 = saa2
+                        lastShownPct = pct
                     End If
                 Else
 
@@ -119,7 +119,7 @@ Public Class UCinsertcheckbox
         If deleteCheckboxes Then
             ' Every checkbox on the sheet is scanned, but only those whose top-left cell lies in
             ' the visible selection are turned back into text.
-            saa3 = ws.CheckBoxes.Count
+            totalCount = ws.CheckBoxes.Count
             For Each ck In ws.CheckBoxes
                 ScanKeyboard("")
                 If Not out Then 'No cancel request
@@ -136,13 +136,13 @@ Public Class UCinsertcheckbox
                         ck.TopLeftCell.Value = ck.Text
                         ck.Delete()
                     End If
-                    ssaa = ssaa + 1
+                    doneCount = doneCount + 1
 
-                    saa2 = (ssaa / saa3) * 100
-                    If saa2 - saa1 >= 5 Or saa2 = 100 Then
-                        Label5.Text = CInt((ssaa / saa3) * 100) & " % (Press 'ESC' to cancel)"
+                    pct = (doneCount / totalCount) * 100
+                    If pct - lastShownPct >= 5 Or pct = 100 Then
+                        Label5.Text = CInt((doneCount / totalCount) * 100) & " % (Press 'ESC' to cancel)"
                         Label5.Refresh()
-                        saa1 = saa2
+                        lastShownPct = pct
                     End If
                 Else
 
@@ -160,9 +160,9 @@ Public Class UCinsertcheckbox
         ' Resetting the statics lets the next click start from 0 %.
         aa = 0
         readyrng = Nothing
-        ssaa = 0
-        saa2 = 0
-        saa1 = 0
+        doneCount = 0
+        pct = 0
+        lastShownPct = 0
         Label5.Visible = False
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
         Globals.ThisAddIn.Application.EnableEvents = True
