@@ -233,9 +233,9 @@ Public Class UCselectinterval
         Dim entirerows As Boolean = False
         Dim selected_rng As Excel.Range = Nothing
         selected_rng = wsp.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        Dim prcntrows As Long = 0
-        Static vch As Integer = 0
-        Static bch As Integer
+        Dim groupCount As Long = 0
+        Static zeroShown As Integer = 0
+        Static groupsDone As Integer
         If chkselectentire.Checked = True Then
             entirerows = True
         End If
@@ -244,10 +244,10 @@ Public Class UCselectinterval
             ' Estimated group count for the progress text and the 10,000 cap. Assigning the Double
             ' quotient to a Long rounds it, so 100 rows with step 5 gives 20, and 12 rows with
             ' step 5 gives 2.
-            prcntrows = selected_rng.Rows.Count / sumrowintrv
+            groupCount = selected_rng.Rows.Count / sumrowintrv
             ' This exit restores calculation and events itself because it leaves before the common
             ' reset at the end.
-            If prcntrows > 10000 Then
+            If groupCount > 10000 Then
                 MsgBox(LocalizationService.T("The rows supposed to be selected based on interval must be less than 10,000 rows."), vbCritical, LocalizationService.T("Select Interval Rows / Columns"))
                 Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
                 Globals.ThisAddIn.Application.EnableEvents = True
@@ -266,12 +266,12 @@ Public Class UCselectinterval
                 If get_out = True Then
                     Exit For
                 End If
-                ' vch is 1 after the first group, so the 0 % text is shown once per run.
-                If vch = 0 Then
+                ' zeroShown is 1 after the first group, so the 0 % text is shown once per run.
+                If zeroShown = 0 Then
                     Label5.Text = "0 % (Press 'ESC' to Cancel)"
                     Label5.Refresh()
                 End If
-                vch = 1
+                zeroShown = 1
                 If entirerows = True Then
                     If selectrows = 1 Then
                         ' A single cell is enough here because the whole row is taken by EntireRow
@@ -300,13 +300,13 @@ Public Class UCselectinterval
                 Else
                     rng = Globals.ThisAddIn.Application.Union(rng, temprng)
                 End If
-                bch = bch + 1
-                perc = (bch / prcntrows) * 100
+                groupsDone = groupsDone + 1
+                perc = (groupsDone / groupCount) * 100
                 ' The label is redrawn only every 5 points or at 100, so each group does not force
                 ' a repaint.
                 If perc - percent >= 5 Or perc = 100 Then
 
-                    Label5.Text = CInt((bch / prcntrows) * 100) & " % (Press 'ESC' to cancel)"
+                    Label5.Text = CInt((groupsDone / groupCount) * 100) & " % (Press 'ESC' to cancel)"
                     Label5.Refresh()
                     percent = perc
                 End If
@@ -327,7 +327,7 @@ Public Class UCselectinterval
         If chkcolumns.Checked = True Then
 
             Dim sumcolumnintrv As Integer = interval + selectrows
-            prcntrows = selected_rng.Columns.Count / sumcolumnintrv
+            groupCount = selected_rng.Columns.Count / sumcolumnintrv
             Label5.Visible = True
             Label5.Text = "Preparing..."
             Label5.Refresh()
@@ -338,11 +338,11 @@ Public Class UCselectinterval
                 If get_out = True Then
                     Exit For
                 End If
-                If vch = 0 Then
+                If zeroShown = 0 Then
                     Label5.Text = "0 % (Press 'ESC' to Cancel)"
                     Label5.Refresh()
                 End If
-                vch = 1
+                zeroShown = 1
                 If entirerows = True Then
                     If selectrows = 1 Then
 
@@ -381,11 +381,11 @@ Public Class UCselectinterval
                 Else
                     rng = Globals.ThisAddIn.Application.Union(rng, temprng)
                 End If
-                bch = bch + 1
-                perc = (bch / prcntrows) * 100
+                groupsDone = groupsDone + 1
+                perc = (groupsDone / groupCount) * 100
                 If perc - percent >= 5 Or perc = 100 Then
 
-                    Label5.Text = CInt((bch / prcntrows) * 100) & " % (Press 'ESC' to cancel)"
+                    Label5.Text = CInt((groupsDone / groupCount) * 100) & " % (Press 'ESC' to cancel)"
                     Label5.Refresh()
                     percent = perc
                 End If
@@ -408,9 +408,9 @@ Public Class UCselectinterval
 
         End If
         ' Clears the Static counters so the next click starts from 0 %.
-        vch = 0
+        zeroShown = 0
         selected_rng = Nothing
-        bch = 0
+        groupsDone = 0
         perc = 0
         percent = 0
         Label5.Visible = False
