@@ -357,8 +357,7 @@ Public Class UCselectinterval
                         ' "C:E".
                         mi = Split(wsp.Cells(l, selected_rng.Cells(l).column).Address(), "$")(1)
                         ma = Split(wsp.Cells(l, selected_rng.Cells(l).column + selectrows - 1).Address(), "$")(1)
-                        Dim asdf As String = mi & ":" & ma & ""
-                        temprng = wsp.Range(asdf)
+                        temprng = wsp.Range(mi & ":" & ma & "")
 
                     End If
 
