@@ -36,7 +36,7 @@ Dim rng As Excel.Range
 Dim usedRng As Excel.Range
 Dim isSameRange As Boolean
 Dim ws As Excel.Worksheet
-Dim ventana1
+Dim selectionAddress
   ws = CType(Globals.ThisAddIn.Application.ActiveSheet, _
     Excel.Worksheet)
 
@@ -60,7 +60,7 @@ If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
 Exit Sub
 End If
-    ventana1 = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
+    selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
 
  ' Intersect with the used range trims the selection to the area that holds data, so blank rows
  ' below the data are skipped.
@@ -174,7 +174,7 @@ If rSplitByChars.Checked Then
 Dim rng As Excel.Range
 Dim usedRng As Excel.Range
 Dim ws As Excel.Worksheet
-Dim ventana1
+Dim selectionAddress
   ws = CType(Globals.ThisAddIn.Application.ActiveSheet, _
     Excel.Worksheet)
 
@@ -185,7 +185,7 @@ If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
 Exit Sub
 End If
-    ventana1 = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
+    selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
 
  rng = CType(Globals.ThisAddIn.Application.Intersect( _
     usedRng, _
@@ -287,7 +287,7 @@ If rfirstandlast.Checked Then
 Dim rng As Excel.Range
 Dim usedRng As Excel.Range
 Dim ws As Excel.Worksheet
-Dim ventana1
+Dim selectionAddress
   ws = CType(Globals.ThisAddIn.Application.ActiveSheet, _
     Excel.Worksheet)
 
@@ -298,7 +298,7 @@ If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
 Exit Sub
 End If
-    ventana1 = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
+    selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
 
  rng = CType(Globals.ThisAddIn.Application.Intersect( _
     usedRng, _
