@@ -42,19 +42,16 @@ Dim selectionAddress
 
   ' When the whole sheet is selected, its used range is taken instead, so the loop does not walk
   ' every row of the sheet.
-  isSameRange = (CType(ws.Range(ws.Cells(1), _
-    ws.Cells(ws.Rows.Count, ws.Columns.Count)), _
-    Excel.Range).Address = _
+  isSameRange = (ws.Range(ws.Cells(1), _
+    ws.Cells(ws.Rows.Count, ws.Columns.Count)).Address = _
     Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
 
   If isSameRange Then
-    usedRng = CType(ws.Range( _
-      Globals.ThisAddIn.Application.ActiveSheet.UsedRange.address()), _
-      Excel.Range)
+    usedRng = ws.Range( _
+      Globals.ThisAddIn.Application.ActiveSheet.UsedRange.address())
   Else
-    usedRng = CType(ws.Range( _
-      Globals.ThisAddIn.Application.ActiveWindow.Selection.address()), _
-      Excel.Range)
+    usedRng = ws.Range( _
+      Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
   End If
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
@@ -178,9 +175,8 @@ Dim selectionAddress
   ws = CType(Globals.ThisAddIn.Application.ActiveSheet, _
     Excel.Worksheet)
 
-    usedRng = CType(ws.Range( _
-      Globals.ThisAddIn.Application.ActiveWindow.Selection.address()), _
-      Excel.Range)
+    usedRng = ws.Range( _
+      Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
 Exit Sub
@@ -291,9 +287,8 @@ Dim selectionAddress
   ws = CType(Globals.ThisAddIn.Application.ActiveSheet, _
     Excel.Worksheet)
 
-    usedRng = CType(ws.Range( _
-      Globals.ThisAddIn.Application.ActiveWindow.Selection.address()), _
-      Excel.Range)
+    usedRng = ws.Range( _
+      Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
 Exit Sub
