@@ -111,9 +111,9 @@ Public Class UCconverthyperlinks
             ' A selection equal to the whole sheet's address is replaced by the used range, so a
             ' select-all does not make CountA and the later steps scan every cell of the sheet.
             If ws.Range(ws.Cells(1), ws.Cells(ws.Rows.Count, ws.Columns.Count)).Address(, , XlReferenceStyle.xlA1) = xl.ActiveWindow.Selection.address Then
-                UserInputRange = CType(ws.Range(xl.ActiveSheet.UsedRange.address), Microsoft.Office.Interop.Excel.Range)
+                UserInputRange = ws.Range(xl.ActiveSheet.UsedRange.address)
             Else
-                UserInputRange = CType(ws.Range(xl.ActiveWindow.Selection.address), Microsoft.Office.Interop.Excel.Range)
+                UserInputRange = ws.Range(xl.ActiveWindow.Selection.address)
             End If
         Catch : End Try
         Return UserInputRange
