@@ -566,7 +566,7 @@ Public Class UCcomments
                     Try
                         ' Data goes in rows 2 to done+1, below the header. For example, 3 comments
                         ' fill A2:C4.
-                        Dim rng As Excel.Range = CType(sh.Range(sh.Cells(2, 1), sh.Cells(CInt(done) + 1, 3)), Excel.Range)
+                        Dim rng As Excel.Range = sh.Range(sh.Cells(2, 1), sh.Cells(CInt(done) + 1, 3))
                         If done = totalComments Then
                             rng.Value = arr
                         Else
