@@ -419,14 +419,14 @@ ErrorHandler:
             ' Formula mode writes one formula array per area; cells in hidden rows
             ' or columns keep their existing formulas
             Dim done As Long = 0, lastPct As Integer = 0
-            Dim wbk As Microsoft.Office.Interop.Excel.Worksheet = Nothing
-            Try : wbk = rRange.Worksheet : Catch : End Try
+            Dim resultSheet As Microsoft.Office.Interop.Excel.Worksheet = Nothing
+            Try : resultSheet = rRange.Worksheet : Catch : End Try
 
             For Each area As Microsoft.Office.Interop.Excel.Range In cellsWithValue.Areas
                 ScanKeyboard("")
                 If get_out Then Exit For
 
-                If useformula AndAlso wbk IsNot Nothing Then
+                If useformula AndAlso resultSheet IsNot Nothing Then
                     Dim rw As Long = area.Rows.Count
                     Dim cl As Long = area.Columns.Count
                     Dim vals As Object = Nothing
@@ -438,7 +438,7 @@ ErrorHandler:
                     Dim destRow As Long = rRange.Row + (area.Row - baseRow)
                     Dim destCol As Long = rRange.Column + (area.Column - baseCol)
                     Dim dest As Microsoft.Office.Interop.Excel.Range = Nothing
-                    Try : dest = wbk.Range(wbk.Cells(destRow, destCol), wbk.Cells(destRow + rw - 1, destCol + cl - 1)) : Catch : End Try
+                    Try : dest = resultSheet.Range(resultSheet.Cells(destRow, destCol), resultSheet.Cells(destRow + rw - 1, destCol + cl - 1)) : Catch : End Try
                     If dest IsNot Nothing Then
                         'Read the formula array
                         Dim fArr As Object = Nothing
