@@ -54,7 +54,7 @@ Public Class UCcalendar
                 Dim totalCellCount As Long = 0
                 Try : totalCellCount = rngSelection.Cells.Count : Catch : End Try
 
-                Dim Exl = HardenExcel(xl)
+                Dim savedState = HardenExcel(xl)
                 ' out is set by ScanKeyboard when Escape is pressed, so it must be cleared before
                 ' the loop or an earlier cancel would stop this run at once.
                 out = False ' reset soft cancel flag
@@ -85,7 +85,7 @@ Public Class UCcalendar
                     MsgBox(LocalizationService.T("Error:") & ex.Message, vbCritical, LocalizationService.T("Calendar"))
                 Finally
                     HideLabel()
-                    SoftenExcel(xl, Exl)
+                    SoftenExcel(xl, savedState)
                 End Try
             End If
         End If
