@@ -148,14 +148,14 @@ Public Class UCsheetscompare
 
   Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
     If MsgBox(LocalizationService.T("Old and New sheets must have the same format and number of columns, do you want to continue?"), MsgBoxStyle.YesNo, LocalizationService.T("Compare Sheets")) = vbYes Then
-      Dim stest As String = ""
-      If coldsheet.Text = "" Then stest += "Old Sheet" & vbCrLf
-      If cnewsheet.Text = "" Then stest += "New Sheet" & vbCrLf
+      Dim missingFields As String = ""
+      If coldsheet.Text = "" Then missingFields += "Old Sheet" & vbCrLf
+      If cnewsheet.Text = "" Then missingFields += "New Sheet" & vbCrLf
       ' A key column is required only in keyed mode.
-      If rbasedoncolumn.Checked And (ccolumn.Text = "") Then stest += "Based on Column" & vbCrLf
+      If rbasedoncolumn.Checked And (ccolumn.Text = "") Then missingFields += "Based on Column" & vbCrLf
 
-      If stest <> "" Then
-        MsgBox(stest, vbCritical, LocalizationService.T("Missing Data"))
+      If missingFields <> "" Then
+        MsgBox(missingFields, vbCritical, LocalizationService.T("Missing Data"))
         Exit Sub
       End If
 
