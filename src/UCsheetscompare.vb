@@ -604,7 +604,7 @@ Public Class UCsheetscompare
       ' Each cell of column B compares its own value with the kind, e.g. ="Added".
       Dim f1 As String = "=""" & kind & """"
       ' Type 1 is a cell-value rule (xlCellValue); operator 3 is xlEqual.
-      Dim cond As Object = rng.FormatConditions.Add(Type:=1, Operator:=3, Formula1:=f1)
+      Dim cond As Object = rng.FormatConditions.Add(Type:=Excel.XlFormatConditionType.xlCellValue, Operator:=Excel.XlFormatConditionOperator.xlEqual, Formula1:=f1)
       cond.Interior.Color = oleColor
     Catch
     End Try
