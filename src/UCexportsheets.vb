@@ -20,8 +20,7 @@ Public Class UCexportsheets
         ' starts ticked.
         For InxSheet As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
             cklsheets.Items.Add(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(InxSheet).Name)
-            Dim state = CheckState.Checked
-            cklsheets.SetItemCheckState((InxSheet - 1), state)
+            cklsheets.SetItemCheckState((InxSheet - 1), CheckState.Checked)
         Next
         ' This runs after the defaults and the sheet list are set, so stored settings override the
         ' defaults.
@@ -260,11 +259,10 @@ Public Class UCexportsheets
                                 ' workbook is not exported twice.
                                 Continue For
 PDF:
-                                Dim xlTypePDF As Excel.XlFixedFormatType = Excel.XlFixedFormatType.xlTypePDF
                                 ' IgnorePrintAreas:=True exports the whole sheet rather than any
                                 ' print area set on it. From:=1 starts at the first page.
                                 Err.Clear()
-                                newwb.ExportAsFixedFormat(Type:=xlTypePDF, Filename:=path & "\" & newwb.Sheets(1).Name & thefile, Quality:=Excel.XlFixedFormatQuality.xlQualityStandard, IncludeDocProperties:=True, IgnorePrintAreas:=True, From:=1, OpenAfterPublish:=False)
+                                newwb.ExportAsFixedFormat(Type:=Excel.XlFixedFormatType.xlTypePDF, Filename:=path & "\" & newwb.Sheets(1).Name & thefile, Quality:=Excel.XlFixedFormatQuality.xlQualityStandard, IncludeDocProperties:=True, IgnorePrintAreas:=True, From:=1, OpenAfterPublish:=False)
                                 If Err.Number <> 0 Then exportFailed = True
                                 ' Close(False) discards the temporary copy without a save prompt.
                                 ' Only the PDF file remains.
@@ -297,16 +295,14 @@ PDF:
 
     Private Sub btnall_Click(sender As Object, e As EventArgs) Handles btnall.Click
         For InxSheet As Integer = 0 To cklsheets.Items.Count - 1
-            Dim itemstate = CheckState.Checked
-            cklsheets.SetItemCheckState(InxSheet, itemstate)
+            cklsheets.SetItemCheckState(InxSheet, CheckState.Checked)
         Next
     End Sub
 
     Private Sub btnnone_Click(sender As Object, e As EventArgs) Handles btnnone.Click
 
         For InxSheet As Integer = 0 To cklsheets.Items.Count - 1
-            Dim itemstate = CheckState.Unchecked
-            cklsheets.SetItemCheckState(InxSheet, itemstate)
+            cklsheets.SetItemCheckState(InxSheet, CheckState.Unchecked)
         Next
     End Sub
 
@@ -492,8 +488,7 @@ PDF:
 
         For InxSheet As Long = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
             cklsheets.Items.Add(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(InxSheet).Name)
-            Dim state = CheckState.Checked
-            cklsheets.SetItemCheckState((InxSheet - 1), state)
+            cklsheets.SetItemCheckState((InxSheet - 1), CheckState.Checked)
         Next
 
     End Sub
