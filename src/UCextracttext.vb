@@ -114,7 +114,7 @@ Public Class UCextracttext
                 If chkIgnoreDuplicates.Checked = True Then
                     extractIgnoreDuplicates = True
                 End If
-                Ws2 = rng2.Worksheet.Name.ToString
+                Ws2 = rng2.Worksheet.Name
                 Wb2 = rng2.Worksheet.Parent.Name
                 Dim rngUnion As Range = Nothing
                 Try

@@ -28,11 +28,11 @@ Partial Public Class UCformulahelper
             rng = Globals.ThisAddIn.Application.Range(txtFormulaCell.Text)
             ' Ws2/Wb2 and Ws3/Wb3 receive the same names. Wb3/Ws3 are what the date check and the
             ' character-count pattern use to read argument cells.
-            Ws2 = rng.Worksheet.Name.ToString
+            Ws2 = rng.Worksheet.Name
             ' Worksheet.Parent is the workbook, so this is the name that indexes the Workbooks
             ' collection.
             Wb2 = rng.Worksheet.Parent.Name
-            Ws3 = rng.Worksheet.Name.ToString
+            Ws3 = rng.Worksheet.Name
             Wb3 = rng.Worksheet.Parent.Name
             'formula starts here
 

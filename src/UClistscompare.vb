@@ -374,7 +374,7 @@ GFinal:
         ' Application.Range in btnOK_Click therefore resolves it on the right sheet.
         txtRange1.Text = RefRange.Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
 D:
-        Ws1 = RefRange.Worksheet.Name.ToString
+        Ws1 = RefRange.Worksheet.Name
         Wb1 = RefRange.Worksheet.Parent.Name
 
     End Sub
@@ -392,7 +392,7 @@ D:
         ' Same external address form as for list 1.
         txtRange2.Text = RefRange.Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
 D:
-        Ws2 = RefRange.Worksheet.Name.ToString
+        Ws2 = RefRange.Worksheet.Name
         Wb2 = RefRange.Worksheet.Parent.Name
 
     End Sub

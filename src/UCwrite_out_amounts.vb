@@ -218,7 +218,7 @@ Public Class UCwrite_out_amounts
 
         ' The names are taken once, so all writes go to the result cell's sheet even when another
         ' sheet is active.
-        Ws2 = rng.Worksheet.Name.ToString
+        Ws2 = rng.Worksheet.Name
         Wb2 = rng.Worksheet.Parent.Name
 
         ' Static locals keep their values between clicks. The start rows are reset here, while
