@@ -156,8 +156,7 @@ Public Class UCinsertempty
     End Sub
 
     Public Function TXT2RNG(text) As Object
-        Dim c As Object = CType(text, Excel.Range)
-        TXT2RNG = c
+        TXT2RNG = CType(text, Excel.Range)
     End Function
 
     Private Sub UCinsertempty_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
