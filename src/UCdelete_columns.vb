@@ -674,40 +674,40 @@ Public Class UCdelete_columns
 
     Private Sub rbemptycols_KeyDown(sender As Object, e As KeyEventArgs) Handles rbemptycols.KeyDown
         On Error Resume Next
-        ' Key code 13 is Enter, which runs Apply as if the button were clicked.
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        ' Enter runs Apply as if the button were clicked.
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub rbleastoneemptycell_KeyDown(sender As Object, e As KeyEventArgs) Handles rbleastoneemptycell.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub txtspecifiedvalue_KeyDown(sender As Object, e As KeyEventArgs) Handles txtspecifiedvalue.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub rbidenticalcols_KeyDown(sender As Object, e As KeyEventArgs) Handles rbidenticalcols.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
 
     End Sub
 
     Private Sub rbhiddencolumns_KeyDown(sender As Object, e As KeyEventArgs) Handles rbhiddencolumns.KeyDown
         On Error Resume Next
 
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub rbselection_KeyDown(sender As Object, e As KeyEventArgs) Handles rbselection.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub rbcurrentsheet_KeyDown(sender As Object, e As KeyEventArgs) Handles rbcurrentsheet.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
 
