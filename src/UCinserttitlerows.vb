@@ -368,14 +368,14 @@ Error_Handling:
         Dim msg As String = ""
         ' Validation messages
         If txtTitlesRange.Text = "" Then
-            msg = msg & LocalizationService.T("-Titles range is missing.") & Chr(13) & Chr(10)
+            msg = msg & LocalizationService.T("-Titles range is missing.") & vbCrLf
         End If
 
         If txtInsertRange.Text = "" Then
-            msg = msg & LocalizationService.T("-Insert range is missing.") & Chr(13) & Chr(10)
+            msg = msg & LocalizationService.T("-Insert range is missing.") & vbCrLf
         End If
         If UDinterval.Text = "" Then
-            msg = msg & LocalizationService.T("-Interval rows is missing.") & Chr(13) & Chr(10)
+            msg = msg & LocalizationService.T("-Interval rows is missing.") & vbCrLf
         End If
 
         If msg <> "" Then
