@@ -393,7 +393,7 @@ Public Class UCfunctions
     Private Shared Function CleanText(ByVal s As String) As String
         ' CRLF is replaced before the single CR and LF, so a Windows line break becomes one space,
         ' not two. No-break spaces become ordinary spaces.
-        Dim u As String = s.Replace(vbCrLf, " ").Replace(ChrW(13), " ").Replace(ChrW(10), " ").Replace(vbTab, " ").Replace(ChrW(160), " ")
+        Dim u As String = s.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ").Replace(vbTab, " ").Replace(ChrW(160), " ")
         ' Removes the remaining control characters, plus the zero-width space and the byte-order
         ' mark.
         Return System.Text.RegularExpressions.Regex.Replace(u, "[\p{Cc}" & ChrW(&H200B) & ChrW(&HFEFF) & "]", "")
