@@ -41,9 +41,9 @@ Partial Public Class Ribbon1
         End Try
         If va Is Nothing Then Return 0
 
-        Dim visible As Range = va
+        Dim visible As Range = Nothing
         Try
-            visible = va.SpecialCells(XlCellType.xlCellTypeVisible)
+            visible = If(va.Cells.Count = 1, va, va.SpecialCells(XlCellType.xlCellTypeVisible))
         Catch
             ' non visible
         End Try
@@ -128,11 +128,12 @@ Partial Public Class Ribbon1
         readinglayout_prev = xlSheet.Cells
         ' Every expression condition with formula "=ROW()>0" or "=1" on the sheet is deleted,
         ' including ones not added here. Unchecking therefore just leaves the highlight cleared.
-        For Each xlcondition As FormatCondition In readinglayout_prev.FormatConditions
+        For i As Integer = readinglayout_prev.FormatConditions.Count To 1 Step -1
+            Dim xlcondition As FormatCondition = TryCast(readinglayout_prev.FormatConditions(i), FormatCondition)
             If xlcondition.Type = XlFormatConditionType.xlExpression And _
                 (xlcondition.Formula1 = "=ROW()>0" Or xlcondition.Formula1 = "=1") Then _
                 xlcondition.Delete()
-        Next xlcondition
+        Next i
 
         If Globals.Ribbons.Ribbon1.btnreadinglayout.Checked Then
             Dim mygrid As Range = xlSheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
@@ -199,6 +200,7 @@ Partial Public Class Ribbon1
         ' example 230 → 240. IIf evaluates both branches, so UCcomments.f is read even when w > 0.
         Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcomments", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_comments IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_comments)
         CTP_comments = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcomments(), " ")
         ' The pane stays hidden while width and dock position are set.
         CTP_comments.Visible = False
@@ -230,7 +232,7 @@ Partial Public Class Ribbon1
 
         ' AutoFilter needs a header in A1. An empty A1 is filled temporarily and cleared again,
         ' with bc recording this.
-        If xlSheet.Range("A1").Value = Nothing Then
+        If xlSheet.Range("A1").Value Is Nothing Then
             xlSheet.Range("A1").Value = "Autofilter"
             bc = False
         End If

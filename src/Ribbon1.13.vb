@@ -26,7 +26,8 @@ Partial Public Class Ribbon1
             ' its initial 0.
             Dim w As integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCfillblankcells", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-            ' A new pane is added on every click, and the field then refers to that newest pane.
+            ' The pane of an earlier click is removed, so one pane stays and the field refers to it.
+            If CTP_fillblankcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_fillblankcells)
             CTP_fillblankcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCfillblankcells, " ")
             ' The pane stays hidden while its width and dock position are applied, and is shown
             ' once both are set.
@@ -54,6 +55,7 @@ Partial Public Class Ribbon1
         Else
             Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCinsertcheckbox", Nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_insertchecboxes IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertchecboxes)
             CTP_insertchecboxes = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertcheckbox, " ")
             CTP_insertchecboxes.Visible = False
             CTP_insertchecboxes.Width = IIf(w>0, w, UCinsertcheckbox.f.Label3.Width+UCinsertcheckbox.f.Label3.Width/23)
@@ -75,6 +77,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCinsertoptionbuttons", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_insertoptionbuttons IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertoptionbuttons)
             CTP_insertoptionbuttons = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertoptionbuttons, " ")
             CTP_insertoptionbuttons.Visible = False
             CTP_insertoptionbuttons.Width = IIf(w>0, w, UCinsertoptionbuttons.f.Label3.Width+UCinsertoptionbuttons.f.Label3.Width/23)
@@ -96,6 +99,7 @@ Partial Public Class Ribbon1
         Else
             Dim w As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCdeleterows", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_delete_rows IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_rows)
             CTP_delete_rows = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleterows, " ")
             CTP_delete_rows.Visible = False
             CTP_delete_rows.Width = IIf(w>0, w, UCdeleterows.f.Label1.Width+UCdeleterows.f.Label1.Width/23)
@@ -117,6 +121,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCdelete_columns", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_delete_columns IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_delete_columns)
             CTP_delete_columns = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdelete_columns, " ")
             CTP_delete_columns.Visible = False
             CTP_delete_columns.Width = IIf(w>0, w, UCdelete_columns.f.Label1.Width+UCdelete_columns.f.Label1.Width/23)
@@ -138,6 +143,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCdeleteillustrations", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_deleteillustrations IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_deleteillustrations)
             CTP_deleteillustrations = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdeleteillustrations, " ")
             CTP_deleteillustrations.Visible = False
             CTP_deleteillustrations.Width = IIf(w>0, w, UCdeleteillustrations.f.Label3.Width+UCdeleteillustrations.f.Label3.Width/23)
@@ -170,8 +176,8 @@ Partial Public Class Ribbon1
         If objDocument Is Nothing Then Exit Sub
         Dim lCount As Long
         Dim lIndex As Long
-        ' If this read fails, the exception leaves this sub, and the caller's On Error Resume Next
-        ' continues after the call.
+        ' If this read fails, lCount keeps 0 and the protected-project message is shown.
+        On Error Resume Next
         lCount = objDocument.VBProject.VBComponents.Count
         On Error GoTo 0
         If lCount < 1 Then
@@ -220,6 +226,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCremovespaces", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_remove_spaces IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_remove_spaces)
             CTP_remove_spaces = Globals.ThisAddIn.CustomTaskPanes.Add(New UCremovespaces, " ")
             CTP_remove_spaces.Visible = False
             CTP_remove_spaces.Width = IIf(w>0, w, UCremovespaces.f.Label1.Width+UCremovespaces.f.Label1.Width/23)
@@ -241,6 +248,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCchangecase", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_changecase IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_changecase)
             CTP_changecase = Globals.ThisAddIn.CustomTaskPanes.Add(New UCchangecase, " ")
             CTP_changecase.Visible = False
             CTP_changecase.Width = IIf(w>0, w, UCchangecase.f.Label3.Width+UCchangecase.f.Label3.Width/23)
@@ -262,6 +270,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCchars_numbers", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_chars_numbers IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_chars_numbers)
             CTP_chars_numbers = Globals.ThisAddIn.CustomTaskPanes.Add(New UCchars_numbers, " ")
             CTP_chars_numbers.Visible = False
             CTP_chars_numbers.Width = IIf(w>0, w, UCchars_numbers.f.Label3.Width+UCchars_numbers.f.Label3.Width/23)
@@ -283,6 +292,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCsplit", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_split IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_split)
             CTP_split = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsplit, " ")
             CTP_split.Visible = False
             CTP_split.Width = IIf(w>0, w, UCsplit.f.Label3.Width+UCsplit.f.Label3.Width/23)
@@ -304,6 +314,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCremovebyposition", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_remove_by_position IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_remove_by_position)
             CTP_remove_by_position = Globals.ThisAddIn.CustomTaskPanes.Add(New UCremovebyposition, " ")
             CTP_remove_by_position.Visible = False
             CTP_remove_by_position.Width = IIf(w>0, w, UCremovebyposition.f.Label1.Width+UCremovebyposition.f.Label1.Width/23)
@@ -325,6 +336,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCreversetextorder", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_reverse_text_order IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_reverse_text_order)
             CTP_reverse_text_order = Globals.ThisAddIn.CustomTaskPanes.Add(New UCreversetextorder, " ")
             CTP_reverse_text_order.Visible = False
             CTP_reverse_text_order.Width = IIf(w>0, w, UCreversetextorder.f.Label1.Width+UCreversetextorder.f.Label1.Width/23)
@@ -346,6 +358,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCshadeeveryotherrow", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_shadeeveryotherrow IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_shadeeveryotherrow)
             CTP_shadeeveryotherrow = Globals.ThisAddIn.CustomTaskPanes.Add(New UCshadeeveryotherrow, " ")
             CTP_shadeeveryotherrow.Visible = False
             CTP_shadeeveryotherrow.Width = IIf(w>0, w, UCshadeeveryotherrow.f.Label1.Width+UCshadeeveryotherrow.f.Label1.Width/23)
@@ -368,6 +381,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCduplicatesformat", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_duplicatesformat IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_duplicatesformat)
             CTP_duplicatesformat = Globals.ThisAddIn.CustomTaskPanes.Add(New UCduplicatesformat, " ")
             CTP_duplicatesformat.Visible = False
             CTP_duplicatesformat.Width = IIf(w>0, w, UCduplicatesformat.f.Label3.Width+UCduplicatesformat.f.Label3.Width/23)
@@ -389,6 +403,7 @@ Partial Public Class Ribbon1
         Else
             Dim w as Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes","UCconverthyperlinks", nothing) 'Width
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_converthyperlinks IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_converthyperlinks)
             CTP_converthyperlinks = Globals.ThisAddIn.CustomTaskPanes.Add(New UCconverthyperlinks, " ")
             CTP_converthyperlinks.Visible = False
             CTP_converthyperlinks.Width = IIf(w>0, w, UCconverthyperlinks.f.Label3.Width+UCconverthyperlinks.f.Label3.Width/23)
@@ -432,6 +447,7 @@ Partial Public Class Ribbon1
         Dim width As Integer
         width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertbeforeafter", Nothing)
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+        If CTP_insertbeforeafter IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertbeforeafter)
         CTP_insertbeforeafter = Globals.ThisAddIn.CustomTaskPanes.Add _
                (New UCinsertbeforeafter(), " ")
         CTP_insertbeforeafter.Visible = False
@@ -580,6 +596,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_countbycolor IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_countbycolor)
             CTP_countbycolor = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcountbycolor, " ")
             CTP_countbycolor.Visible = False
             CTP_countbycolor.Width = IIf(v > 0, v, UCcountbycolor.f.Label3.Width + (UCcountbycolor.f.Label3.Width / 23))
@@ -604,6 +621,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_write_out_amounts IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_write_out_amounts)
             CTP_write_out_amounts = Globals.ThisAddIn.CustomTaskPanes.Add(New UCwrite_out_amounts, " ")
             CTP_write_out_amounts.Visible = False
             CTP_write_out_amounts.Width = IIf(v > 0, v, UCwrite_out_amounts.f.Label3.Width + (UCwrite_out_amounts.f.Label3.Width / 23))
@@ -637,6 +655,7 @@ Partial Public Class Ribbon1
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
             '  _____________________________________________________________________________________________________________________________
+            If CTP_merge IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_merge)
             CTP_merge = Globals.ThisAddIn.CustomTaskPanes.Add(New UCmerge, " ")
             ' The pane is kept hidden while its width and dock position are set, so it first
             ' appears already sized and docked.
@@ -647,8 +666,7 @@ Partial Public Class Ribbon1
             CTP_merge.Width = IIf(v > 0, v, UCmerge.f.Label3.Width + (UCmerge.f.Label3.Width / 23))
             ' All panes share CTP_dock_position, so they dock on the same side.
             CTP_merge.DockPosition = CTP_dock_position
-            ' Each click adds a new pane to CustomTaskPanes and replaces the reference held in
-            ' CTP_merge. Panes from earlier clicks are not removed here.
+            ' The pane of an earlier click was removed before this one was added.
             CTP_merge.Visible = True
             '  _____________________________________________________________________________________________________________________________
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
@@ -673,8 +691,9 @@ Partial Public Class Ribbon1
         Dim winDimension As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcellformat", Nothing)
         With Globals.ThisAddIn.Application
             ' The cursor value set here is put back at the end of the block.
-            .Cursor = 2
-            ' Each click adds a new pane and replaces the reference held in CTP_cellformat.
+            .Cursor = Excel.XlMousePointer.xlWait
+            ' The pane of an earlier click is removed, and the new pane replaces it in CTP_cellformat.
+            If CTP_cellformat IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_cellformat)
             CTP_cellformat = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcellformat(), " ")
             ' The pane stays hidden while it is sized and docked, so it first appears at its final
             ' width and position.
@@ -685,7 +704,7 @@ Partial Public Class Ribbon1
             ' All panes share one dock position, CTP_dock_position.
             CTP_cellformat.DockPosition = CTP_dock_position
             CTP_cellformat.Visible = True
-            .Cursor = -4143
+            .Cursor = Excel.XlMousePointer.xlDefault
         End With
     End Sub
 End Class

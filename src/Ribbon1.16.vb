@@ -51,7 +51,7 @@ Partial Public Class Ribbon1
         If readValue2 = "arabic" Then msg = msg & "الأوراق المخفية : " & c2 & vbNewLine & vbNewLine
         If readValue2 = "german" Then msg = msg & "Versteckte Blätter : " & c2 & vbNewLine
         If readValue2 = "italian" Then msg = msg & "Fogli nascosti : " & c2 & vbNewLine & vbNewLine
-        If readValue2 = "spanish" Then msg = msg & "Hidden Sheets : " & c2 & vbNewLine & vbNewLine
+        If readValue2 = "spanish" Then msg = msg & "Hojas ocultas : " & c2 & vbNewLine & vbNewLine
 
         ' "+" binds tighter than "&", so the counts are added before being appended: 3 visible and
         ' 2 hidden give "5", not "32".
@@ -124,6 +124,8 @@ Partial Public Class Ribbon1
                 ' Value is the stored value, so a number such as 12.5 becomes "12.5" and counts as
                 ' one word.
                 tmp = c.Value
+                ' Line breaks and tabs inside the cell separate words just like spaces.
+                tmp = Replace(Replace(Replace(tmp, vbCr, " "), vbLf, " "), vbTab, " ")
                 tmp = Trim(tmp)
                 ' Non-blank text starts at one word, and each pass below adds one per remaining
                 ' space run: "one two three" gives 1, then 2, then 3.

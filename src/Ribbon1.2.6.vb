@@ -15,6 +15,7 @@ Partial Public Class Ribbon1
         Dim intersection As Excel.Range
         Dim j As Long
         Dim lastCell As Excel.Range
+        Dim calcMode As Excel.XlCalculation
 
 
         ' When this flag is False, the registration form is shown instead of running the command.
@@ -73,8 +74,9 @@ Partial Public Class Ribbon1
 
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlWait
 
-            ' Calculation is manual while cells are colored. It is set back to automatic at the
-            ' end, whatever it was before.
+            ' Calculation is manual while cells are colored. It is set back to the mode it had
+            ' before at the end.
+            calcMode = Globals.ThisAddIn.Application.Calculation
             Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationManual
 
             With intersection
@@ -143,9 +145,6 @@ Partial Public Class Ribbon1
                                 ' Only the first cell of each duplicate group gets a new index.
                                 ' Later cells in the group copy its color, which is already set
                                 ' because both the loop and Find go in row order.
-                                Calc.Interior.ColorIndex = j
-                                j = j + 1
-
                                 ' Palette indexes run from 1 to 56. Starting at 3, at most 54
                                 ' groups get their own color before this stop.
                                 If j > 56 Then
@@ -176,6 +175,8 @@ Partial Public Class Ribbon1
                                     ' calculation, the cursor and the progress window.
                                     Exit For
                                 Else
+                                    Calc.Interior.ColorIndex = j
+                                    j = j + 1
 
                                     ' Goes straight to the progress step for this cell.
                                     GoTo NoColorMsg
@@ -194,15 +195,10 @@ Partial Public Class Ribbon1
 
                             ' This line finds the value of the first cell 
                             ' just like the line of code above it. 
-                            If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, MatchCase:=False, After:=lastCell).Address = Calc.Address Then
+                            If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, SearchOrder:=Microsoft.Office.Interop.Excel.XlSearchOrder.xlByRows, SearchDirection:=Microsoft.Office.Interop.Excel.XlSearchDirection.xlNext, LookIn:=Microsoft.Office.Interop.Excel.XlFindLookIn.xlValues, MatchCase:=False, After:=lastCell).Address = Calc.Address Then
 
-                                ' This Find leaves LookIn and SearchOrder out. Excel then reuses
-                                ' the settings from the last Find, including the ones set in the
-                                ' numeric branch.
-                                Calc.Interior.ColorIndex = j
-
-                                j = j + 1
-
+                                ' This Find sets LookIn and SearchOrder itself, so the settings
+                                ' from the last Find are not reused.
                                 If j > 56 Then
                                     Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
                                     If readValue2 = "english" Or readValue2 = "" Then
@@ -227,13 +223,15 @@ Partial Public Class Ribbon1
 
                                     Exit For
                                 Else
+                                    Calc.Interior.ColorIndex = j
+                                    j = j + 1
                                     GoTo NoColorMsg
                                 End If
 
                             Else
                                 ' This line colors the cell 
                                 ' just like the method above.
-                                Calc.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, MatchCase:=False, After:=lastCell).Interior.ColorIndex
+                                Calc.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, SearchOrder:=Microsoft.Office.Interop.Excel.XlSearchOrder.xlByRows, SearchDirection:=Microsoft.Office.Interop.Excel.XlSearchDirection.xlNext, LookIn:=Microsoft.Office.Interop.Excel.XlFindLookIn.xlValues, MatchCase:=False, After:=lastCell).Interior.ColorIndex
 
                             End If
                         End If
@@ -252,7 +250,7 @@ NoColorMsg:
 
             End If
 
-            Globals.ThisAddIn.Application.Calculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.Calculation = calcMode
             Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
             wnd.Hide()
             ' Reset so the next run starts from an empty bar.

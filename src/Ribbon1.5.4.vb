@@ -53,7 +53,8 @@ Partial Public Class Ribbon1
         End If
 
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
-        ' Calculation is set to manual for the loop and set back to automatic at the end.
+        ' Calculation is set to manual for the loop and set back to the user's mode at the end.
+        Dim calcMode As Excel.XlCalculation = Globals.ThisAddIn.Application.Calculation
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
         With Rng
             ' This is the last cell of the range. Using it as Find's After start makes the search
@@ -85,8 +86,6 @@ Partial Public Class Ribbon1
                         ' cells in row order, so the first occurrence is coloured before its
                         ' repeats.
                         If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Address = Rm.Address Then
-                            Rm.Interior.ColorIndex = i
-                            i = i + 1
                             If i > 56 Then
                                 Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
                                 If readValue2 = "english" Or readValue2 = "" Then
@@ -106,16 +105,16 @@ Partial Public Class Ribbon1
                                 End If
                                 Exit For
                             End If
+                            Rm.Interior.ColorIndex = i
+                            i = i + 1
                         Else
                             ' A repeat takes the colour already given to its first occurrence.
                             Rm.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Interior.ColorIndex
                         End If
                     Else
                         ' Find keeps LookIn and SearchOrder from its previous use, so the options
-                        ' left out here come from that earlier search.
-                        If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, MatchCase:=False, After:=Rng1).Address = Rm.Address Then
-                            Rm.Interior.ColorIndex = i
-                            i = i + 1
+                        ' are given here explicitly.
+                        If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Address = Rm.Address Then
                             If i > 56 Then
                                 Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
                                 If readValue2 = "english" Or readValue2 = "" Then
@@ -135,8 +134,10 @@ Partial Public Class Ribbon1
                                 End If
                                 Exit For
                             End If
+                            Rm.Interior.ColorIndex = i
+                            i = i + 1
                         Else
-                            Rm.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, MatchCase:=False, After:=Rng1).Interior.ColorIndex
+                            Rm.Interior.ColorIndex = Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Interior.ColorIndex
                         End If
                     End If
                 End If
@@ -160,7 +161,7 @@ Partial Public Class Ribbon1
                 MsgBox("Seleccione más de una celda NON-BLANCO", MsgBoxStyle.Critical, "Selección invalida")
             End If
         End If
-        Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic 'Return to the default option
+        Globals.ThisAddIn.Application.Calculation = calcMode
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
         wnd.Hide()
         ' The progress bar is reset so the next run starts at zero.

@@ -107,6 +107,7 @@ Partial Public Class Ribbon1
             ' A missing value converts to 0, which selects the computed default width below.
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectinterval", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_selectinterval IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectinterval)
             CTP_selectinterval = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectinterval, " ")
             ' The pane is kept hidden while its width and dock position are set, and shown once
             ' they are in place.
@@ -129,6 +130,7 @@ Partial Public Class Ribbon1
             Dim my_Width As Integer
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectspecificcells", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_selectspecificcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectspecificcells)
             CTP_selectspecificcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectspecificcells, " ")
             CTP_selectspecificcells.Visible = False
             CTP_selectspecificcells.Width = IIf(my_Width > 0, my_Width, UCselectspecificcells.f.Label3.Width + UCselectspecificcells.f.Label3.Width / 23)
@@ -149,10 +151,9 @@ Partial Public Class Ribbon1
             Dim MySheet As Excel.Worksheet
             MySheet = Globals.ThisAddIn.Application.ActiveSheet
             myrange = MySheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-            ' Keeps the selected columns and extends from the first selected row to row
-            ' UsedRange.Rows.Count, which is the last used row when the used range starts at row
-            ' 1. Selection B3:C5 with used range A1:F40 gives B3:C40.
-            rng = MySheet.Range(MySheet.Cells(myrange.Rows(1).row, myrange.Cells(1).Column), MySheet.Cells(MySheet.UsedRange.Rows.Count, myrange.Cells(myrange.Columns.Count).column))
+            ' Keeps the selected columns and extends from the first selected row to the last used
+            ' row of the used range. Selection B3:C5 with used range A1:F40 gives B3:C40.
+            rng = MySheet.Range(MySheet.Cells(myrange.Rows(1).row, myrange.Cells(1).Column), MySheet.Cells(MySheet.UsedRange.Row + MySheet.UsedRange.Rows.Count - 1, myrange.Cells(myrange.Columns.Count).column))
             rng.Select()
         End If
     End Sub
@@ -167,10 +168,9 @@ Partial Public Class Ribbon1
             Dim MySheet As Excel.Worksheet
             MySheet = Globals.ThisAddIn.Application.ActiveSheet
             myrange = MySheet.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-            ' Keeps the selected rows and extends from the first selected column to column
-            ' UsedRange.Columns.Count, the last used column when the used range starts at column
-            ' A. Selection B3:C5 with used range A1:F40 gives B3:F5.
-            rng = MySheet.Range(MySheet.Cells(myrange.Rows(1).Row, myrange.Cells(1).Column), MySheet.Cells(myrange.Cells(myrange.Rows.Count, 1).Row, MySheet.UsedRange.Columns.Count))
+            ' Keeps the selected rows and extends from the first selected column to the last used
+            ' column of the used range. Selection B3:C5 with used range A1:F40 gives B3:F5.
+            rng = MySheet.Range(MySheet.Cells(myrange.Rows(1).Row, myrange.Cells(1).Column), MySheet.Cells(myrange.Cells(myrange.Rows.Count, 1).Row, MySheet.UsedRange.Column + MySheet.UsedRange.Columns.Count - 1))
             rng.Select()
         End If
     End Sub
@@ -184,6 +184,7 @@ Partial Public Class Ribbon1
             Dim my_Width As Integer
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertempty", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_insertempty IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertempty)
             CTP_insertempty = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertempty, " ")
             CTP_insertempty.Visible = False
             CTP_insertempty.Width = IIf(my_Width > 0, my_Width, UCinsertempty.f.Label3.Width + UCinsertempty.f.Label3.Width / 23)
@@ -202,6 +203,7 @@ Partial Public Class Ribbon1
             Dim my_Width As Integer
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCrandomgenerator", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If CTP_randomgenerator IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_randomgenerator)
             CTP_randomgenerator = Globals.ThisAddIn.CustomTaskPanes.Add(New UCrandomgenerator, " ")
             CTP_randomgenerator.Visible = False
             CTP_randomgenerator.Width = IIf(my_Width > 0, my_Width, UCrandomgenerator.f.Label3.Width + UCrandomgenerator.f.Label3.Width / 23)
@@ -220,6 +222,7 @@ Partial Public Class Ribbon1
             Dim my_Width As Integer
             my_Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCcalendar", Nothing)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
+            If myCustomTaskPane IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(myCustomTaskPane)
             myCustomTaskPane = Globals.ThisAddIn.CustomTaskPanes.Add(New UCcalendar, " ")
             myCustomTaskPane.Visible = False
             myCustomTaskPane.Width = IIf(my_Width > 0, my_Width, UCcalendar.f.Label3.Width + UCcalendar.f.Label3.Width / 23)

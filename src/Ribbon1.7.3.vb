@@ -28,6 +28,7 @@ Partial Public Class Ribbon1
         ' computed width below.
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCdatacleaning", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_datacleaning IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_datacleaning)
         CTP_datacleaning = Globals.ThisAddIn.CustomTaskPanes.Add(New UCdatacleaning, " ")
         ' Width and dock position are set while the pane is hidden, and it is shown only
         ' afterwards.
@@ -62,6 +63,7 @@ Partial Public Class Ribbon1
 
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCsheetscompare", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_sheetscompare IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_sheetscompare)
         CTP_sheetscompare = Globals.ThisAddIn.CustomTaskPanes.Add(New UCsheetscompare, " ")
         CTP_sheetscompare.Visible = False
         CTP_sheetscompare.Width = IIf(width_pane > 0, width_pane, UCsheetscompare.f.Label3.Width + UCsheetscompare.f.Label3.Width / 23)
@@ -192,6 +194,7 @@ Partial Public Class Ribbon1
         End If
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectinterval", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_selectinterval IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectinterval)
         CTP_selectinterval = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectinterval, " ")
         CTP_selectinterval.Visible = False
         CTP_selectinterval.Width = IIf(width_pane > 0, width_pane, UCselectinterval.f.Label3.Width + UCselectinterval.f.Label3.Width / 23)
@@ -209,6 +212,7 @@ Partial Public Class Ribbon1
         End If
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCselectspecificcells", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_selectspecificcells IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_selectspecificcells)
         CTP_selectspecificcells = Globals.ThisAddIn.CustomTaskPanes.Add(New UCselectspecificcells, " ")
         CTP_selectspecificcells.Visible = False
         CTP_selectspecificcells.Width = IIf(width_pane > 0, width_pane, UCselectspecificcells.f.Label3.Width + UCselectspecificcells.f.Label3.Width / 23)
@@ -226,9 +230,9 @@ Partial Public Class Ribbon1
         End If
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         Dim rng2 As Excel.Range = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        ' This keeps the selection's columns and runs down to the row numbered
-        ' UsedRange.Rows.Count. With B3:D5 selected and used range A1:F40, the result is B3:D40.
-        rng = ws.Range(ws.Cells(rng2.Rows(1).row, rng2.Cells(1).Column), ws.Cells(ws.UsedRange.Rows.Count, rng2.Cells(rng2.Columns.Count).column))
+        ' This keeps the selection's columns and runs down to the last row of the
+        ' used range. With B3:D5 selected and used range A1:F40, the result is B3:D40.
+        rng = ws.Range(ws.Cells(rng2.Rows(1).row, rng2.Cells(1).Column), ws.Cells(ws.UsedRange.Rows(ws.UsedRange.Rows.Count).Row, rng2.Cells(rng2.Columns.Count).column))
         rng.Select()
     End Sub
 
@@ -241,9 +245,9 @@ Partial Public Class Ribbon1
         End If
         Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
         Dim rng2 As Excel.Range = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        ' This keeps the selection's rows and runs right to the column numbered
-        ' UsedRange.Columns.Count. With B3:D5 selected and used range A1:F40, the result is B3:F5.
-        rng = ws.Range(ws.Cells(rng2.Rows(1).row, rng2.Cells(1).Column), ws.Cells(rng2.Rows(rng2.Rows.Count).Row, ws.UsedRange.Columns.Count))
+        ' This keeps the selection's rows and runs right to the last column of the
+        ' used range. With B3:D5 selected and used range A1:F40, the result is B3:F5.
+        rng = ws.Range(ws.Cells(rng2.Rows(1).row, rng2.Cells(1).Column), ws.Cells(rng2.Rows(rng2.Rows.Count).Row, ws.UsedRange.Columns(ws.UsedRange.Columns.Count).Column))
         rng.Select()
     End Sub
 
@@ -256,6 +260,7 @@ Partial Public Class Ribbon1
         End If
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCinsertempty", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_insertempty IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_insertempty)
         CTP_insertempty = Globals.ThisAddIn.CustomTaskPanes.Add(New UCinsertempty, " ")
         CTP_insertempty.Visible = False
         CTP_insertempty.Width = IIf(width_pane > 0, width_pane, UCinsertempty.f.Label3.Width + UCinsertempty.f.Label3.Width / 23)
@@ -273,6 +278,7 @@ Partial Public Class Ribbon1
         End If
         Dim width_pane As Integer = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\Panes", "UCrandomgenerator", Nothing)
         Globals.ThisAddIn.Application.Cursor = XlMousePointer.xlWait
+        If CTP_randomgenerator IsNot Nothing Then Globals.ThisAddIn.CustomTaskPanes.Remove(CTP_randomgenerator)
         CTP_randomgenerator = Globals.ThisAddIn.CustomTaskPanes.Add(New UCrandomgenerator, " ")
         CTP_randomgenerator.Visible = False
         CTP_randomgenerator.Width = IIf(width_pane > 0, width_pane, UCrandomgenerator.f.Label3.Width + UCrandomgenerator.f.Label3.Width / 23)

@@ -50,8 +50,10 @@ Public NotInheritable Class ThisAddIn
 
         If Globals.Ribbons.Ribbon1.btnreadinglayout.Checked Then
             Dim myfc As Excel.FormatCondition
+            Dim fci As Integer
 
-            For Each myfc In mprocedures.readinglayout_prev.FormatConditions
+            For fci = mprocedures.readinglayout_prev.FormatConditions.Count To 1 Step -1
+                myfc = mprocedures.readinglayout_prev.FormatConditions(fci)
                 ' Only expression conditions whose formula is exactly =ROW()>0 or =1 count as
                 ' highlighting, and other conditional formats stay. The same texts are tested in
                 ' WorkbookBeforeClose, so a change must be made in both.
@@ -101,14 +103,15 @@ Public NotInheritable Class ThisAddIn
 
             ' Each sheet is selected in turn because the inner loop's bound is read from
             ' Selection.
-            For r = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Sheets.Count
+            For r = 1 To Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
                 Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(r).Name).select() ' selezione foglio per creare formati condizionali e passi per tutte le colonne
 
                 For c = Globals.ThisAddIn.Application.Selection.rows.count To 1 Step -1
                     ' Overwrites the shared readinglayout_prev, which SheetSelectionChange also
                     ' reads.
                     mprocedures.readinglayout_prev = Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(r).Name).Cells ' intera selezione
-                    For Each myfc In mprocedures.readinglayout_prev.FormatConditions
+                    For fci As Integer = mprocedures.readinglayout_prev.FormatConditions.Count To 1 Step -1
+                        myfc = mprocedures.readinglayout_prev.FormatConditions(fci)
                         If myfc.Type = Excel.XlFormatConditionType.xlExpression And _
                         (myfc.Formula1 = "=ROW()>0" Or myfc.Formula1 = "=1") Then
                             myfc.Delete()
@@ -121,8 +124,8 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     ''' <summary>
-    ''' Backs up the workbook only when the BCK key exists and BKUPALLALWAYS is True. Any failure,
-    ''' including a failed copy, is skipped and the open continues.
+    ''' Backs up the workbook only when the BCK key exists and BKUPALLALWAYS is True. A failed
+    ''' backup is reported in a message; any other failure is skipped. The open continues.
     ''' </summary>
     Private Sub Application_WorkbookOpen(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles Application.WorkbookOpen
         On Error Resume Next
@@ -130,28 +133,31 @@ Public NotInheritable Class ThisAddIn
         If Globals.ThisAddIn.Application.ActiveWorkbook.Path = "" Then  '////////// AGGIUNTO 11/01/2020
             Exit Sub
         End If
-        Dim scriptregistry As Microsoft.Win32.RegistryKey
+        Dim backupKey As Microsoft.Win32.RegistryKey
         Dim backupfolder, backupfile As String
-        scriptregistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\BCK", True)
-        If scriptregistry IsNot Nothing Then 'Check if the key already exists.
+        backupKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\BCK", True)
+        If backupKey IsNot Nothing Then 'Check if the key already exists.
             ' A missing value reads as False, so no backup is made unless the value has been set.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\BCK", "BKUPALLALWAYS", False) = True Then
+                Err.Clear()
                 ' The folder comes from a separate key. When it is missing or empty, the backup is
                 ' written beside the workbook instead.
                 backupfolder = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings\DFE\DSE", "BKD", Nothing)
                 If backupfolder <> "" Then
                     ' The name is the base name, a space, then day, abbreviated month, four-digit
-                    ' year, a space and hhmmss. Two opens within the same second give the same
-                    ' name, and that copy fails silently.
-                    backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy hhmmss")
+                    ' year, a space and HHmmss. Two opens within the same second give the same
+                    ' name, and that copy fails.
+                    backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy HHmmss")
                     ' The extension is taken from FullName, so the backup keeps the workbook's own
                     ' file type.
                     My.Computer.FileSystem.CopyFile(Globals.ThisAddIn.Application.ActiveWorkbook.FullName, backupfolder & "\" & backupfile & System.IO.Path.GetExtension(Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
                 Else
-                    backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy hhmmss")
+                    backupfile = CreateObject("scripting.filesystemobject").getbasename(Globals.ThisAddIn.Application.ActiveWorkbook.Name) & " " & Format(Now, "ddMMMyyyy HHmmss")
                     My.Computer.FileSystem.CopyFile(Globals.ThisAddIn.Application.ActiveWorkbook.FullName, Globals.ThisAddIn.Application.ActiveWorkbook.Path & "\" & backupfile & System.IO.Path.GetExtension(Globals.ThisAddIn.Application.ActiveWorkbook.FullName))
                 End If
+                If Err.Number <> 0 Then MsgBox("Backup could not be created: " & Err.Description, MsgBoxStyle.Critical, "Backup")
             End If
+            backupKey.Close()
         End If
     End Sub
 

@@ -21,7 +21,7 @@ Public Class UCcalendar
             Dim checkcount As Int64
             Try
                 Dim checkrange = wsRw(xl.ActiveWindow.Selection.address)
-                checkcount = checkrange.Rows.Count * checkrange.Columns.Count
+                checkcount = CLng(checkrange.Rows.Count) * CLng(checkrange.Columns.Count)
             Catch : End Try
             If checkcount > 5000000 Then
                 MsgBox(LocalizationService.T("-You selected a huge range, Please select a smaller range."),
@@ -46,14 +46,15 @@ Public Class UCcalendar
                 ' Only visible cells are written, so filtered or hidden rows keep their values.
                 ' SpecialCells throws when nothing is visible, leaving Nothing and writing
                 ' nothing.
-                rngSelection = wsRw(xl.ActiveWindow.Selection.Address).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+                Dim picked As Excel.Range = wsRw(xl.ActiveWindow.Selection.Address)
+                rngSelection = If(picked.Cells.Count = 1, picked, picked.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
             Catch : End Try
 
             If rngSelection IsNot Nothing AndAlso rngSelection.Cells.Count <> 0 Then
                 Dim totalCellCount As Long = 0
                 Try : totalCellCount = rngSelection.Cells.Count : Catch : End Try
 
-                Dim Exl = HardenExcel(xl)
+                Dim savedState = HardenExcel(xl)
                 ' out is set by ScanKeyboard when Escape is pressed, so it must be cleared before
                 ' the loop or an earlier cancel would stop this run at once.
                 out = False ' reset soft cancel flag
@@ -84,7 +85,7 @@ Public Class UCcalendar
                     MsgBox(LocalizationService.T("Error:") & ex.Message, vbCritical, LocalizationService.T("Calendar"))
                 Finally
                     HideLabel()
-                    SoftenExcel(xl, Exl)
+                    SoftenExcel(xl, savedState)
                 End Try
             End If
         End If
@@ -202,9 +203,10 @@ Public Class UCcalendar
 
         End If
 
+        If key IsNot Nothing Then key.Close()
         txtformat.Text = v_dateformat
-        ' get1 reads txtformat again through the TextBox branch, after the default above.
-        get1()
+        ' LoadRememberedSettings reads txtformat again through the TextBox branch, after the default above.
+        LoadRememberedSettings()
 
 
     End Sub
@@ -212,7 +214,7 @@ Public Class UCcalendar
     ''' Restores saved values to direct child controls and to controls inside group boxes. Each
     ''' value name is Me.Name plus the control name, the same scheme that RememberMySettings writes.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not key Is Nothing Then
@@ -284,6 +286,7 @@ Public Class UCcalendar
 
             End If
         End If
+        If key IsNot Nothing Then key.Close()
     End Sub
 
     Private Sub UCcalendar_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
@@ -308,11 +311,11 @@ Public Class UCcalendar
     End Sub
 
     ''' <summary>
-    ''' Writes every child control value under the same names that get1 reads.
+    ''' Writes every child control value under the same names that LoadRememberedSettings reads.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
         For Each ctl As Control In Me.Controls
@@ -375,6 +378,7 @@ Public Class UCcalendar
 
         Next
 
+        If key IsNot Nothing Then key.Close()
 
     End Sub
 
@@ -385,7 +389,6 @@ Public Class UCcalendar
         Me.txtformat.Text = "yyyy-MMM-dd"
         v_dateformat = "yyyy-MMM-dd"
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "txtformat", "yyyy-MMM-dd")
-        v_dateformat = "dd-MMM-yyyy"
 
     End Sub
 End Class

@@ -75,15 +75,15 @@ Public Class UCchangecase
                             Exit Sub
                         End If
 
-                        Dim usableNulls As Microsoft.Office.Interop.Excel.Range = Nothing
+                        Dim visibleCells As Microsoft.Office.Interop.Excel.Range = Nothing
                         Try
                             ' Keeps only visible cells, so filtered or hidden rows stay untouched.
                             ' If this throws, for example because no cell is visible, the whole
                             ' intersect is used instead.
-                            usableNulls = inter.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible, Missing.Value)
+                            visibleCells = If(inter.Cells.Count = 1, inter, inter.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible, Missing.Value))
                         Catch
                         End Try
-                        If Not usableNulls Is Nothing Then inter = usableNulls
+                        If Not visibleCells Is Nothing Then inter = visibleCells
                         ' The backup is taken before any cell is written.
                         If chkbackupsheet.Checked = True Then mprocedures.CopySheet()
                         Dim totalCells As Long = 0
@@ -274,7 +274,7 @@ Public Class UCchangecase
         On Error Resume Next
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
 
     ''' <summary>
@@ -282,7 +282,7 @@ Public Class UCchangecase
     ''' control name, for example "UCchangecase" + "chkbackupsheet". A missing check or radio value
     ''' reads as True.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not rk Is Nothing Then
@@ -331,6 +331,7 @@ Public Class UCchangecase
                     End If
                 Next
             End If
+            rk.Close()
         End If
     End Sub
 
@@ -345,12 +346,13 @@ Public Class UCchangecase
 
     ''' <summary>
     ''' Creates the key first so that the writes have a target. The value names must match the ones
-    ''' get1 reads, so renaming a control loses its stored setting.
+    ''' LoadRememberedSettings reads, so renaming a control loses its stored setting.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rk As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        rk.Close()
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is GroupBox Then
                 For Each cb As CheckBox In ctl.Controls.OfType (Of CheckBox)()

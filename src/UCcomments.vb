@@ -566,7 +566,7 @@ Public Class UCcomments
                     Try
                         ' Data goes in rows 2 to done+1, below the header. For example, 3 comments
                         ' fill A2:C4.
-                        Dim rng As Excel.Range = CType(sh.Range(sh.Cells(2, 1), sh.Cells(CInt(done) + 1, 3)), Excel.Range)
+                        Dim rng As Excel.Range = sh.Range(sh.Cells(2, 1), sh.Cells(CInt(done) + 1, 3))
                         If done = totalComments Then
                             rng.Value = arr
                         Else
@@ -909,9 +909,9 @@ Public Class UCcomments
 
         ' Saved range text is always empty, because Remember clears both range boxes before
         ' saving.
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
 
         Dim regkey1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -1009,6 +1009,7 @@ Public Class UCcomments
                 Next
 
             End If
+            regkey1.Close()
         End If
 
     End Sub
@@ -1057,10 +1058,10 @@ Public Class UCcomments
         txtRange1.Text = ""
         txtRange2.Text = ""
 
-        ' Values are written under the names get1 reads: this control's Name followed by the
+        ' Values are written under the names LoadRememberedSettings reads: this control's Name followed by the
         ' child's Name. Booleans are stored as text.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
-        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True).Close()
 
         For Each control As Control In Me.Controls
 

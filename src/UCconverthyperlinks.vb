@@ -111,9 +111,9 @@ Public Class UCconverthyperlinks
             ' A selection equal to the whole sheet's address is replaced by the used range, so a
             ' select-all does not make CountA and the later steps scan every cell of the sheet.
             If ws.Range(ws.Cells(1), ws.Cells(ws.Rows.Count, ws.Columns.Count)).Address(, , XlReferenceStyle.xlA1) = xl.ActiveWindow.Selection.address Then
-                UserInputRange = CType(ws.Range(xl.ActiveSheet.UsedRange.address), Microsoft.Office.Interop.Excel.Range)
+                UserInputRange = ws.Range(xl.ActiveSheet.UsedRange.address)
             Else
-                UserInputRange = CType(ws.Range(xl.ActiveWindow.Selection.address), Microsoft.Office.Interop.Excel.Range)
+                UserInputRange = ws.Range(xl.ActiveWindow.Selection.address)
             End If
         Catch : End Try
         Return UserInputRange
@@ -419,14 +419,14 @@ ErrorHandler:
             ' Formula mode writes one formula array per area; cells in hidden rows
             ' or columns keep their existing formulas
             Dim done As Long = 0, lastPct As Integer = 0
-            Dim wbk As Microsoft.Office.Interop.Excel.Worksheet = Nothing
-            Try : wbk = rRange.Worksheet : Catch : End Try
+            Dim resultSheet As Microsoft.Office.Interop.Excel.Worksheet = Nothing
+            Try : resultSheet = rRange.Worksheet : Catch : End Try
 
             For Each area As Microsoft.Office.Interop.Excel.Range In cellsWithValue.Areas
                 ScanKeyboard("")
                 If get_out Then Exit For
 
-                If useformula AndAlso wbk IsNot Nothing Then
+                If useformula AndAlso resultSheet IsNot Nothing Then
                     Dim rw As Long = area.Rows.Count
                     Dim cl As Long = area.Columns.Count
                     Dim vals As Object = Nothing
@@ -438,7 +438,7 @@ ErrorHandler:
                     Dim destRow As Long = rRange.Row + (area.Row - baseRow)
                     Dim destCol As Long = rRange.Column + (area.Column - baseCol)
                     Dim dest As Microsoft.Office.Interop.Excel.Range = Nothing
-                    Try : dest = wbk.Range(wbk.Cells(destRow, destCol), wbk.Cells(destRow + rw - 1, destCol + cl - 1)) : Catch : End Try
+                    Try : dest = resultSheet.Range(resultSheet.Cells(destRow, destCol), resultSheet.Cells(destRow + rw - 1, destCol + cl - 1)) : Catch : End Try
                     If dest IsNot Nothing Then
                         'Read the formula array
                         Dim fArr As Object = Nothing
@@ -560,11 +560,11 @@ ErrorHandler:
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
         txtResultRange.Text = ""
-        get1()
+        LoadRememberedSettings()
         RefreshUiState()
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkSubKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         ' Settings are stored as values named Me.Name plus the control name under this key. The
@@ -645,7 +645,7 @@ ErrorHandler:
     Private Sub RememberMySettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
 
-        ' The key is created first so the later reads in get1 find it.
+        ' The key is created first so the later reads in LoadRememberedSettings find it.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
         Dim rkSubKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 

@@ -76,7 +76,7 @@ Public Class UCdatacleaning
         Dim rv As Microsoft.Office.Interop.Excel.Range = Nothing
         ' SpecialCells raises an error when no cell matches. rv then stays Nothing and the
         ' unfiltered range is kept. Otherwise hidden and filtered-out rows are skipped.
-        Try : rv = br.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible) : Catch : End Try
+        Try : rv = If(br.Cells.Count = 1, br, br.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible)) : Catch : End Try
         If rv IsNot Nothing Then br = rv
         Dim ne As Boolean = False
         ' If CountA fails, ne stays False and the user gets the blank-cells message.
@@ -274,7 +274,7 @@ Public Class UCdatacleaning
         On Error Resume Next
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1() 'getting settings from the registry in the Sub RememberMySettingsToolStripMenuItem_Click
+        LoadRememberedSettings() 'getting settings from the registry in the Sub RememberMySettingsToolStripMenuItem_Click
     End Sub
 
     ''' <summary>
@@ -282,7 +282,7 @@ Public Class UCdatacleaning
     ''' apply. Keys are Me.Name joined with the control name, the same keys
     ''' RememberMySettingsToolStripMenuItem_Click writes.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         '----Getting UI settings from the registry-----
         On Error Resume Next
         '---setting checkbox checked or unchecked-----
@@ -352,13 +352,14 @@ Public Class UCdatacleaning
 
     ''' <summary>
     ''' Saves every check box, radio, text box and number box, inside group boxes and at the top
-    ''' level, under the keys get1 reads.
+    ''' level, under the keys LoadRememberedSettings reads.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         '----Creating subkeys in the HKEY_CURRENT_USER registry key----
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If reg IsNot Nothing Then reg.Close()
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is GroupBox Then
                 '----Save checkbox state into registry----
@@ -406,7 +407,7 @@ Public Class UCdatacleaning
     End Sub
 
     ''' <summary>
-    ''' Deleting the stored values, chktrim included, makes get1 fall back to the defaults next
+    ''' Deleting the stored values, chktrim included, makes LoadRememberedSettings fall back to the defaults next
     ''' time. DeleteValue raises an error for a missing value, and On Error Resume Next carries on
     ''' past it.
     ''' </summary>

@@ -277,9 +277,10 @@ Public Class UCdelete_columns
         If at Is Nothing Then Return
 
         Dim sv As String = If(specificValue, "")
-        Dim accA As New Dictionary(Of Integer, ColAgg)() : Dim tc As Long = 0
+        Dim accA As New Dictionary(Of Integer, ColAgg)() : Dim tc As Long = 0 : Dim hdrRow As Long = 0
         Try
             ' tc stays 0 if the count fails, and ShowProgress then shows nothing.
+            hdrRow = at.Row
             tc = at.Cells.Count
         Catch
         End Try
@@ -294,12 +295,15 @@ Public Class UCdelete_columns
                 ScanKeyboard("") : If get_out Then Exit For
                 Dim rc As Long = area.Rows.Count, cc As Long = area.Columns.Count
                 Dim co0 As Long = area.Column
+                Dim ro0 As Long = area.Row
                 Dim v As Object = Nothing
                 Try
                     ' One COM read per area gives a 1-based 2-D array; a one-cell area gives a
                     ' scalar instead, which oneCell handles.
                     v = area.Value
-                Catch
+                Catch ex As Exception
+                    MsgBox(LocalizationService.T("Error:") & ex.Message, MsgBoxStyle.Critical, LocalizationService.T("Delete columns"))
+                    get_out = True : Exit For
                 End Try
                 Dim oneCell As Boolean = (rc * cc = 1)
                 For dc As Long = 1 To cc
@@ -323,10 +327,14 @@ Public Class UCdelete_columns
                             End Try
                         End If
                         ' Nothing and DBNull read as "", so a blank cell sets HasEmpty and any
-                        ' other cell adds to NonBlank. The match compares text forms, so a number
-                        ' 5 matches the text "5".
+                        ' other cell, except the header row with the header option, adds to
+                        ' NonBlank. The match compares text forms, so a number 5 matches the text "5".
                         Dim sv2 As String = CellStr(vr)
-                        If sv2 = "" Then g.HasEmpty = True Else g.NonBlank += 1
+                        If sv2 = "" Then
+                            g.HasEmpty = True
+                        ElseIf Not (flagHeader > 0 AndAlso ro0 + dr - 1 = hdrRow) Then
+                            g.NonBlank += 1
+                        End If
                         If sv2 = sv Then g.HasMatch = True
                         ln += 1
                     Next
@@ -347,9 +355,9 @@ Public Class UCdelete_columns
         For Each kvp As KeyValuePair(Of Integer, ColAgg) In accA
             Dim match As Boolean = False
             Select Case mode
-                ' With the header option, NonBlank <= 1, so a column with one non-blank cell in
-                ' any scanned row still counts as empty.
-                Case ColPredicate.Empty : match = (kvp.Value.NonBlank <= flagHeader)
+                ' With the header option, the header row is not counted in NonBlank, so a column
+                ' whose only non-blank cell is its header still counts as empty.
+                Case ColPredicate.Empty : match = (kvp.Value.NonBlank = 0)
                 Case ColPredicate.AtLeastOneEmpty : match = kvp.Value.HasEmpty
                 Case ColPredicate.SpecifiedValue : match = kvp.Value.HasMatch
             End Select
@@ -385,7 +393,7 @@ Public Class UCdelete_columns
         Dim seen As New HashSet(Of Integer)()
         Dim tc As Long = 0
         Try
-            tc = at.Columns.Count
+            For Each ar As Excel.Range In at.Areas : tc += ar.Columns.Count : Next
         Catch
         End Try
         Dim st As ExcelState = HardenExcel(xl) : get_out = False
@@ -560,13 +568,13 @@ Public Class UCdelete_columns
     Private Sub UCdeleterows_Load(sender As Object, e As EventArgs) _
       Handles MyBase.Load
         On Error Resume Next
-        ' f keeps the most recently loaded panel. get1 runs after the defaults so saved values
+        ' f keeps the most recently loaded panel. LoadRememberedSettings runs after the defaults so saved values
         ' override them.
         f = Me : LocalizationService.Instance.ApplyTo(Me)
         rbselection.Checked = True
         If rbidenticalcols.Checked = False Then chkIdentiaclIgnoreHeaders.Enabled = False
 
-        get1()
+        LoadRememberedSettings()
     End Sub
     Dim fnt As Font
     Public Shared f As UCdelete_columns
@@ -575,7 +583,7 @@ Public Class UCdelete_columns
     ''' only when the settings key exists; missing check and radio values default to True, text to
     ''' "".
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim startKey = Registry.CurrentUser.OpenSubKey(
  "Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -640,6 +648,7 @@ Public Class UCdelete_columns
                     End If
                 Next
             End If
+            startKey.Close()
         End If
 
 
@@ -665,40 +674,40 @@ Public Class UCdelete_columns
 
     Private Sub rbemptycols_KeyDown(sender As Object, e As KeyEventArgs) Handles rbemptycols.KeyDown
         On Error Resume Next
-        ' Key code 13 is Enter, which runs Apply as if the button were clicked.
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        ' Enter runs Apply as if the button were clicked.
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub rbleastoneemptycell_KeyDown(sender As Object, e As KeyEventArgs) Handles rbleastoneemptycell.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub txtspecifiedvalue_KeyDown(sender As Object, e As KeyEventArgs) Handles txtspecifiedvalue.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub rbidenticalcols_KeyDown(sender As Object, e As KeyEventArgs) Handles rbidenticalcols.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
 
     End Sub
 
     Private Sub rbhiddencolumns_KeyDown(sender As Object, e As KeyEventArgs) Handles rbhiddencolumns.KeyDown
         On Error Resume Next
 
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub rbselection_KeyDown(sender As Object, e As KeyEventArgs) Handles rbselection.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
     Private Sub rbcurrentsheet_KeyDown(sender As Object, e As KeyEventArgs) Handles rbcurrentsheet.KeyDown
         On Error Resume Next
-        If e.KeyCode = 13 Then btnOK_Click(Nothing, EventArgs.Empty)
+        If e.KeyCode = Keys.Enter Then btnOK_Click(Nothing, EventArgs.Empty)
     End Sub
 
 
@@ -719,7 +728,7 @@ Public Class UCdelete_columns
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        ' Creates the key if needed, then writes the same value names get1 reads.
+        ' Creates the key if needed, then writes the same value names LoadRememberedSettings reads.
         Dim result = My.Computer.Registry.CurrentUser.CreateSubKey(
    "Software\Symetra\Dose for Excel\Settings\DDF")
         Dim startKey = Registry.CurrentUser.OpenSubKey(
@@ -781,10 +790,12 @@ Public Class UCdelete_columns
                 Next
             End If
         Next
+        result.Close()
+        startKey.Close()
     End Sub
 
     ''' <summary>
-    ''' UI defaults are set first, then stored values are removed, so get1 later finds no
+    ''' UI defaults are set first, then stored values are removed, so LoadRememberedSettings later finds no
     ''' rbemptycols value and applies defaults.
     ''' </summary>
     Private Sub ResetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResetToolStripMenuItem.Click

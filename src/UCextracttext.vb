@@ -114,7 +114,7 @@ Public Class UCextracttext
                 If chkIgnoreDuplicates.Checked = True Then
                     extractIgnoreDuplicates = True
                 End If
-                Ws2 = rng2.Worksheet.Name.ToString
+                Ws2 = rng2.Worksheet.Name
                 Wb2 = rng2.Worksheet.Parent.Name
                 Dim rngUnion As Range = Nothing
                 Try
@@ -122,7 +122,8 @@ Public Class UCextracttext
                     ' rows, and SpecialCells(visible) skips filtered or hidden rows. It throws
                     ' when nothing is visible, which leaves rngUnion as Nothing and nothing is
                     ' written.
-                    rngUnion = xl1.Intersect(rng1, xl1.ActiveSheet.UsedRange).SpecialCells(XlCellType.xlCellTypeVisible)
+                    Dim inUse As Range = xl1.Intersect(rng1, xl1.ActiveSheet.UsedRange)
+                    rngUnion = If(inUse.Cells.Count = 1, inUse, inUse.SpecialCells(XlCellType.xlCellTypeVisible))
                 Catch
                 End Try
                 If Not rngUnion Is Nothing AndAlso rngUnion.Cells.Count <> 0 Then
@@ -350,13 +351,12 @@ Public Class UCextracttext
             ' number skips duplicates.
             If (Not dupes) Or (dupes And InStr(1, delim2 & extr & delim2, delim2 & this & delim2) = 0) Then
                 pos2 += 1
-                If pos = 0 Then
-                    extr = extr & delim2 & this
-                    delim2 = delim
-                ElseIf pos2 = pos Then
+                If pos2 = pos Then
                     extr = this
                     Exit Do
                 End If
+                extr = extr & delim2 & this
+                delim2 = delim
             End If
             first = last + Len(strbetween2)
         Loop
@@ -421,11 +421,11 @@ L0:
             txtBetween1.Enabled = False
             txtBetween2.Enabled = False
             chkOccurrence.Enabled = False
-            If Not chkOccurrence.Checked Then
+            If chkOccurrence.Checked Then
                 UDOccurrence.Enabled = False
             End If
             chkExractDelimeter.Enabled = False
-            If Not chkExractDelimeter.Checked Then
+            If chkExractDelimeter.Checked Then
                 txtExractDelimeter.Enabled = False
             End If
             chkIgnoreDuplicates.Enabled = False
@@ -456,9 +456,9 @@ L0:
         ToolTip1.SetToolTip(Me.pOccurrencetoExtract, LocalizationService.T("Specify what position matched to extract"))
         ToolTip1.SetToolTip(Me.PExtractDelimeter, LocalizationService.T("Specify a delimeter which separate the extracted text like '-'"))
         ToolTip1.SetToolTip(Me.pIgnoreDuplicates, LocalizationService.T("Ignore the duplicates of extracted text occurrences"))
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkOpened As Microsoft.Win32.RegistryKey = Nothing
         rkOpened = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -527,6 +527,7 @@ L0:
                     End If
                 Next c
             End If
+            rkOpened.Close()
         End If
     End Sub
     Private Sub btnselect2_Click(sender As Object, e As EventArgs) Handles btnselect.Click
@@ -560,9 +561,10 @@ L0:
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rkOpened As Microsoft.Win32.RegistryKey
         rkOpened = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If Not rkOpened Is Nothing Then rkOpened.Close()
         For Each c As System.Windows.Forms.Control In Me.Controls
             If TypeOf (c) Is System.Windows.Forms.GroupBox Then
                 Dim gb As System.Windows.Forms.GroupBox = c

@@ -37,18 +37,19 @@ Public Class UCfillblankcells
         ' This shared reference lets other code reach the open pane.
         UCfillblankcells.f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
     ''' <summary>
     ''' Settings are read only when the key exists. Value names are Me.Name followed by the control
     ''' name, for example "UCfillblankcellsrDown". A stored value that fails to convert leaves its
     ''' control as it was.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim key As RegistryKey
         key = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not key Is Nothing Then
+            key.Close()
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "rBasedonValues", True) = "" Then
                 Me.rBasedonValues.Checked = True
                 Me.rDown.Checked = True
@@ -114,12 +115,13 @@ Public Class UCfillblankcells
 
     ''' <summary>
     ''' Saves controls on the pane itself and one level inside group boxes, using the same value
-    ''' names that get1 reads.
+    ''' names that LoadRememberedSettings reads.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If Not key Is Nothing Then key.Close()
 
         For Each c As Control In Me.Controls
             If TypeOf c Is GroupBox Then
@@ -320,7 +322,7 @@ Public Class UCfillblankcells
         ' The whole formula array is written in one call. Cells that were not filled get back
         ' their own formula text, so their contents do not change. Number formats are copied
         ' afterwards from each run's source cell, so filled cells look like the cell they copied.
-        Try : R.Formula = fmls : Catch : End Try
+        Try : R.Formula = fmls : Catch ex_ As Exception : MsgBox(LocalizationService.T("Error:") & ex_.Message, MsgBoxStyle.Critical, LocalizationService.T("Fill Blank Cells")) : Exit Sub : End Try
 
         For Each run As Tuple(Of Long, Long, String) In formatRuns
             Try
@@ -735,7 +737,7 @@ continue25:
 
         If Not unionR Is Nothing Then
             ' One write sets every blank cell at once.
-            Try : unionR.Value = StrTxtFixedValue : Catch : End Try
+            Try : unionR.Value = StrTxtFixedValue : Catch ex_ As Exception : MsgBox(LocalizationService.T("Error:") & ex_.Message, MsgBoxStyle.Critical, LocalizationService.T("Fill Blank Cells")) : End Try
         End If
     End Sub
 

@@ -9,8 +9,11 @@ Partial Public Class UCformulahelper
         ListBox1.Items.Clear()
         ' Both sides are lower-cased, so matching ignores case. The text sits between "*"
         ' wildcards, so an empty search matches every item. The characters ?, # and [ typed in the
-        ' search act as Like pattern characters.
-        ListBox1.Items.AddRange(items.Where(Function(s) LCase(s) Like "*" & LCase(txtsearch.Text) & "*").ToArray)
+        ' search act as Like pattern characters; an unmatched [ leaves the list empty.
+        Try
+            ListBox1.Items.AddRange(items.Where(Function(s) LCase(s) Like "*" & LCase(txtsearch.Text) & "*").ToArray)
+        Catch ex As ArgumentException
+        End Try
         lblcountformulas.Text = LocalizationService.T("formulas: ") & ListBox1.Items.Count
     End Sub
 
@@ -54,10 +57,10 @@ Partial Public Class UCformulahelper
         press4 = 0
         ' This runs after the items snapshot, so a restored search text filters the full formula
         ' list rather than an empty one.
-        get1()
+        LoadRememberedSettings()
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         ' If this key is missing, nothing is restored and the fields keep the hidden state set in
         ' Load.
@@ -109,13 +112,14 @@ Partial Public Class UCformulahelper
                 txtarg4.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & txtarg4.Name, "")
 
             End If
+            re.Close()
         End If
     End Sub
 
     Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox1.SelectedIndexChanged
         On Error Resume Next
         ' Every selection change clears the arguments, including the selection made while
-        ' restoring settings; get1 restores the arguments after the index.
+        ' restoring settings; LoadRememberedSettings restores the arguments after the index.
         txtarg1.Text = ""
         txtarg2.Text = ""
         txtarg3.Text = ""

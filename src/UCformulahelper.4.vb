@@ -1,4 +1,4 @@
-Imports exc = Microsoft.Office.Interop.Excel
+Imports Excel = Microsoft.Office.Interop.Excel
 
 Partial Public Class UCformulahelper
     Inherits UserControl
@@ -15,23 +15,24 @@ Partial Public Class UCformulahelper
             MsgBox(LocalizationService.T(ChrW(45) & "Result range is missing."), vbCritical, LocalizationService.T("Formula Helper"))
             ' Leaving by this path sets calculation to automatic and turns events on, whatever
             ' state they were in, so recalculation and events are not left off.
-            Globals.ThisAddIn.Application.Calculation = exc.XlCalculation.xlCalculationAutomatic
+            Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
             Globals.ThisAddIn.Application.EnableEvents = True
             Exit Sub
         Else
 
-            Dim rng As exc.Range
+            Dim rng As Excel.Range
+            On Error GoTo err1
             ' Application.Range resolves a bare address against the active sheet, and an address
             ' with a sheet name against that sheet. The sheet and workbook names taken below come
             ' from wherever it resolved.
             rng = Globals.ThisAddIn.Application.Range(txtFormulaCell.Text)
             ' Ws2/Wb2 and Ws3/Wb3 receive the same names. Wb3/Ws3 are what the date check and the
             ' character-count pattern use to read argument cells.
-            Ws2 = rng.Worksheet.Name.ToString
+            Ws2 = rng.Worksheet.Name
             ' Worksheet.Parent is the workbook, so this is the name that indexes the Workbooks
             ' collection.
             Wb2 = rng.Worksheet.Parent.Name
-            Ws3 = rng.Worksheet.Name.ToString
+            Ws3 = rng.Worksheet.Name
             Wb3 = rng.Worksheet.Parent.Name
             'formula starts here
 
@@ -43,7 +44,7 @@ Partial Public Class UCformulahelper
             ' msg is shared state that the checks only fill in. Clearing it here keeps a message
             ' from an earlier click from stopping this one.
             msg = ""
-            Dim r1 As exc.Range = Globals.ThisAddIn.Application.Workbooks(Wb2).Worksheets(Ws2).Range(txtFormulaCell.Text)
+            Dim r1 As Excel.Range = Globals.ThisAddIn.Application.Workbooks(Wb2).Worksheets(Ws2).Range(txtFormulaCell.Text)
             If ListBox1.SelectedItem Is Nothing Then
                 MsgBox(LocalizationService.T("Please select a formula"), vbCritical, LocalizationService.T("Formula Helper"))
             Else
@@ -91,7 +92,7 @@ Partial Public Class UCformulahelper
                             ' arg3 are used as years: cells holding 2020 and 2021 count from the
                             ' first day of 2020 through the last day of 2021. The IsDate checks
                             ' read those addresses on the result cell's sheet.
-                            If IsDate(Globals.ThisAddIn.Application.Workbooks(Wb3).Worksheets(Ws3).Range(txtarg2.Text).Value) = True And IsDate(Globals.ThisAddIn.Application.Workbooks(Wb3).Worksheets(Ws3).Range(txtarg3.Text).Value) = True Then
+                            If range_check(txtarg2.Text) = True AndAlso range_check(txtarg3.Text) = True AndAlso IsDate(Globals.ThisAddIn.Application.Workbooks(Wb3).Worksheets(Ws3).Range(txtarg2.Text).Value) = True AndAlso IsDate(Globals.ThisAddIn.Application.Workbooks(Wb3).Worksheets(Ws3).Range(txtarg3.Text).Value) = True Then
                                 ' COUNTIFS criteria are text, so the operator is quoted and joined
                                 ' to the computed bound with &. The range is tested twice, once
                                 ' per bound, and both bounds must hold.
@@ -1080,7 +1081,7 @@ Partial Public Class UCformulahelper
 
                             ' The lower bound is arg3, and EOMONTH(arg3,0) is the last day of
                             ' arg3's month.
-                            form = "=SUMIFS(" & arg1 & "," & arg2 & "," & Chr(34) & ">=" & Chr(34) & "&" & arg3 & "," & arg2 & "," & Chr(34) & "<" & Chr(34) & "&EOMONTH(" & arg3 & ",0))"
+                            form = "=SUMIFS(" & arg1 & "," & arg2 & "," & Chr(34) & ">=" & Chr(34) & "&" & arg3 & "," & arg2 & "," & Chr(34) & "<=" & Chr(34) & "&EOMONTH(" & arg3 & ",0))"
                             rng(1, 1).Formula = form
                             Exit Sub
                         Case 73 ' SumProduct for month
@@ -2479,7 +2480,7 @@ err1:
     ''' formula bare; a number or a word gives False and is quoted.</summary>
     Private Function range_check(ByVal arg As String) As Boolean
         Try
-            Dim rng As exc.Range = Globals.ThisAddIn.Application.Range(arg)
+            Dim rng As Excel.Range = Globals.ThisAddIn.Application.Range(arg)
             Return rng IsNot Nothing
         Catch
             Return False

@@ -22,8 +22,11 @@ Public Class UCfunctions
     Private Sub txtsearch_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtsearch.TextChanged
         ListBox1.Items.Clear()
         ' The search text becomes part of a Like pattern, so typing *, ?, # or [ acts as a
-        ' wildcard, not as a literal character.
-        ListBox1.Items.AddRange(items.Where(Function(s) LCase(s) Like "*" & LCase(txtsearch.Text) & "*").ToArray)
+        ' wildcard, not as a literal character. An unmatched [ leaves the list empty.
+        Try
+            ListBox1.Items.AddRange(items.Where(Function(s) LCase(s) Like "*" & LCase(txtsearch.Text) & "*").ToArray)
+        Catch ex As ArgumentException
+        End Try
         lblcountformulas.Text = LocalizationService.T("functions: ") & ListBox1.Items.Count
     End Sub
     Private Sub UCfunctions_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
@@ -62,9 +65,9 @@ Public Class UCfunctions
         press4 = 0
 
 
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim key As Microsoft.Win32.RegistryKey
 
@@ -100,6 +103,7 @@ Public Class UCfunctions
                 txtarg3.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + txtarg3.Name, "")
                 txtarg4.Text = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + txtarg4.Name, "")
             End If
+            key.Close()
         End If
 
     End Sub
@@ -122,7 +126,7 @@ Public Class UCfunctions
                                         AddressOf FunctionRule, True)
     End Sub
     Private Function ReadArguments() As Boolean
-        Dim inv As CultureInfo = CultureInfo.CurrentCulture
+        Dim culture As CultureInfo = CultureInfo.CurrentCulture
         Dim num As NumberStyles = NumberStyles.AllowLeadingWhite Or NumberStyles.AllowTrailingWhite Or _
                                   NumberStyles.AllowLeadingSign Or NumberStyles.AllowDecimalPoint Or _
                                   NumberStyles.AllowThousands Or NumberStyles.AllowExponent
@@ -130,21 +134,21 @@ Public Class UCfunctions
             Case 1, 16, 23, 27, 45 ' add, div, log, mult, subs
                 ' Parsed with the current culture. Thousands separators, a sign and an exponent
                 ' are accepted, so "1,5e3" or "1.5e3" work depending on locale.
-                Return Double.TryParse(txtarg1.Text.Trim, num, inv, argNumber)
+                Return Double.TryParse(txtarg1.Text.Trim, num, culture, argNumber)
             Case 8, 9, 10, 37, 38, 39 ' add days/months/years, digits to round
                 ' The date offsets and round digits may be negative. They must be whole numbers in
                 ' the current culture.
-                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, inv, argInt1)
+                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, culture, argInt1)
             Case 22, 32, 33, 36 ' left, remove from left, remove from right, right
                 ' The character counts must be 0 or more, since Substring throws on a negative
                 ' length.
-                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, inv, argInt1) AndAlso _
+                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, culture, argInt1) AndAlso _
                        argInt1 >= 0
             Case 25 ' mid(start, count)
                 ' The Mid start is 1-based, so it must be at least 1. The count must be 0 or more.
-                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, inv, argInt1) AndAlso _
+                Return Integer.TryParse(txtarg1.Text.Trim, NumberStyles.Integer, culture, argInt1) AndAlso _
                        argInt1 >= 1 AndAlso _
-                       Integer.TryParse(txtarg2.Text.Trim, NumberStyles.Integer, inv, argInt2) AndAlso _
+                       Integer.TryParse(txtarg2.Text.Trim, NumberStyles.Integer, culture, argInt2) AndAlso _
                        argInt2 >= 0
             Case Else
                 ' Functions without arguments always pass.
@@ -389,7 +393,7 @@ Public Class UCfunctions
     Private Shared Function CleanText(ByVal s As String) As String
         ' CRLF is replaced before the single CR and LF, so a Windows line break becomes one space,
         ' not two. No-break spaces become ordinary spaces.
-        Dim u As String = s.Replace(vbCrLf, " ").Replace(ChrW(13), " ").Replace(ChrW(10), " ").Replace(vbTab, " ").Replace(ChrW(160), " ")
+        Dim u As String = s.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ").Replace(vbTab, " ").Replace(ChrW(160), " ")
         ' Removes the remaining control characters, plus the zero-width space and the byte-order
         ' mark.
         Return System.Text.RegularExpressions.Regex.Replace(u, "[\p{Cc}" & ChrW(&H200B) & ChrW(&HFEFF) & "]", "")
@@ -573,12 +577,12 @@ Public Class UCfunctions
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         Dim key As Microsoft.Win32.RegistryKey
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
 
         key = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
 
-        ' Each value name is the pane name plus the control name, the same key get1 reads. ListBox
+        ' Each value name is the pane name plus the control name, the same key LoadRememberedSettings reads. ListBox
         ' indexes are stored as strings.
         For Each control As Control In Me.Controls
 
@@ -628,6 +632,7 @@ Public Class UCfunctions
             End If
 
         Next
+        key.Close()
     End Sub
 
     Private Sub ResetToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ResetToolStripMenuItem.Click

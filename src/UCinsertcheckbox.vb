@@ -58,22 +58,23 @@ Public Class UCinsertcheckbox
         Dim readyrng As Excel.Range
         ' Hidden rows and columns are left out, so filtered-out cells get no checkbox and are not
         ' restored.
-        readyrng = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        readyrng = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
+        readyrng = If(readyrng.Cells.Count = 1, readyrng, readyrng.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
         ' Columns are fitted before the checkboxes are sized from the cells, so a caption gets its
         ' column's fitted width.
         readyrng.Columns.AutoFit()
         Dim rng As Excel.Range
-        ' These are also static. saa1 and saa2 are cleared here, but ssaa is cleared only at the
+        ' These are also static. lastShownPct and pct are cleared here, but doneCount is cleared only at the
         ' end, so the count depends on that reset.
-        Static saa1, saa2, ssaa As Integer
-        saa2 = 0
-        saa1 = 0
-        Dim saa3 As Long = 0
+        Static lastShownPct, pct, doneCount As Integer
+        pct = 0
+        lastShownPct = 0
+        Dim totalCount As Long = 0
         Label5.Visible = True
         Label5.Text = "Preparing..."
         Label5.Refresh()
-        ' The number of visible cells is the progress denominator in both modes.
-        saa3 = readyrng.Cells.Count
+        ' The number of visible cells is the progress denominator in insert mode.
+        totalCount = readyrng.Cells.Count
         If insertCheckboxes Then
             For Each rng In readyrng
                 ' Checked once per item. After Escape the loop stops, and cells already done keep
@@ -89,21 +90,22 @@ Public Class UCinsertcheckbox
                     ' The checkbox takes the cell's position and size, so it covers the cell.
                     ck = ws.CheckBoxes.Add(rng.Left, rng.Top, rng.Width, rng.Height)
 
+                    Err.Clear()
                     ck.Text = rng.Value
                     ' The text moves into the caption rather than being copied. Delete mode writes
                     ' it back.
-                    rng.Value = Nothing
-                    ssaa = ssaa + 1
+                    If Err.Number = 0 Then rng.Value = Nothing
+                    doneCount = doneCount + 1
 
                     ' The value is truncated to Integer. For example, 37 of 400 cells gives 9.25,
                     ' stored as 9.
-                    saa2 = (ssaa / saa3) * 100
+                    pct = (doneCount / totalCount) * 100
                     ' The label is repainted only after a gain of at least 5 points or at 100.
                     ' With 200 cells that means every 10 cells.
-                    If saa2 - saa1 >= 5 Or saa2 = 100 Then
-                        Label5.Text = CInt((ssaa / saa3) * 100) & " % (Press 'ESC' to cancel)"
+                    If pct - lastShownPct >= 5 Or pct = 100 Then
+                        Label5.Text = CInt((doneCount / totalCount) * 100) & " % (Press 'ESC' to cancel)"
                         Label5.Refresh()
-                        saa1 = saa2
+                        lastShownPct = pct
                     End If
                 Else
 
@@ -117,6 +119,7 @@ Public Class UCinsertcheckbox
         If deleteCheckboxes Then
             ' Every checkbox on the sheet is scanned, but only those whose top-left cell lies in
             ' the visible selection are turned back into text.
+            totalCount = ws.CheckBoxes.Count
             For Each ck In ws.CheckBoxes
                 ScanKeyboard("")
                 If Not out Then 'No cancel request
@@ -126,19 +129,20 @@ Public Class UCinsertcheckbox
                     End If
                     aa = 1
 
-                    If Globals.ThisAddIn.Application.Intersect(ck.TopLeftCell, readyrng) IsNot Nothing Then
+                    ' With a shape selected there is no range, and no check box is turned back.
+                    If readyrng IsNot Nothing AndAlso Globals.ThisAddIn.Application.Intersect(ck.TopLeftCell, readyrng) IsNot Nothing Then
                         ' The caption is copied back before Delete, because the shape cannot be
                         ' read after it is deleted.
                         ck.TopLeftCell.Value = ck.Text
                         ck.Delete()
                     End If
-                    ssaa = ssaa + 1
+                    doneCount = doneCount + 1
 
-                    saa2 = (ssaa / saa3) * 100
-                    If saa2 - saa1 >= 5 Or saa2 = 100 Then
-                        Label5.Text = CInt((ssaa / saa3) * 100) & " % (Press 'ESC' to cancel)"
+                    pct = (doneCount / totalCount) * 100
+                    If pct - lastShownPct >= 5 Or pct = 100 Then
+                        Label5.Text = CInt((doneCount / totalCount) * 100) & " % (Press 'ESC' to cancel)"
                         Label5.Refresh()
-                        saa1 = saa2
+                        lastShownPct = pct
                     End If
                 Else
 
@@ -156,9 +160,9 @@ Public Class UCinsertcheckbox
         ' Resetting the statics lets the next click start from 0 %.
         aa = 0
         readyrng = Nothing
-        ssaa = 0
-        saa2 = 0
-        saa1 = 0
+        doneCount = 0
+        pct = 0
+        lastShownPct = 0
         Label5.Visible = False
         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
         Globals.ThisAddIn.Application.EnableEvents = True
@@ -169,7 +173,7 @@ Public Class UCinsertcheckbox
         ' Shared reference to the last loaded pane, so other code can reach it.
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
 
 
     End Sub
@@ -177,7 +181,7 @@ Public Class UCinsertcheckbox
     ''' Restores options saved by RememberMySettings. Value names are Me.Name plus the control name.
     ''' Nothing happens when the settings key does not exist.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         ' registering form settings
         On Error Resume Next
         Dim rkApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -279,6 +283,7 @@ Public Class UCinsertcheckbox
                 Next
             End If
         End If
+        If Not rkApp Is Nothing Then rkApp.Close()
     End Sub
 
     Private Sub UCinsertcheckbox_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
@@ -293,9 +298,11 @@ Public Class UCinsertcheckbox
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         Dim rkApp As Microsoft.Win32.RegistryKey
-        ' Creating the key here is what lets get1 find it on the next load.
+        ' Creating the key here is what lets LoadRememberedSettings find it on the next load.
         rkApp = My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        If Not rkApp Is Nothing Then rkApp.Close()
         rkApp = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        If Not rkApp Is Nothing Then rkApp.Close()
 
         Dim ctrl As Control
 

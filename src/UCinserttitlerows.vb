@@ -137,12 +137,12 @@ Public Class UCinserttitlerows
         ' Apply localization
         LocalizationService.Instance.ApplyTo(Me)
 
-        get1()
+        LoadRememberedSettings()
 
 
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
 
         ' A value that fails to load is skipped, and the remaining controls still load.
         On Error Resume Next
@@ -207,6 +207,7 @@ Public Class UCinserttitlerows
 
                 Next ctrl
             End If
+            currentKey1.Close()
         End If
 
 
@@ -237,7 +238,7 @@ Public Class UCinserttitlerows
 
     Private Sub RememberMySettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
 
         Dim currentKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 
@@ -284,6 +285,7 @@ Public Class UCinserttitlerows
                 Next ND
             End If
         Next ctrl
+        currentKey.Close()
 
 
     End Sub
@@ -366,14 +368,14 @@ Error_Handling:
         Dim msg As String = ""
         ' Validation messages
         If txtTitlesRange.Text = "" Then
-            msg = msg & LocalizationService.T("-Titles range is missing.") & Chr(13) & Chr(10)
+            msg = msg & LocalizationService.T("-Titles range is missing.") & vbCrLf
         End If
 
         If txtInsertRange.Text = "" Then
-            msg = msg & LocalizationService.T("-Insert range is missing.") & Chr(13) & Chr(10)
+            msg = msg & LocalizationService.T("-Insert range is missing.") & vbCrLf
         End If
         If UDinterval.Text = "" Then
-            msg = msg & LocalizationService.T("-Interval rows is missing.") & Chr(13) & Chr(10)
+            msg = msg & LocalizationService.T("-Interval rows is missing.") & vbCrLf
         End If
 
         If msg <> "" Then
@@ -473,6 +475,7 @@ Error_Handling:
                     ' shift down by titleRows.
                     rowsToInsert.Insert()
                 Catch
+                    Exit For
                 End Try
 
                 Try

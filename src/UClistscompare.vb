@@ -66,10 +66,13 @@ Public Class UClistscompare
         Label5.Text = "Preparing..."
         Label5.Refresh()
         ' Intersecting with the used range keeps a whole-column selection from scanning a million
-        ' rows. SpecialCells then drops hidden and filtered rows. Wb1 and Ws1 are set only by
-        ' btnselect1_Click, so they must be filled before Apply is pressed.
-        rg1 = Globals.ThisAddIn.Application.Intersect(rng1, Globals.ThisAddIn.Application.Workbooks(Wb1).Worksheets(Ws1).UsedRange).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
-        rg2 = Globals.ThisAddIn.Application.Intersect(rng2, Globals.ThisAddIn.Application.Workbooks(Wb2).Worksheets(Ws2).UsedRange).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        ' rows. SpecialCells then drops hidden and filtered rows. The used range is taken from
+        ' the sheet that each list is on. A one-cell list is left as it is, since SpecialCells on
+        ' one cell searches the whole used range.
+        rg1 = Globals.ThisAddIn.Application.Intersect(rng1, rng1.Worksheet.UsedRange)
+        If rg1.Cells.Count > 1 Then rg1 = rg1.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        rg2 = Globals.ThisAddIn.Application.Intersect(rng2, rng2.Worksheet.UsedRange)
+        If rg2.Cells.Count > 1 Then rg2 = rg2.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
 
         count2 = 0 'reset the progress checker variables
         count = 0
@@ -88,10 +91,9 @@ Public Class UClistscompare
         i2 = CLng(rg2.Cells.Count)
         ' n is the number of cells per percent across both passes. For example, with 300 cells in
         ' list 1 and 500 in list 2, n = 8, and after 400 cells ctr2 / n gives 50 %.
-        n = CLng((i1 + i2) / 100)
-        ' x holds the visible values of list 2 in scan order and is sized i2 + 1, so the last slot
-        ' stays Nothing.
-        ReDim Preserve x(i2)
+        n = Math.Max(1L, CLng((i1 + i2) / 100))
+        ' x holds the visible values of list 2 in scan order, one slot per cell.
+        ReDim Preserve x(i2 - 1)
         ' The colour is read once, before the loops. ToOle converts it to the OLE colour value
         ' that Interior.Color expects.
         Dim copy As Color = txtupdatecolor.BackColor
@@ -210,9 +212,9 @@ GFinal:
 
         WbCurrentName = Globals.ThisAddIn.Application.ActiveWorkbook.Name
         WsCurrentName = Globals.ThisAddIn.Application.ActiveSheet.Name
-        Get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub Get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim rkey As Microsoft.Win32.RegistryKey
         rkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
@@ -266,6 +268,7 @@ GFinal:
                 Next
 
             End If
+            rkey.Close()
         End If
     End Sub
 
@@ -288,7 +291,7 @@ GFinal:
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
         ' Makes sure the settings key exists before values are written to it.
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim rkey As Microsoft.Win32.RegistryKey
         rkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         Dim c As Control
@@ -297,7 +300,7 @@ GFinal:
                 'textboxes
                 For Each tb In c.Controls.OfType(Of TextBox)()
                     ' Color.Name is a known colour name, or the hex ARGB value for a custom
-                    ' colour. Get1 reads it back through FromHtml.
+                    ' colour. LoadRememberedSettings reads it back through FromHtml.
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + tb.Name, tb.BackColor.Name)
                 Next
                 'comboboxes
@@ -319,6 +322,7 @@ GFinal:
                 Next
             End If
         Next
+        rkey.Close()
 
     End Sub
 
@@ -370,7 +374,7 @@ GFinal:
         ' Application.Range in btnOK_Click therefore resolves it on the right sheet.
         txtRange1.Text = RefRange.Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
 D:
-        Ws1 = RefRange.Worksheet.Name.ToString
+        Ws1 = RefRange.Worksheet.Name
         Wb1 = RefRange.Worksheet.Parent.Name
 
     End Sub
@@ -388,7 +392,7 @@ D:
         ' Same external address form as for list 1.
         txtRange2.Text = RefRange.Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
 D:
-        Ws2 = RefRange.Worksheet.Name.ToString
+        Ws2 = RefRange.Worksheet.Name
         Wb2 = RefRange.Worksheet.Parent.Name
 
     End Sub

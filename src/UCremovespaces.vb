@@ -23,13 +23,13 @@ Public Class UCremovespaces
     End Sub
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF")
-        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF").Close()
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True).Close()
         For Each c As Control In Me.Controls
             If TypeOf c Is GroupBox Then
                 For Each ch As CheckBox In c.Controls.OfType(Of CheckBox)()
                     ' Each value is named Me.Name & control name, for example
-                    ' "UCremovespacesrbleading". get1 and Reset use the same names.
+                    ' "UCremovespacesrbleading". LoadRememberedSettings and Reset use the same names.
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\" & "DDF", Me.Name & ch.Name, ch.Checked)
                 Next
                 For Each RB As RadioButton In c.Controls.OfType(Of RadioButton)()
@@ -75,17 +75,17 @@ Public Class UCremovespaces
         For Each c As Control In Me.Controls
             If TypeOf c Is GroupBox Then
                 For Each Controll As Control In c.Controls.OfType(Of Control)()
-                    Dim Registry As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
+                    Dim settingsKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
                     ' DeleteValue throws when the value was never stored. On Error Resume Next
                     ' lets the loop continue.
-                    Registry.DeleteValue(Me.Name & Controll.Name)
-                    Registry.Close()
+                    settingsKey.DeleteValue(Me.Name & Controll.Name)
+                    settingsKey.Close()
                 Next
             End If
             For Each Controll As Control In Me.Controls.OfType(Of Control)()
-                Dim Registry As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
-                Registry.DeleteValue(Me.Name & Controll.Name)
-                Registry.Close()
+                Dim settingsKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
+                settingsKey.DeleteValue(Me.Name & Controll.Name)
+                settingsKey.Close()
             Next
         Next
     End Sub
@@ -142,8 +142,9 @@ Public Class UCremovespaces
         Dim vis As Excel.Range = Nothing
         Try
             ' Only visible cells are processed, so rows hidden by a filter keep their text.
-            ' SpecialCells throws when no cell qualifies, and the range is then left as it was.
-            vis = intersect.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+            ' SpecialCells throws when no cell qualifies, and the range is then left as it was. A
+            ' single cell is left as it is, since SpecialCells on one cell searches the whole used range.
+            If CDbl(intersect.CountLarge) > 1 Then vis = intersect.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
         Catch ex As Exception
         End Try
         If vis IsNot Nothing Then intersect = vis
@@ -373,14 +374,14 @@ Public Class UCremovespaces
         ' f always points to the most recently loaded instance.
         f = Me 'global class object for external reuse (same as the class name).
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
     End Sub
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         ' The key exists only once settings have been remembered. Without it, the designer
         ' defaults stay in place.
-        Dim Registry As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
-        If Not Registry Is Nothing Then
+        Dim settingsKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\" & "DDF", True)
+        If Not settingsKey Is Nothing Then
             ' Only the Leading option's stored value is tested here. Every other control is
             ' restored in the Else branch.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\" & "DDF", Me.Name & "rbleading", True) = "" Then
@@ -429,6 +430,7 @@ Public Class UCremovespaces
                 Next
             End If
         End If
+        If Not settingsKey Is Nothing Then settingsKey.Close()
     End Sub
     Private Sub UCremovespaces_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
         'July 21

@@ -10,14 +10,14 @@ Public Class UCselectinterval
         f = Me
 
         LocalizationService.Instance.ApplyTo(Me)
-        get1()
+        LoadRememberedSettings()
 
     End Sub
     ''' <summary>
     ''' Restores saved values. Each registry value name is the control's Name followed by the child
     ''' control's name. Nothing is read unless the settings key exists.
     ''' </summary>
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
 
 
         ' A stored value that cannot be converted to the control's type is skipped, and that
@@ -25,6 +25,7 @@ Public Class UCselectinterval
         On Error Resume Next
         Dim folder As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If folder IsNot Nothing Then
+            folder.Close()
             ' When no value is stored for the rows radio button, the defaults below are applied
             ' instead of reading the other controls.
             If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Name & "chkrows", True) = "" Then
@@ -130,12 +131,13 @@ Public Class UCselectinterval
     End Sub
     ''' <summary>
     ''' Writes every checkbox, radio button, text box and up-down value under the same names that
-    ''' get1 reads.
+    ''' LoadRememberedSettings reads.
     ''' </summary>
     Private Sub RememberMySettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RememberMySettingsToolStripMenuItem.Click
         On Error Resume Next
-        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
+        My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF").Close()
         Dim folder As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
+        folder.Close()
         For Each chk As Control In Controls
             If TypeOf chk Is GroupBox Then
                 For Each cba As CheckBox In chk.Controls.OfType(Of CheckBox)
@@ -231,9 +233,9 @@ Public Class UCselectinterval
         Dim entirerows As Boolean = False
         Dim selected_rng As Excel.Range = Nothing
         selected_rng = wsp.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        Dim prcntrows As Long = 0
-        Static vch As Integer = 0
-        Static bch As Integer
+        Dim groupCount As Long = 0
+        Static zeroShown As Integer = 0
+        Static groupsDone As Integer
         If chkselectentire.Checked = True Then
             entirerows = True
         End If
@@ -242,10 +244,10 @@ Public Class UCselectinterval
             ' Estimated group count for the progress text and the 10,000 cap. Assigning the Double
             ' quotient to a Long rounds it, so 100 rows with step 5 gives 20, and 12 rows with
             ' step 5 gives 2.
-            prcntrows = selected_rng.Rows.Count / sumrowintrv
+            groupCount = selected_rng.Rows.Count / sumrowintrv
             ' This exit restores calculation and events itself because it leaves before the common
             ' reset at the end.
-            If prcntrows > 10000 Then
+            If groupCount > 10000 Then
                 MsgBox(LocalizationService.T("The rows supposed to be selected based on interval must be less than 10,000 rows."), vbCritical, LocalizationService.T("Select Interval Rows / Columns"))
                 Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
                 Globals.ThisAddIn.Application.EnableEvents = True
@@ -264,12 +266,12 @@ Public Class UCselectinterval
                 If get_out = True Then
                     Exit For
                 End If
-                ' vch is 1 after the first group, so the 0 % text is shown once per run.
-                If vch = 0 Then
+                ' zeroShown is 1 after the first group, so the 0 % text is shown once per run.
+                If zeroShown = 0 Then
                     Label5.Text = "0 % (Press 'ESC' to Cancel)"
                     Label5.Refresh()
                 End If
-                vch = 1
+                zeroShown = 1
                 If entirerows = True Then
                     If selectrows = 1 Then
                         ' A single cell is enough here because the whole row is taken by EntireRow
@@ -298,13 +300,13 @@ Public Class UCselectinterval
                 Else
                     rng = Globals.ThisAddIn.Application.Union(rng, temprng)
                 End If
-                bch = bch + 1
-                perc = (bch / prcntrows) * 100
+                groupsDone = groupsDone + 1
+                perc = (groupsDone / groupCount) * 100
                 ' The label is redrawn only every 5 points or at 100, so each group does not force
                 ' a repaint.
                 If perc - percent >= 5 Or perc = 100 Then
 
-                    Label5.Text = CInt((bch / prcntrows) * 100) & " % (Press 'ESC' to cancel)"
+                    Label5.Text = CInt((groupsDone / groupCount) * 100) & " % (Press 'ESC' to cancel)"
                     Label5.Refresh()
                     percent = perc
                 End If
@@ -325,7 +327,7 @@ Public Class UCselectinterval
         If chkcolumns.Checked = True Then
 
             Dim sumcolumnintrv As Integer = interval + selectrows
-            prcntrows = selected_rng.Columns.Count / sumcolumnintrv
+            groupCount = selected_rng.Columns.Count / sumcolumnintrv
             Label5.Visible = True
             Label5.Text = "Preparing..."
             Label5.Refresh()
@@ -336,11 +338,11 @@ Public Class UCselectinterval
                 If get_out = True Then
                     Exit For
                 End If
-                If vch = 0 Then
+                If zeroShown = 0 Then
                     Label5.Text = "0 % (Press 'ESC' to Cancel)"
                     Label5.Refresh()
                 End If
-                vch = 1
+                zeroShown = 1
                 If entirerows = True Then
                     If selectrows = 1 Then
 
@@ -355,8 +357,7 @@ Public Class UCselectinterval
                         ' "C:E".
                         mi = Split(wsp.Cells(l, selected_rng.Cells(l).column).Address(), "$")(1)
                         ma = Split(wsp.Cells(l, selected_rng.Cells(l).column + selectrows - 1).Address(), "$")(1)
-                        Dim asdf As String = mi & ":" & ma & ""
-                        temprng = wsp.Range(asdf)
+                        temprng = wsp.Range(mi & ":" & ma & "")
 
                     End If
 
@@ -379,11 +380,11 @@ Public Class UCselectinterval
                 Else
                     rng = Globals.ThisAddIn.Application.Union(rng, temprng)
                 End If
-                bch = bch + 1
-                perc = (bch / prcntrows) * 100
+                groupsDone = groupsDone + 1
+                perc = (groupsDone / groupCount) * 100
                 If perc - percent >= 5 Or perc = 100 Then
 
-                    Label5.Text = CInt((bch / prcntrows) * 100) & " % (Press 'ESC' to cancel)"
+                    Label5.Text = CInt((groupsDone / groupCount) * 100) & " % (Press 'ESC' to cancel)"
                     Label5.Refresh()
                     percent = perc
                 End If
@@ -406,9 +407,9 @@ Public Class UCselectinterval
 
         End If
         ' Clears the Static counters so the next click starts from 0 %.
-        vch = 0
+        zeroShown = 0
         selected_rng = Nothing
-        bch = 0
+        groupsDone = 0
         perc = 0
         percent = 0
         Label5.Visible = False
@@ -423,7 +424,7 @@ Public Class UCselectinterval
         ' Blank or non-numeric text goes back to "1", which is the control's minimum.
         If Not IsNumeric(UDinterval.Text) Or UDinterval.Text = vbNullString Then UDinterval.Text = "1"
     End Sub
-    Private Sub UDrows_MarginChanged(sender As Object, e As System.EventArgs) Handles UDrows.MarginChanged
+    Private Sub UDrows_MarginChanged(sender As Object, e As System.EventArgs) Handles UDrows.LostFocus
         On Error Resume Next
         If Not IsNumeric(UDrows.Text) Or UDrows.Text = vbNullString Then UDrows.Text = "1"
     End Sub

@@ -36,31 +36,28 @@ Dim rng As Excel.Range
 Dim usedRng As Excel.Range
 Dim isSameRange As Boolean
 Dim ws As Excel.Worksheet
-Dim ventana1
+Dim selectionAddress
   ws = CType(Globals.ThisAddIn.Application.ActiveSheet, _
     Excel.Worksheet)
 
   ' When the whole sheet is selected, its used range is taken instead, so the loop does not walk
   ' every row of the sheet.
-  isSameRange = (CType(ws.Range(ws.Cells(1), _
-    ws.Cells(ws.Rows.Count, ws.Columns.Count)), _
-    Excel.Range).Address = _
+  isSameRange = (ws.Range(ws.Cells(1), _
+    ws.Cells(ws.Rows.Count, ws.Columns.Count)).Address = _
     Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
 
   If isSameRange Then
-    usedRng = CType(ws.Range( _
-      Globals.ThisAddIn.Application.ActiveSheet.UsedRange.address()), _
-      Excel.Range)
+    usedRng = ws.Range( _
+      Globals.ThisAddIn.Application.ActiveSheet.UsedRange.address())
   Else
-    usedRng = CType(ws.Range( _
-      Globals.ThisAddIn.Application.ActiveWindow.Selection.address()), _
-      Excel.Range)
+    usedRng = ws.Range( _
+      Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
   End If
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
 Exit Sub
 End If
-    ventana1 = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
+    selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
 
  ' Intersect with the used range trims the selection to the area that holds data, so blank rows
  ' below the data are skipped.
@@ -174,18 +171,17 @@ If rSplitByChars.Checked Then
 Dim rng As Excel.Range
 Dim usedRng As Excel.Range
 Dim ws As Excel.Worksheet
-Dim ventana1
+Dim selectionAddress
   ws = CType(Globals.ThisAddIn.Application.ActiveSheet, _
     Excel.Worksheet)
 
-    usedRng = CType(ws.Range( _
-      Globals.ThisAddIn.Application.ActiveWindow.Selection.address()), _
-      Excel.Range)
+    usedRng = ws.Range( _
+      Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
 Exit Sub
 End If
-    ventana1 = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
+    selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
 
  rng = CType(Globals.ThisAddIn.Application.Intersect( _
     usedRng, _
@@ -287,18 +283,17 @@ If rfirstandlast.Checked Then
 Dim rng As Excel.Range
 Dim usedRng As Excel.Range
 Dim ws As Excel.Worksheet
-Dim ventana1
+Dim selectionAddress
   ws = CType(Globals.ThisAddIn.Application.ActiveSheet, _
     Excel.Worksheet)
 
-    usedRng = CType(ws.Range( _
-      Globals.ThisAddIn.Application.ActiveWindow.Selection.address()), _
-      Excel.Range)
+    usedRng = ws.Range( _
+      Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
 Exit Sub
 End If
-    ventana1 = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
+    selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
 
  rng = CType(Globals.ThisAddIn.Application.Intersect( _
     usedRng, _
@@ -398,13 +393,13 @@ LocalizationService.Instance.ApplyTo(Me)
 ' An index is set before saved settings are read, so the delimiter has a valid value when nothing
 ' was saved.
 cdelimiter.SelectedIndex = 0
-get1()
+LoadRememberedSettings()
 End Sub
 ''' <summary>
 ''' Each stored value is named by the pane's Name followed by the control's Name, so renaming a
 ''' control leaves its saved value unread. Nothing is loaded when the settings key does not exist.
 ''' </summary>
-Private Sub get1()
+Private Sub LoadRememberedSettings()
 On Error Resume Next
 		Dim rk1 As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
 If rk1 IsNot Nothing Then
@@ -484,7 +479,7 @@ Dim rk1 As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Softwa
 For Each ctrl As Control In Me.Controls
 If TypeOf ctrl Is GroupBox Then
 For Each ctrl1 As CheckBox In ctrl.Controls.OfType(Of CheckBox)()
-    ' Boolean states are stored as the strings "True" and "False", which get1 turns back with
+    ' Boolean states are stored as the strings "True" and "False", which LoadRememberedSettings turns back with
     ' CBool.
     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & ctrl1.Name, ctrl1.Checked)
 Next
@@ -522,7 +517,7 @@ Next
 End Sub
 
 ''' <summary>
-''' Sets the same defaults get1 uses when nothing is saved, then deletes each stored value. A value
+''' Sets the same defaults LoadRememberedSettings uses when nothing is saved, then deletes each stored value. A value
 ''' that was never saved makes DeleteValue throw, and On Error Resume Next skips it.
 ''' </summary>
 Private Sub ResetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResetToolStripMenuItem.Click

@@ -218,7 +218,7 @@ Public Class UCwrite_out_amounts
 
         ' The names are taken once, so all writes go to the result cell's sheet even when another
         ' sheet is active.
-        Ws2 = rng.Worksheet.Name.ToString
+        Ws2 = rng.Worksheet.Name
         Wb2 = rng.Worksheet.Parent.Name
 
         ' Static locals keep their values between clicks. The start rows are reset here, while
@@ -238,7 +238,8 @@ Public Class UCwrite_out_amounts
         Dim Rate As Excel.Range
         ' Only visible cells inside the used range are read. Filtered or hidden rows and blank
         ' rows past the used range are skipped, and the range may split into several areas.
-        SumRange = Globals.ThisAddIn.Application.Intersect(rng1, Globals.ThisAddIn.Application.ActiveSheet.UsedRange).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        Dim inUse As Excel.Range = Globals.ThisAddIn.Application.Intersect(rng1, Globals.ThisAddIn.Application.ActiveSheet.UsedRange)
+        SumRange = If(inUse.Cells.Count = 1, inUse, inUse.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
 
         If SumRange.Areas.Count = 1 And SumRange.Cells.Count = 1 Then OneCellOnly = True ' If only one non blank cell in selected range then OneCellOnly = True
         If SumRange.Areas.Count = 0 Or SumRange.Cells.Count = 0 Then ' if the user selection contains only blank cells
@@ -432,14 +433,14 @@ Finish:
         ' f gives other code access to the loaded pane instance.
         f = Me
         LocalizationService.Instance.ApplyTo(Me)
-        ' get1 may refill this from the registry, but the saved value is always "" because saving
+        ' LoadRememberedSettings may refill this from the registry, but the saved value is always "" because saving
         ' clears it first.
         txtResultRange.Text = ""
-        get1()
+        LoadRememberedSettings()
 
     End Sub
 
-    Private Sub get1()
+    Private Sub LoadRememberedSettings()
         On Error Resume Next
         Dim Key1 As RegistryKey
         ' Settings live in the DDF key as one value per control, named pane name plus control
@@ -557,7 +558,7 @@ L0:
         ' Cleared before saving, so a result range is never restored.
         txtResultRange.Text = ""
 
-        ' Creates the key if missing; get1 reads nothing while the key does not exist.
+        ' Creates the key if missing; LoadRememberedSettings reads nothing while the key does not exist.
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\DDF")
         Dim Key As RegistryKey
         Key = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)

@@ -2,7 +2,7 @@ Imports Dose_for_Excel
 Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
-''' The cell and selection panes (issue 6): each pane is made as its ribbon handler makes it, its
+''' The cell and selection panes: each pane is made as its ribbon handler makes it, its
 ''' controls are set, its button is pressed, and the sheet is read.
 ''' </summary>
 Public Class CellPaneTests
@@ -199,6 +199,33 @@ Public Class CellPaneTests
     End Sub
 
     <Fact>
+    Public Sub SelectSpecificCellsScansEveryAreaOfTheSelection()
+        Dim ws = NewSheet({"x", Nothing, "x"}, {"y", Nothing, "x"})
+        ws.Range("A1:A2,C1:C2").Select()
+        Dim uc = Open(New UCselectspecificcells)
+        Criterion(uc, 0, 0, "x")
+        uc.chkSelectEntireRow.Checked = False
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+            Assert.Equal({"3 matched cell(s)"}, d.Seen)
+        End Using
+        Assert.Equal("$A$1,$C$1:$C$2", Selected())
+    End Sub
+
+    <Fact>
+    Public Sub SelectSpecificCellsLeavesErrorCellsOutOfANumericComparison()
+        Dim ws = NewSheet({5}, {"=1/0"}, {12})
+        ws.Range("A1:A3").Select()
+        Dim uc = Open(New UCselectspecificcells)
+        Criterion(uc, 0, 4, "10")
+        uc.chkSelectEntireRow.Checked = False
+        Using d As New Dialogs()
+            uc.btnOK.PerformClick()
+        End Using
+        Assert.Equal("$A$1", Selected())
+    End Sub
+
+    <Fact>
     Public Sub SelectSpecificCellsWithAnEmptyCriterionSaysFillInCriteria()
         Dim ws = NewSheet({1})
         ws.Range("A1").Select()
@@ -339,6 +366,19 @@ Public Class CellPaneTests
     End Sub
 
     <Fact>
+    Public Sub InsertTitleRowsWritesNothingWhenTheRowsCannotBeInserted()
+        Dim ws = NewSheet({"Name"}, {"a"}, {"b"}, {"c"}, {"d"})
+        ' A value in the sheet's last row: Excel refuses to insert rows that would push it off.
+        ws.Cells(1048576, 1).Value = "end"
+        Dim uc = Open(New UCinserttitlerows)
+        uc.txtTitlesRange.Text = ws.Range("A1").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
+        uc.txtInsertRange.Text = ws.Range("A2:A5").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
+        uc.UDinterval.Value = 2
+        uc.btninsert.PerformClick()
+        Assert.Equal(New Object() {"Name", "a", "b", "c", "d", Nothing}, Col(ws, "A1:A6"))
+    End Sub
+
+    <Fact>
     Public Sub InsertTitleRowsWithoutRangesListsWhatIsMissing()
         NewSheet({"a"})
         Dim uc = Open(New UCinserttitlerows)
@@ -374,6 +414,19 @@ Public Class CellPaneTests
         uc.btnOK.PerformClick()
         Assert.Equal(New Object() {"Id", "Qty", Nothing}, Col(ws, "A1:C1"))
         Assert.Equal(New Object() {2.0, 6.0}, Col(ws, "A3:B3"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteColumnsUnderHeadersKeepsAColumnWithABlankHeaderAndAValue()
+        Dim ws = NewSheet({"Id", Nothing, "Qty"}, {1, "late", 5}, {2, Nothing, 6})
+        ws.Range("A1:C3").Select()
+        Dim uc = Open(New UCdelete_columns)
+        uc.rbselection.Checked = True
+        uc.rbemptycols.Checked = True
+        uc.chkWithHeader.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {1.0, "late", 5.0}, Col(ws, "A2:C2"))
     End Sub
 
     <Fact>

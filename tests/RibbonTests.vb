@@ -4,7 +4,7 @@ Imports Dose_for_Excel
 Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
-''' The ribbon's own jobs (issue 3): each button is found by name on the loaded ribbon and clicked
+''' The ribbon's own jobs: each button is found by name on the loaded ribbon and clicked
 ''' on a sheet typed here, behind the licence gate (reading_layout is set for the click only).
 ''' </summary>
 Public Class RibbonTests
@@ -74,6 +74,14 @@ Public Class RibbonTests
     End Sub
 
     <Fact>
+    Public Sub CharsCountIsZeroWhenEverySelectedCellIsHidden()
+        Dim ws = NewSheet({"one"}, {"two"}, {"three"})
+        ws.Range("A2:A3").EntireRow.Hidden = True
+        ws.Range("A2:A3").Select()
+        Assert.Equal({"Characters : 0"}, Click("btncountchars"))
+    End Sub
+
+    <Fact>
     Public Sub CountingOutsideTheUsedCellsSaysZero()
         Dim ws = NewSheet({"one two"})
         ws.Range("D5:E6").Select()
@@ -130,6 +138,15 @@ Public Class RibbonTests
         Assert.Null(ws.Range("A1").Value)
         Click("btnclear")
         Assert.True(Enumerable.Range(1, 5).All(Function(r) Not CBool(ws.Rows(r).Hidden)))
+    End Sub
+
+    <Fact>
+    Public Sub FilterKeepsAZeroInA1()
+        Dim ws = NewSheet({0, "N"}, {"Oslo", 1}, {"Rome", 2}, {"Oslo", 3})
+        ws.Range("A2").Select()
+        Click("btnfilter")
+        Assert.Equal({False, False, True, False}, Enumerable.Range(1, 4).Select(Function(r) CBool(ws.Rows(r).Hidden)))
+        Assert.Equal("0", CStr(ws.Range("A1").Value))
     End Sub
 
     ' ---- Delete empty sheets ----
@@ -237,6 +254,18 @@ Public Class RibbonTests
         Dim left = vbp.VBComponents.Cast(Of Microsoft.Vbe.Interop.VBComponent)().ToList()
         Assert.Equal({"ThisWorkbook", "Sheet1"}, left.Select(Function(c) c.Name))
         Assert.All(left, Sub(c) Assert.Equal(0, c.CodeModule.CountOfLines))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveAllMacrosWithoutTrustedAccessSaysTheProjectIsProtected()
+        Dim ws = NewSheet()
+        Dim security = "Software\Microsoft\Office\" & Host.Application.Version & "\Excel\Security"
+        Registry.SetValue("HKEY_CURRENT_USER\" & security, "AccessVBOM", 0, RegistryValueKind.DWord)
+        Try
+            Assert.Equal({"The VB Project in " & ws.Parent.Name & "workbook is either protected or has no components"}, Click("btnRemoveallMacro"))
+        Finally
+            Registry.CurrentUser.DeleteSubKey(security, False)
+        End Try
     End Sub
 
     ' ---- Batch delete check boxes / option buttons ----
@@ -368,6 +397,36 @@ Public Class RibbonTests
     End Sub
 
     <Fact>
+    Public Sub ACellFormatFavouriteWithNoSavedButtonsShowsALabelledSubmenu()
+        Const CKA = "Software\Symetra\Dose for Excel\Settings\CKA"
+        Dim ribbon = DirectCast(Host.Ribbons.Single(), Ribbon1)
+        Dim before = Registry.GetValue(FAVORITES, "Cell Format", Nothing)
+        Dim saved As New Dictionary(Of String, Object)
+        Using k = Registry.CurrentUser.OpenSubKey(CKA)
+            If k IsNot Nothing Then saved = k.GetValueNames().ToDictionary(Function(n) n, Function(n) k.GetValue(n))
+        End Using
+        Registry.CurrentUser.DeleteSubKeyTree(CKA, False)
+        Registry.SetValue(FAVORITES, "Cell Format", "True")
+        Dim added As New List(Of Tuple(Of RibbonMenu, RibbonControl))
+        Try
+            For Each m In {ribbon.mnuFavorites, ribbon.mnuFavorites1}
+                Dim had = m.Items.ToList()
+                If m Is ribbon.mnuFavorites Then ribbon.Favorites() Else ribbon.Favorites1()
+                added.AddRange(m.Items.Except(had).Select(Function(i) Tuple.Create(m, i)))
+            Next
+            Assert.Equal({ribbon.Menu4.Label, ribbon.Menu4.Label}, added.Select(Function(a) a.Item2).OfType(Of RibbonMenu)().Select(Function(sm) sm.Label))
+        Finally
+            For Each a In added
+                a.Item1.Items.Remove(a.Item2)
+            Next
+            If before Is Nothing Then Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue("Cell Format") Else Registry.SetValue(FAVORITES, "Cell Format", before)
+            For Each kv In saved
+                Registry.SetValue("HKEY_CURRENT_USER\" & CKA, kv.Key, kv.Value)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AfterTheRibbonLoadsEachFavouritesMenuOpensAddFavoritesAndHoldsTheSavedFavourites()
         Dim load = Host.Ribbons.Single()
         Dim ribbon = Globals.Ribbons.Ribbon1
@@ -434,13 +493,16 @@ Public Class RibbonTests
             {"btnsplit", GetType(UCsplit)},
             {"btnworksheetscompare", GetType(UCsheetscompare)},
             {"btnwriteoutamounts", GetType(UCwrite_out_amounts)}}
-            Dim before = panes.Count
+            ' A second click replaces the pane of the first.
+            For Each p In panes.Where(Function(x) x.Control.GetType() Is kv.Value).ToList()
+                panes.Remove(p)
+            Next
             Click(kv.Key)
-            Assert.True(panes.Count = before + 1, kv.Key & " added " & (panes.Count - before) & " panes")
-            Dim pane = panes(panes.Count - 1)
-            Assert.IsType(kv.Value, pane.Control)
-            Assert.True(pane.Visible, kv.Key)
-            panes.Remove(pane)
+            Click(kv.Key)
+            Dim opened = panes.Where(Function(p) p.Control.GetType() Is kv.Value).ToList()
+            Assert.True(opened.Count = 1, kv.Key & " left " & opened.Count & " panes")
+            Assert.True(opened(0).Visible, kv.Key)
+            panes.Remove(opened(0))
         Next
     End Sub
 

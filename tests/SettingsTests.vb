@@ -7,7 +7,7 @@ Imports Microsoft.VisualStudio.Tools.Applications.Runtime
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Settings, favourites, the update check and the settings kept at start-up (issue 9). Each form is
+''' Settings, favourites, the update check and the settings kept at start-up. Each form is
 ''' opened as its ribbon handler opens it (New, then ShowDialog) and acted on while it is open.
 ''' </summary>
 Public Class SettingsTests
@@ -344,6 +344,12 @@ Public Class SettingsTests
         Assert.Equal("fr", Registry.GetValue(Settings & "DCMT", "lang", Nothing))
         Assert.Equal("it", Registry.GetValue("HKEY_CURRENT_USER\" & Legacy & "DCMT", "lang", Nothing))
         Registry.CurrentUser.DeleteSubKeyTree(Legacy & "DCMT", False)
+    End Sub
+
+    <Fact>
+    Public Sub StoreGivesBackADateLookingValueUnchanged()
+        SafeStore.SaveMap("settings-test", New Dictionary(Of String, SafeStore.RegValue) From {{"since", New SafeStore.RegValue("2024-01-15T10:30:00", "String")}})
+        Assert.Equal("2024-01-15T10:30:00", SafeStore.LoadMap("settings-test")("since").Data)
     End Sub
 
     <Fact>

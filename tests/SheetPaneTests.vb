@@ -72,6 +72,22 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub ExportIntoAFolderHoldingAFileOfTheWorkbookNameSaysTheFolderCannotBeMade()
+        Dim ws = NewSheet({"x"})
+        Dim dir = TempDir()
+        File.WriteAllText(Path.Combine(dir, ws.Parent.Name), "")
+        Registry.SetValue(DSE, "LD", dir)
+        Dim uc As New UCexportsheets
+        CTP_exportsheets = Open(uc)
+        uc.cfileformat.SelectedIndex = 4
+        uc.chkopenfolder.Checked = False
+        Using d As New Dialogs(Function(f, s) DialogResult.OK)
+            uc.btnexport.PerformClick()
+            Assert.Equal("Cannot create the folder " & dir & "\" & ws.Parent.Name, d.Seen.Last())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportWithoutAFormatAsksForOne()
         NewSheet({"x"})
         Dim uc As New UCexportsheets
@@ -129,6 +145,22 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub FilesListerWithAMissingFolderSaysSoAndLeavesTheSheet()
+        Dim ws = NewSheet({"keep"})
+        ws.Range("A1").Select()
+        Dim uc As New UCimportfilesnames
+        CTP_importfilesnames = Open(uc)
+        uc.txtfolderpath.Text = Path.Combine(TempDir(), "gone")
+        uc.chkfilestypes.Checked = True
+        uc.chkbackupsheet.Checked = False
+        Using d As New Dialogs()
+            uc.btnimport.PerformClick()
+            Assert.Equal({"Folder not found or cannot be read"}, d.Seen)
+        End Using
+        Assert.Equal({"keep", Nothing}, Col(ws, "A1:B1"))
+    End Sub
+
+    <Fact>
     Public Sub FilesListerWithoutAFolderAsksForIt()
         NewSheet()
         Dim uc As New UCimportfilesnames
@@ -182,6 +214,27 @@ Public Class SheetPaneTests
         uc.cCustomLists.Text = "Sun,Mon,Tue,Wed,Thu,Fri,Sat"
         uc.btnok.PerformClick()
         Assert.Equal({"Mon", "Wed", "Notes"}, SheetNames(wb))
+    End Sub
+
+    <Fact>
+    Public Sub SortSheetsByDatePutsUndatedSheetsLastAndKeepsManualCalculation()
+        Dim ws = NewSheet()
+        Dim wb As Excel.Workbook = ws.Parent
+        ws.Name = "2024-03-01"
+        wb.Worksheets.Add(After:=wb.Worksheets(1)).Name = "Notes"
+        wb.Worksheets.Add(After:=wb.Worksheets(2)).Name = "2023-12-24"
+        Host.Application.Calculation = Excel.XlCalculation.xlCalculationManual
+        Try
+            Dim uc As New UCsortsheets
+            CTP_sortsheets = Open(uc)
+            uc.chkdate.Checked = True
+            uc.chkdateascending.Checked = True
+            uc.btnok.PerformClick()
+            Assert.Equal({"2023-12-24", "2024-03-01", "Notes"}, SheetNames(wb))
+            Assert.Equal(Excel.XlCalculation.xlCalculationManual, Host.Application.Calculation)
+        Finally
+            Host.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+        End Try
     End Sub
 
     <Fact>
@@ -324,6 +377,16 @@ Public Class SheetPaneTests
     End Sub
 
     <Fact>
+    Public Sub CompareListsLeavesABlankCellOfList1UncolouredWhenList2HasNoBlank()
+        Dim ws = NewSheet({"Pen", Nothing, "Ink"}, {Nothing, Nothing, "Pen"}, {"Ink", Nothing, "Cup"}, {"Cup"})
+        Dim uc = PickedLists()
+        uc.cCondition.SelectedIndex = 1
+        uc.btnOK.PerformClick()
+        Dim ole = ColorTranslator.ToOle(uc.txtupdatecolor.BackColor)
+        Assert.Equal({True, False, True, True}, Enumerable.Range(1, 4).Select(Function(r) CInt(ws.Cells(r, 1).Interior.Color) = ole).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub CompareListsNamesWhatIsMissing()
         NewSheet({"x"})
         Dim uc As New UClistscompare
@@ -375,6 +438,25 @@ Public Class SheetPaneTests
         Assert.Equal("True", Registry.GetValue(BCK, "BKUPONCEONLY", Nothing))
         Assert.Equal("False", Registry.GetValue(BCK, "BKUPALLALWAYS", Nothing))
         Assert.Equal(dest, Registry.GetValue(DSE, "BKD", Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub BackupOnceWhoseCopyNameIsTakenSaysSoAndKeepsTheOldCopy()
+        Dim dir = TempDir(), dest = TempDir()
+        SavedBook(dir)
+        ' Copies named for this second and the next ones are already in the folder.
+        For s = 0 To 9
+            File.WriteAllText(Path.Combine(dest, "Budget " & Format(Now.AddSeconds(s), "ddMMMyyyy HHmmss") & ".csv"), "old")
+        Next
+        Dim uc As New UCbackup
+        CTP_backup = Open(uc)
+        uc.rbackuponce.Checked = True
+        uc.txtBKdestination.Text = dest
+        Using d As New Dialogs()
+            uc.btnok.PerformClick()
+            Assert.Equal(2, d.Seen.Count)
+        End Using
+        Assert.All(Directory.GetFiles(dest), Sub(f) Assert.Equal("old", File.ReadAllText(f)))
     End Sub
 
     <Fact>

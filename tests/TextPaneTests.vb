@@ -2,7 +2,7 @@ Imports Dose_for_Excel
 Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
-''' The text panes (issue 5): each pane is made as its ribbon handler makes it, its controls are
+''' The text panes: each pane is made as its ribbon handler makes it, its controls are
 ''' set, its button is pressed, and the sheet is read.
 ''' </summary>
 Public Class TextPaneTests
@@ -108,6 +108,19 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub RemoveNonNumericDropsADecimalMarkThatNoDigitFollows()
+        Dim ws = NewSheet({"Rooms 3. and 4."}, {"Dose .5 ml"})
+        ws.Range("A1:A2").Select()
+        Dim uc = Open(New UCchars_numbers)
+        For Each cb In {uc.chknumbers, uc.chkchars, uc.chkNonAlpha, uc.chkNonPrinting, uc.chkallnoncharsnumbers, uc.chkCustom, uc.chkbackupsheet}
+            cb.Checked = False
+        Next
+        uc.chkNonNumeric.Checked = True
+        uc.btnremove.PerformClick()
+        Assert.Equal(New Object() {"3 4", 0.5}, Col(ws, "A1:A2"))
+    End Sub
+
+    <Fact>
     Public Sub RemoveCharactersChecksItsOptions()
         Dim ws = NewSheet({"abc"})
         ws.Range("A1").Select()
@@ -165,6 +178,25 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub ExtractTextOccurrenceSkipsDuplicatesWhenAsked()
+        Dim ws = NewSheet({"[a][a][b]"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCextracttext)
+        uc.txtTitlesRange.Text = "A1"
+        uc.txtResultRange.Text = "B1"
+        uc.rBetween.Checked = True
+        uc.txtBetween1.Text = "["
+        uc.txtBetween2.Text = "]"
+        uc.chkOccurrence.Checked = True
+        uc.UDOccurrence.Value = 2
+        uc.chkExractDelimeter.Checked = False
+        uc.chkIgnoreDuplicates.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnok.PerformClick()
+        Assert.Equal("b", ws.Range("B1").Value)
+    End Sub
+
+    <Fact>
     Public Sub ExtractTextChecksItsBoxes()
         Dim ws = NewSheet({"a-b"})
         ws.Range("A1").Select()
@@ -197,6 +229,22 @@ Public Class TextPaneTests
         uc.chkbackupsheet.Checked = False
         uc.btnok.PerformClick()
         Assert.Equal(New Object() {"#abc", "#5"}, Col(ws, "A1:A2"))
+    End Sub
+
+    <Fact>
+    Public Sub AddTextAtListedPositionsSkipsAnEmptyEntry()
+        Dim ws = NewSheet({"abcdef"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCinsertbeforeafter)
+        uc.rText.Checked = True
+        uc.txtbefore.Text = "-"
+        uc.rSpecify.Checked = True
+        uc.txtSpecify.Text = "2,,4"
+        uc.chkemptycells.Checked = False
+        uc.chkSkipNonText.Checked = False
+        uc.chkbackupsheet.Checked = False
+        uc.btnok.PerformClick()
+        Assert.Equal("ab-cd-ef", ws.Range("A1").Value)
     End Sub
 
     <Fact>
@@ -255,6 +303,17 @@ Public Class TextPaneTests
         uc.chkbackupsheet.Checked = False
         uc.btnOK.PerformClick()
         Assert.Equal(New Object() {"c,b,a", "x"}, Col(ws, "A1:A2"))
+    End Sub
+
+    <Fact>
+    Public Sub ReverseTextOrderOnOneSelectedCellChangesOnlyThatCell()
+        Dim ws = NewSheet({"a,b,c"}, {"x,y"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCreversetextorder)
+        uc.rComma.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnOK.PerformClick()
+        Assert.Equal(New Object() {"c,b,a", "x,y"}, Col(ws, "A1:A2"))
     End Sub
 
     <Fact>

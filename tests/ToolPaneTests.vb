@@ -3,7 +3,7 @@ Imports Dose_for_Excel
 Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
-''' The tool panes (issue 8): barcode, date picker, random data, check boxes, option buttons,
+''' The tool panes: barcode, date picker, random data, check boxes, option buttons,
 ''' functions and formula helper. Each pane is made as its ribbon handler makes it, its controls are
 ''' set, its button is pressed, and the sheet is read.
 ''' </summary>
@@ -37,6 +37,21 @@ Public Class ToolPaneTests
         Assert.Equal(CDbl(ws.Range("C2").Top) + 2, CDbl(ws.Shapes.Item(2).Top))
         Assert.Equal(CDbl(ws.Range("C1").Left) + 2, CDbl(ws.Shapes.Item(1).Left))
         Assert.True(CDbl(ws.Range("C1").RowHeight) >= 60)
+    End Sub
+
+    <Fact>
+    Public Sub BarcodesInNeighbouringColumnsStayInsideTheirOwnColumn()
+        Dim ws = NewSheet({"A-100", "B-200"})
+        Dim uc = Open(New UCBarcode)
+        uc.txtSourceRange.Text = "A1:B1"
+        uc.txtDestinationRange.Text = "D1"
+        uc.cmbBarcodeType.SelectedItem = "Code128"
+        uc.nudWidth.Value = 150
+        uc.chkShowText.Checked = False
+        Assert.Equal({"Barcodes generated successfully!"}, Press(uc.btnGenerate))
+        Dim first = ws.Shapes.Item(1)
+        Assert.Equal(CDbl(ws.Range("D1").Left) + 2, CDbl(first.Left))
+        Assert.True(first.Left + first.Width <= CDbl(ws.Range("E1").Left))
     End Sub
 
     <Fact>
@@ -78,6 +93,13 @@ Public Class ToolPaneTests
         Assert.Equal(New Date(2024, 3, 5), CDate(ws.Range("A3").Value))
         Assert.Equal("yyyy-MM-dd", ws.Range("A3").NumberFormat)
         Assert.Null(ws.Range("A2").Value)
+        ' One selected cell is the only cell written, though Excel's SpecialCells on one cell
+        ' looks at the whole used range.
+        ws.Range("B1").Value = "keep"
+        ws.Range("A1").Select()
+        PickDay(uc.MonthCalendar1, New Date(2024, 3, 6))
+        Assert.Equal(New Date(2024, 3, 6), CDate(ws.Range("A1").Value))
+        Assert.Equal({"keep", New Date(2024, 3, 5)}, {ws.Range("B1").Value, CDate(ws.Range("A3").Value)})
     End Sub
 
     <Fact>
@@ -98,6 +120,18 @@ Public Class ToolPaneTests
     Public Sub CalendarOnAHugeSelectionSaysSelectASmallerRange()
         Dim ws = NewSheet()
         ws.Range("A:E").Select()
+        Dim uc = Open(New UCcalendar)
+        Using d As New Dialogs()
+            PickDay(uc.MonthCalendar1, New Date(2024, 3, 5))
+            Assert.Equal({"-You selected a huge range, Please select a smaller range."}, d.Seen)
+        End Using
+        Assert.Null(ws.Range("A1").Value)
+    End Sub
+
+    <Fact>
+    Public Sub CalendarOnTheWholeSheetSaysSelectASmallerRange()
+        Dim ws = NewSheet()
+        ws.Cells.Select()
         Dim uc = Open(New UCcalendar)
         Using d As New Dialogs()
             PickDay(uc.MonthCalendar1, New Date(2024, 3, 5))
@@ -266,6 +300,20 @@ Public Class ToolPaneTests
     End Sub
 
     <Fact>
+    Public Sub DeletingCheckBoxesWhileACheckBoxIsSelectedKeepsThemAll()
+        Dim ws = NewSheet({"Apples"}, {"Pears"})
+        Dim boxes = Open(New UCinsertcheckbox)
+        CTP_insertchecboxes = Globals.ThisAddIn.CustomTaskPanes(Globals.ThisAddIn.CustomTaskPanes.Count - 1)
+        ws.Range("A1:A2").Select()
+        boxes.chkInsertCheckboxes.Checked = True
+        boxes.btnok.PerformClick()
+        ws.CheckBoxes(1).Select()
+        boxes.chkDeleteCheckboxes.Checked = True
+        boxes.btnok.PerformClick()
+        Assert.Equal(2, ws.CheckBoxes.Count)
+    End Sub
+
+    <Fact>
     Public Sub OptionButtonsOnMoreThan5000CellsSaySelectLess()
         Dim ws = NewSheet()
         ws.Range("A1:B2501").Select()
@@ -322,6 +370,20 @@ Public Class ToolPaneTests
         uc.btngenerate.PerformClick()
         Assert.Equal("=COUNTIF(A1:A3,"">""&""4"")", ws.Range("B1").Formula)
         Assert.Equal(2.0, CDbl(ws.Range("B1").Value))
+    End Sub
+
+    <Fact>
+    Public Sub FormulaHelperCountsBetweenTypedYears()
+        Dim ws = NewSheet({"x"})
+        Dim uc = Open(New UCformulahelper)
+        uc.txtsearch.Text = ""
+        uc.ListBox1.SelectedItem = "count cells between dates"
+        uc.txtarg1.Text = "A1:A3"
+        uc.txtarg2.Text = "2020"
+        uc.txtarg3.Text = "2021"
+        uc.txtFormulaCell.Text = "B1"
+        Assert.Empty(Press(uc.btngenerate))
+        Assert.Equal("=COUNTIFS(A1:A3,"">=""&DATE(2020,1,1),A1:A3,""<=""&DATE(2021,12,31))", ws.Range("B1").Formula)
     End Sub
 
     <Fact>
