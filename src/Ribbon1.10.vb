@@ -43,7 +43,7 @@ Partial Public Class Ribbon1
 
         Dim visible As Range = Nothing
         Try
-            visible = If(va.Cells.Count = 1, va, va.SpecialCells(XlCellType.xlCellTypeVisible))
+            visible = VisibleCellsOf(va)
         Catch
             ' non visible
         End Try

@@ -55,9 +55,7 @@ Friend Module SafeCellWriter
         Dim VisibleArea As Microsoft.Office.Interop.Excel.Range = Nothing
         Try
             ' SpecialCells throws when no cell is visible. The unfiltered area is then kept.
-            ' On a single cell Excel would apply SpecialCells to the whole used range, so it is
-            ' asked only for multi-cell areas.
-            If CDbl(WorkingReceptiveArea.CountLarge) > 1 Then VisibleArea = WorkingReceptiveArea.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible)
+            VisibleArea = VisibleCellsOf(WorkingReceptiveArea)
         Catch
         End Try
         If VisibleArea IsNot Nothing Then WorkingReceptiveArea = VisibleArea

@@ -176,8 +176,7 @@ Public Class UCBarcode
 
         ' Work is limited to the part of the source inside the used range and to visible cells, so
         ' hidden rows and columns get no barcode. The result may hold several areas.
-        Dim inUse As Range = Globals.ThisAddIn.Application.Intersect(sourceRng, Globals.ThisAddIn.Application.ActiveSheet.UsedRange)
-        rng = If(inUse.Cells.Count = 1, inUse, inUse.SpecialCells(XlCellType.xlCellTypeVisible))
+        rng = VisibleCellsOf(Globals.ThisAddIn.Application.Intersect(sourceRng, Globals.ThisAddIn.Application.ActiveSheet.UsedRange))
 
         If rng.Areas.Count = 1 And rng.Cells.Count = 1 Then
             singlecell = True

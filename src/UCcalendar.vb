@@ -46,8 +46,7 @@ Public Class UCcalendar
                 ' Only visible cells are written, so filtered or hidden rows keep their values.
                 ' SpecialCells throws when nothing is visible, leaving Nothing and writing
                 ' nothing.
-                Dim picked As Excel.Range = wsRw(xl.ActiveWindow.Selection.Address)
-                rngSelection = If(picked.Cells.Count = 1, picked, picked.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
+                rngSelection = VisibleCellsOf(wsRw(xl.ActiveWindow.Selection.Address))
             Catch : End Try
 
             If rngSelection IsNot Nothing AndAlso rngSelection.Cells.Count <> 0 Then

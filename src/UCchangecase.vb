@@ -80,7 +80,7 @@ Public Class UCchangecase
                             ' Keeps only visible cells, so filtered or hidden rows stay untouched.
                             ' If this throws, for example because no cell is visible, the whole
                             ' intersect is used instead.
-                            visibleCells = If(inter.Cells.Count = 1, inter, inter.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible, Missing.Value))
+                            visibleCells = VisibleCellsOf(inter)
                         Catch
                         End Try
                         If Not visibleCells Is Nothing Then inter = visibleCells

@@ -211,7 +211,7 @@ Public Class UCchars_numbers
         Try
             ' SpecialCells raises an error when no cell is visible. The catch keeps the unfiltered
             ' range for that case.
-            targets = If(usedRange.Cells.Count = 1, usedRange, usedRange.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
+            targets = VisibleCellsOf(usedRange)
         Catch
         End Try
         If Not targets Is Nothing Then usedRange = targets

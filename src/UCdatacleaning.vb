@@ -76,7 +76,7 @@ Public Class UCdatacleaning
         Dim rv As Microsoft.Office.Interop.Excel.Range = Nothing
         ' SpecialCells raises an error when no cell matches. rv then stays Nothing and the
         ' unfiltered range is kept. Otherwise hidden and filtered-out rows are skipped.
-        Try : rv = If(br.Cells.Count = 1, br, br.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeVisible)) : Catch : End Try
+        Try : rv = VisibleCellsOf(br) : Catch : End Try
         If rv IsNot Nothing Then br = rv
         Dim ne As Boolean = False
         ' If CountA fails, ne stays False and the user gets the blank-cells message.

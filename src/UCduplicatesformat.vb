@@ -69,8 +69,7 @@ Public Class UCduplicatesformat
         r1 = Nothing
         ' Only visible cells inside the used range take part, so rows hidden by a filter are
         ' neither coloured nor counted as duplicates.
-        Dim inUse As Range = Globals.ThisAddIn.Application.Intersect(acheck, Globals.ThisAddIn.Application.ActiveSheet.UsedRange)
-        r1 = If(inUse.Cells.Count = 1, inUse, inUse.SpecialCells(XlCellType.xlCellTypeVisible))
+        r1 = VisibleCellsOf(Globals.ThisAddIn.Application.Intersect(acheck, Globals.ThisAddIn.Application.ActiveSheet.UsedRange))
         ' A single visible cell has nothing to compare with. The True branch below is empty, so
         ' nothing is coloured and the run goes straight to Cleanup.
         If r1.Areas.Count = 1 And r1.Cells.Count = 1 Then blnHead = True
@@ -313,8 +312,7 @@ Cleanup:
         Dim selectedPalette As Integer()
 
         r1 = Nothing
-        Dim inUse As Range = Globals.ThisAddIn.Application.Intersect(acheck, Globals.ThisAddIn.Application.ActiveSheet.UsedRange)
-        r1 = If(inUse.Cells.Count = 1, inUse, inUse.SpecialCells(XlCellType.xlCellTypeVisible))
+        r1 = VisibleCellsOf(Globals.ThisAddIn.Application.Intersect(acheck, Globals.ThisAddIn.Application.ActiveSheet.UsedRange))
         If r1.Areas.Count = 1 And r1.Cells.Count = 1 Then blnHead = True
         If r1.Areas.Count = 0 Or r1.Cells.Count = 0 Then
             r1 = Nothing

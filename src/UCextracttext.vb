@@ -122,8 +122,7 @@ Public Class UCextracttext
                     ' rows, and SpecialCells(visible) skips filtered or hidden rows. It throws
                     ' when nothing is visible, which leaves rngUnion as Nothing and nothing is
                     ' written.
-                    Dim inUse As Range = xl1.Intersect(rng1, xl1.ActiveSheet.UsedRange)
-                    rngUnion = If(inUse.Cells.Count = 1, inUse, inUse.SpecialCells(XlCellType.xlCellTypeVisible))
+                    rngUnion = VisibleCellsOf(xl1.Intersect(rng1, xl1.ActiveSheet.UsedRange))
                 Catch
                 End Try
                 If Not rngUnion Is Nothing AndAlso rngUnion.Cells.Count <> 0 Then

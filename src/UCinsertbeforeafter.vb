@@ -82,7 +82,7 @@ Public Class UCinsertbeforeafter
         Try
             ' Hidden and filtered-out cells are left untouched. SpecialCells throws when no cell
             ' is visible, and then the previous range is kept.
-            rng1 = If(changeCellType.Cells.Count = 1, changeCellType, changeCellType.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
+            rng1 = VisibleCellsOf(changeCellType)
         Catch
         End Try
         If rng1 IsNot Nothing Then changeCellType = rng1

@@ -58,8 +58,7 @@ Public Class UCinsertcheckbox
         Dim readyrng As Excel.Range
         ' Hidden rows and columns are left out, so filtered-out cells get no checkbox and are not
         ' restored.
-        readyrng = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        readyrng = If(readyrng.Cells.Count = 1, readyrng, readyrng.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
+        readyrng = VisibleCellsOf(ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address))
         ' Columns are fitted before the checkboxes are sized from the cells, so a caption gets its
         ' column's fitted width.
         readyrng.Columns.AutoFit()

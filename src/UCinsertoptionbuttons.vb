@@ -68,11 +68,7 @@ Public Class UCinsertoptionbuttons
         pickedrange = Nothing
         ' Only visible cells get buttons, and only those count toward progress. A single cell is
         ' taken as it is, since SpecialCells on one cell searches the whole used range.
-        If ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address).Cells.Count = 1 Then
-            pickedrange = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
-        Else
-            pickedrange = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address).SpecialCells(Excel.XlCellType.xlCellTypeVisible)
-        End If
+        pickedrange = VisibleCellsOf(ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address))
         ' Columns are autofitted before any button is placed, so each button is sized to the
         ' widened cell.
         pickedrange.Columns.AutoFit()

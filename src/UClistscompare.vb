@@ -69,10 +69,8 @@ Public Class UClistscompare
         ' rows. SpecialCells then drops hidden and filtered rows. The used range is taken from
         ' the sheet that each list is on. A one-cell list is left as it is, since SpecialCells on
         ' one cell searches the whole used range.
-        rg1 = Globals.ThisAddIn.Application.Intersect(rng1, rng1.Worksheet.UsedRange)
-        If rg1.Cells.Count > 1 Then rg1 = rg1.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
-        rg2 = Globals.ThisAddIn.Application.Intersect(rng2, rng2.Worksheet.UsedRange)
-        If rg2.Cells.Count > 1 Then rg2 = rg2.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+        rg1 = VisibleCellsOf(Globals.ThisAddIn.Application.Intersect(rng1, rng1.Worksheet.UsedRange))
+        rg2 = VisibleCellsOf(Globals.ThisAddIn.Application.Intersect(rng2, rng2.Worksheet.UsedRange))
 
         count2 = 0 'reset the progress checker variables
         count = 0

@@ -144,7 +144,7 @@ Public Class UCremovespaces
             ' Only visible cells are processed, so rows hidden by a filter keep their text.
             ' SpecialCells throws when no cell qualifies, and the range is then left as it was. A
             ' single cell is left as it is, since SpecialCells on one cell searches the whole used range.
-            If CDbl(intersect.CountLarge) > 1 Then vis = intersect.SpecialCells(Excel.XlCellType.xlCellTypeVisible)
+            vis = VisibleCellsOf(intersect)
         Catch ex As Exception
         End Try
         If vis IsNot Nothing Then intersect = vis

@@ -238,8 +238,7 @@ Public Class UCwrite_out_amounts
         Dim Rate As Excel.Range
         ' Only visible cells inside the used range are read. Filtered or hidden rows and blank
         ' rows past the used range are skipped, and the range may split into several areas.
-        Dim inUse As Excel.Range = Globals.ThisAddIn.Application.Intersect(rng1, Globals.ThisAddIn.Application.ActiveSheet.UsedRange)
-        SumRange = If(inUse.Cells.Count = 1, inUse, inUse.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
+        SumRange = VisibleCellsOf(Globals.ThisAddIn.Application.Intersect(rng1, Globals.ThisAddIn.Application.ActiveSheet.UsedRange))
 
         If SumRange.Areas.Count = 1 And SumRange.Cells.Count = 1 Then OneCellOnly = True ' If only one non blank cell in selected range then OneCellOnly = True
         If SumRange.Areas.Count = 0 Or SumRange.Cells.Count = 0 Then ' if the user selection contains only blank cells

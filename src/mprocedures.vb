@@ -278,6 +278,15 @@ Module mprocedures
         End If
     End Sub
 
+    ''' <summary>
+    ''' The visible cells of r. One cell is given back as it is, because Excel applies SpecialCells
+    ''' on one cell to the sheet's whole used range. Like SpecialCells, it throws when no cell is
+    ''' visible.
+    ''' </summary>
+    Public Function VisibleCellsOf(r As Excel.Range) As Excel.Range
+        Return If(CDbl(r.CountLarge) = 1, r, r.SpecialCells(Excel.XlCellType.xlCellTypeVisible))
+    End Function
+
 
     Public Sub Navigate1(NavTo As String)
         ' NavTo is handed to the shell, so a URL opens in the default browser and a file path
