@@ -303,17 +303,12 @@ Public Class TextPaneTests
         uc.chkbackupsheet.Checked = False
         uc.btnOK.PerformClick()
         Assert.Equal(New Object() {"c,b,a", "x"}, Col(ws, "A1:A2"))
-    End Sub
-
-    <Fact>
-    Public Sub ReverseTextOrderOnOneSelectedCellChangesOnlyThatCell()
-        Dim ws = NewSheet({"a,b,c"}, {"x,y"})
+        ' One selected cell is the only cell changed, though Excel's SpecialCells on one cell
+        ' looks at the whole used range.
+        ws.Range("A2").Value = "x,y"
         ws.Range("A1").Select()
-        Dim uc = Open(New UCreversetextorder)
-        uc.rComma.Checked = True
-        uc.chkbackupsheet.Checked = False
         uc.btnOK.PerformClick()
-        Assert.Equal(New Object() {"c,b,a", "x,y"}, Col(ws, "A1:A2"))
+        Assert.Equal(New Object() {"a,b,c", "x,y"}, Col(ws, "A1:A2"))
     End Sub
 
     <Fact>
