@@ -36,13 +36,22 @@ Public Class RibbonTests
         Return Click(DirectCast(Find(name), RibbonButton), answer)
     End Function
 
-    ''' <summary>Puts the saved "Words" favourite back as it was before a test stored one.</summary>
-    Private Shared Sub RestoreWordsFavourite(before As Object)
+    ''' <summary>Puts a saved favourite back as it was before a test stored one.</summary>
+    Private Shared Sub RestoreFavourite(name As String, before As Object)
         If before Is Nothing Then
-            Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue("Words")
+            Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue(name)
         Else
-            Registry.SetValue(FAVORITES, "Words", before)
+            Registry.SetValue(FAVORITES, name, before)
         End If
+    End Sub
+
+    ''' <summary>Builds both favourites menus, adding what each build put in, with its menu, to added.</summary>
+    Private Shared Sub BuildFavourites(ribbon As Ribbon1, added As List(Of Tuple(Of RibbonMenu, RibbonControl)))
+        For Each m In {ribbon.mnuFavorites, ribbon.mnuFavorites1}
+            Dim had = m.Items.ToList()
+            If m Is ribbon.mnuFavorites Then ribbon.Favorites() Else ribbon.Favorites1()
+            added.AddRange(m.Items.Except(had).Select(Function(i) Tuple.Create(m, i)))
+        Next
     End Sub
 
     Private Shared Function Items(collection As Object) As IEnumerable(Of Object)
@@ -377,11 +386,7 @@ Public Class RibbonTests
         Registry.SetValue(FAVORITES, "Words", "True")
         Dim added As New List(Of Tuple(Of RibbonMenu, RibbonControl))
         Try
-            For Each m In {ribbon.mnuFavorites, ribbon.mnuFavorites1}
-                Dim had = m.Items.ToList()
-                If m Is ribbon.mnuFavorites Then ribbon.Favorites() Else ribbon.Favorites1()
-                added.AddRange(m.Items.Except(had).Select(Function(i) Tuple.Create(m, i)))
-            Next
+            BuildFavourites(ribbon, added)
             Dim words = added.Where(Function(a) Equals(a.Item2.Tag, "Words")).Select(Function(a) DirectCast(a.Item2, RibbonButton)).ToList()
             Assert.Equal(2, words.Count)
             Dim ws = NewSheet({"one two three"})
@@ -392,7 +397,7 @@ Public Class RibbonTests
             For Each a In added
                 a.Item1.Items.Remove(a.Item2)
             Next
-            RestoreWordsFavourite(before)
+            RestoreFavourite("Words", before)
         End Try
     End Sub
 
@@ -409,17 +414,13 @@ Public Class RibbonTests
         Registry.SetValue(FAVORITES, "Cell Format", "True")
         Dim added As New List(Of Tuple(Of RibbonMenu, RibbonControl))
         Try
-            For Each m In {ribbon.mnuFavorites, ribbon.mnuFavorites1}
-                Dim had = m.Items.ToList()
-                If m Is ribbon.mnuFavorites Then ribbon.Favorites() Else ribbon.Favorites1()
-                added.AddRange(m.Items.Except(had).Select(Function(i) Tuple.Create(m, i)))
-            Next
+            BuildFavourites(ribbon, added)
             Assert.Equal({ribbon.Menu4.Label, ribbon.Menu4.Label}, added.Select(Function(a) a.Item2).OfType(Of RibbonMenu)().Select(Function(sm) sm.Label))
         Finally
             For Each a In added
                 a.Item1.Items.Remove(a.Item2)
             Next
-            If before Is Nothing Then Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", True).DeleteValue("Cell Format") Else Registry.SetValue(FAVORITES, "Cell Format", before)
+            RestoreFavourite("Cell Format", before)
             For Each kv In saved
                 Registry.SetValue("HKEY_CURRENT_USER\" & CKA, kv.Key, kv.Value)
             Next
@@ -441,7 +442,7 @@ Public Class RibbonTests
                 Assert.Equal({"frmFavorites"}, Click(DirectCast(m.Items(0), RibbonButton), DialogResult.Cancel))
             Next
         Finally
-            RestoreWordsFavourite(before)
+            RestoreFavourite("Words", before)
             load.RaiseLoad()
         End Try
     End Sub

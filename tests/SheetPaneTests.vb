@@ -21,6 +21,16 @@ Public Class SheetPaneTests
         Return pane
     End Function
 
+    ''' <summary>The export pane, saving into dir in the given format, the folder not opened after.</summary>
+    Private Shared Function ExportPane(dir As String, format As Integer) As UCexportsheets
+        Registry.SetValue(DSE, "LD", dir)
+        Dim uc As New UCexportsheets
+        CTP_exportsheets = Open(uc)
+        uc.cfileformat.SelectedIndex = format
+        uc.chkopenfolder.Checked = False
+        Return uc
+    End Function
+
     Private Shared Function TempDir() As String
         Dim d = Path.Combine(Path.GetTempPath(), "dfe_sheets_" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(d)
@@ -40,11 +50,7 @@ Public Class SheetPaneTests
         Dim south As Excel.Worksheet = ws.Parent.Worksheets.Add(After:=ws)
         south.Name = "South" : south.Range("A1").Value = "Rome"
         Dim dir = TempDir()
-        Registry.SetValue(DSE, "LD", dir)
-        Dim uc As New UCexportsheets
-        CTP_exportsheets = Open(uc)
-        uc.cfileformat.SelectedIndex = 4
-        uc.chkopenfolder.Checked = False
+        Dim uc = ExportPane(dir, 4)
         Using d As New Dialogs(Function(f, s) DialogResult.OK)
             uc.btnexport.PerformClick()
             Dim folder = Path.Combine(dir, ws.Parent.Name)
@@ -58,11 +64,7 @@ Public Class SheetPaneTests
     Public Sub ExportAsPdfGoesThroughTheFixedFormatExport()
         Dim ws = NewSheet({"Total", 12})
         Dim dir = TempDir()
-        Registry.SetValue(DSE, "LD", dir)
-        Dim uc As New UCexportsheets
-        CTP_exportsheets = Open(uc)
-        uc.cfileformat.SelectedIndex = 10
-        uc.chkopenfolder.Checked = False
+        Dim uc = ExportPane(dir, 10)
         Using d As New Dialogs(Function(f, s) DialogResult.OK)
             uc.btnexport.PerformClick()
         End Using
@@ -76,11 +78,7 @@ Public Class SheetPaneTests
         Dim ws = NewSheet({"x"})
         Dim dir = TempDir()
         File.WriteAllText(Path.Combine(dir, ws.Parent.Name), "")
-        Registry.SetValue(DSE, "LD", dir)
-        Dim uc As New UCexportsheets
-        CTP_exportsheets = Open(uc)
-        uc.cfileformat.SelectedIndex = 4
-        uc.chkopenfolder.Checked = False
+        Dim uc = ExportPane(dir, 4)
         Using d As New Dialogs(Function(f, s) DialogResult.OK)
             uc.btnexport.PerformClick()
             Assert.Equal("Cannot create the folder " & dir & "\" & ws.Parent.Name, d.Seen.Last())
