@@ -55,6 +55,8 @@ Dim selectionAddress
   End If
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
+Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+Globals.ThisAddIn.Application.EnableEvents = True
 Exit Sub
 End If
     selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
@@ -179,6 +181,8 @@ Dim selectionAddress
       Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
+Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+Globals.ThisAddIn.Application.EnableEvents = True
 Exit Sub
 End If
     selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
@@ -291,6 +295,8 @@ Dim selectionAddress
       Globals.ThisAddIn.Application.ActiveWindow.Selection.address())
 If Globals.ThisAddIn.Application.WorksheetFunction.CountA(usedRng) = 0 Then
 MsgBox(LocalizationService.T("-Please select NON-Blank cells."), MsgBoxStyle.Critical, LocalizationService.T("Split values"))
+Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
+Globals.ThisAddIn.Application.EnableEvents = True
 Exit Sub
 End If
     selectionAddress = Globals.ThisAddIn.Application.ActiveWindow.RangeSelection.Address
@@ -341,6 +347,7 @@ End If
                         Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationAutomatic
                   Label5.Visible = False
 End If
+Globals.ThisAddIn.Application.EnableEvents = True
 End Sub
 
 Private Sub rfirstandlast_CheckedChanged(sender As Object, e As EventArgs) Handles rfirstandlast.CheckedChanged

@@ -382,6 +382,7 @@ Public Class TextPaneTests
         uc.btnsplit.PerformClick()
         Assert.Equal(New Object() {"a,b", "a", "b", Nothing, "x"}, Col(ws, "A1:E1"))
         Assert.Equal(New Object() {"c,d,e", "c", "d", "e", "y"}, Col(ws, "A2:E2"))
+        Assert.True(Host.Application.EnableEvents)
     End Sub
 
     <Fact>
@@ -409,6 +410,8 @@ Public Class TextPaneTests
         Using d As New Dialogs()
             uc.btnsplit.PerformClick()
             Assert.Equal({"-Please select NON-Blank cells."}, d.Seen)
+            Assert.True(Host.Application.EnableEvents)
+            Assert.Equal(Excel.XlCalculation.xlCalculationAutomatic, Host.Application.Calculation)
         End Using
         ws.Range("A1").Select()
         uc.btnsplit.PerformClick()
