@@ -32,6 +32,9 @@ Public Class UCwrite_out_amounts
         Place(3) = " Million "
         Place(4) = " Billion "
         Place(5) = " Trillion "
+        ' The digits are read without their sign, so a negative amount is worded as "Minus" and
+        ' its size.
+        If MyNumber < 0 Then Return "Minus " & SpellNumber(-MyNumber)
         ' String representation of amount.
         MyNumber = Trim(Str(MyNumber))
         ' Position of decimal place 0 if none.

@@ -464,16 +464,16 @@ Public Class TextPaneTests
 
     <Fact>
     Public Sub WriteAmountsSpellsOutTheNumbersOfTheSourceColumn()
-        Dim ws = NewSheet({1234.05}, {"abc"}, {7.0})
-        ws.Range("A1:A3").Select()
+        Dim ws = NewSheet({1234.05}, {"abc"}, {7.0}, {-5.25})
+        ws.Range("A1:A4").Select()
         Dim uc = Open(New UCwrite_out_amounts)
-        uc.txtSourceRange.Text = ws.Range("A1:A3").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
+        uc.txtSourceRange.Text = ws.Range("A1:A4").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
         uc.txtResultRange.Text = ws.Range("B1").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
         uc.txtdollar.Text = "Dollar"
         uc.txtcent.Text = "Cent"
         uc.chkbackupsheet.Checked = False
         uc.btnwrite.PerformClick()
-        Assert.Equal(New Object() {"One Thousand Two Hundred Thirty Four Dollars and Five Cents", "abc", "Seven Dollars and No Cents"}, Col(ws, "B1:B3"))
+        Assert.Equal(New Object() {"One Thousand Two Hundred Thirty Four Dollars and Five Cents", "abc", "Seven Dollars and No Cents", "Minus Five Dollars and Twenty Five Cents"}, Col(ws, "B1:B4"))
     End Sub
 
     <Fact>
