@@ -490,17 +490,16 @@ Public Class UCfillblankcells
                     ' An anchor is taken only from a number or date whose next cell is blank, and
                     ' only while positive = 0. It stays set until the gap is closed or the line
                     ' ends.
-                    If (IsNumeric(v) Or IsDate(v)) AndAlso n2 = Nothing AndAlso positive = 0 Then
+                    If (IsNumeric(v) Or IsDate(v)) AndAlso n2 Is Nothing AndAlso positive = 0 Then
                         If Rw + 1 <= numRows Then
                             Dim nx As Object = CellObj(vals, Rw + 1, C, total)
-                            If nx = Nothing Then n1 = v : n1R = Rw : positive = 1
+                            If nx Is Nothing Then n1 = v : n1R = Rw : positive = 1
                         End If
                     End If
 
-                    ' Comparisons with Nothing on Object values are late-bound, so a cell holding
-                    ' 0 or empty text also tests equal to Nothing here and is handled like a
-                    ' blank.
-                    If v <> Nothing And Not (Rw = n1R) And n1 <> Nothing Then
+                    ' Only an empty cell (Nothing) is a blank here, so a 0 is a value: it closes
+                    ' and anchors a gap and is never overwritten.
+                    If v IsNot Nothing And Not (Rw = n1R) And n1 IsNot Nothing Then
                         n2 = v : n2R = Rw
 
                         ' Only gaps of at least one blank are filled. For example, 10 in row 1 and
@@ -524,7 +523,7 @@ Public Class UCfillblankcells
                                     incre = DateDiff(DateInterval.Day, n1, n2) / (n2R - n1R)
                                 End If
                                 For c1 = n1R + 1 To n2R - 1
-                                    If CellObj(vals, c1, C, total) = Nothing Then
+                                    If CellObj(vals, c1, C, total) Is Nothing Then
                                         ' Each numeric value is built from the cell before it, so
                                         ' any rounding in incre adds up along the gap. Dates are
                                         ' instead each computed from both anchors by InterpDate.
@@ -546,7 +545,7 @@ Public Class UCfillblankcells
                                     incre = DateDiff(DateInterval.Day, n2, n1) / (n2R - n1R)
                                 End If
                                 For c1 = n1R + 1 To n2R - 1
-                                    If CellObj(vals, c1, C, total) = Nothing Then
+                                    If CellObj(vals, c1, C, total) Is Nothing Then
                                         If IsNumeric(n1) And IsNumeric(n2) Then SetVal(vals, c1, C, total, CellObj(vals, c1 - 1, C, total) - incre)
                                         If IsDate(n1) And IsDate(n2) Then SetVal(vals, c1, C, total, InterpDate(n1, n2, c1 - n1R, n2R - n1R))
                                     End If
@@ -555,17 +554,17 @@ Public Class UCfillblankcells
                             End If
 
                             n1 = Nothing : n2 = Nothing : positive = 0 : n1R = 0 : n2R = 0 : incre = 0
-                            If Rw + 1 <= numRows AndAlso CellObj(vals, Rw + 1, C, total) = Nothing Then n1 = v : n1R = Rw : positive = 1 ' the closing value anchors the next gap
+                            If Rw + 1 <= numRows AndAlso CellObj(vals, Rw + 1, C, total) Is Nothing Then n1 = v : n1R = Rw : positive = 1 ' the closing value anchors the next gap
                         End If
                     End If
 
                     ' With no closing value before the end of the column, the blanks after the
                     ' anchor continue the series one step each: a number rises by 1 and a date by
                     ' one day. For example, 5 followed by two blanks gives 6 and 7.
-                    If n2 = Nothing And n1 <> Nothing And Rw = numRows Then
+                    If n2 Is Nothing And n1 IsNot Nothing And Rw = numRows Then
                         If IsNumeric(n1) Or IsDate(n1) Then
                             For r1 = n1R + 1 To numRows
-                                If CellObj(vals, r1, C, total) = Nothing Then
+                                If CellObj(vals, r1, C, total) Is Nothing Then
                                     If IsNumeric(n1) Then SetVal(vals, r1, C, total, CellObj(vals, r1 - 1, C, total) + 1)
                                     If IsDate(n1) Then SetVal(vals, r1, C, total, DateAdd(DateInterval.Day, 1, CellObj(vals, r1 - 1, C, total)))
                                 End If
@@ -593,14 +592,14 @@ continue15:
                 For C = 1 To numCols
                     Dim v As Object = CellObj(vals, Rw, C, total)
 
-                    If (IsNumeric(v) Or IsDate(v)) AndAlso n2 = Nothing AndAlso positive = 0 Then
+                    If (IsNumeric(v) Or IsDate(v)) AndAlso n2 Is Nothing AndAlso positive = 0 Then
                         If C + 1 <= numCols Then
                             Dim nx As Object = CellObj(vals, Rw, C + 1, total)
-                            If nx = Nothing Then n1 = v : n1R = C : positive = 1
+                            If nx Is Nothing Then n1 = v : n1R = C : positive = 1
                         End If
                     End If
 
-                    If v <> Nothing And Not (C = n1R) And n1 <> Nothing Then
+                    If v IsNot Nothing And Not (C = n1R) And n1 IsNot Nothing Then
                         n2 = v : n2R = C
 
                         If n2R - n1R > 1 Then
@@ -618,7 +617,7 @@ continue15:
                                     incre = DateDiff(DateInterval.Day, n1, n2) / (n2R - n1R)
                                 End If
                                 For c1 = n1R + 1 To n2R - 1
-                                    If CellObj(vals, Rw, c1, total) = Nothing Then
+                                    If CellObj(vals, Rw, c1, total) Is Nothing Then
                                         If IsNumeric(n1) And IsNumeric(n2) Then SetVal(vals, Rw, c1, total, CellObj(vals, Rw, c1 - 1, total) + incre)
                                         If IsDate(n1) And IsDate(n2) Then SetVal(vals, Rw, c1, total, InterpDate(n1, n2, c1 - n1R, n2R - n1R))
                                     End If
@@ -634,7 +633,7 @@ continue15:
                                     incre = DateDiff(DateInterval.Day, n2, n1) / (n2R - n1R)
                                 End If
                                 For c1 = n1R + 1 To n2R - 1
-                                    If CellObj(vals, Rw, c1, total) = Nothing Then
+                                    If CellObj(vals, Rw, c1, total) Is Nothing Then
                                         If IsNumeric(n1) And IsNumeric(n2) Then SetVal(vals, Rw, c1, total, CellObj(vals, Rw, c1 - 1, total) - incre)
                                         If IsDate(n1) And IsDate(n2) Then SetVal(vals, Rw, c1, total, InterpDate(n1, n2, c1 - n1R, n2R - n1R))
                                     End If
@@ -643,14 +642,14 @@ continue15:
                             End If
 
                             n1 = Nothing : n2 = Nothing : positive = 0 : n1R = 0 : n2R = 0 : incre = 0
-                            If C + 1 <= numCols AndAlso CellObj(vals, Rw, C + 1, total) = Nothing Then n1 = v : n1R = C : positive = 1 ' the closing value anchors the next gap
+                            If C + 1 <= numCols AndAlso CellObj(vals, Rw, C + 1, total) Is Nothing Then n1 = v : n1R = C : positive = 1 ' the closing value anchors the next gap
                         End If
                     End If
 
-                    If n2 = Nothing And n1 <> Nothing And C = numCols Then
+                    If n2 Is Nothing And n1 IsNot Nothing And C = numCols Then
                         If IsNumeric(n1) Or IsDate(n1) Then
                             For c1 = n1R + 1 To numCols
-                                If CellObj(vals, Rw, c1, total) = Nothing Then
+                                If CellObj(vals, Rw, c1, total) Is Nothing Then
                                     If IsNumeric(n1) Then SetVal(vals, Rw, c1, total, CellObj(vals, Rw, c1 - 1, total) + 1)
                                     If IsDate(n1) Then SetVal(vals, Rw, c1, total, DateAdd(DateInterval.Day, 1, CellObj(vals, Rw, c1 - 1, total)))
                                 End If
