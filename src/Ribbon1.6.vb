@@ -116,7 +116,7 @@ Partial Public Class Ribbon1
         myrng.Font.Name = split_buffer1(2)
         myrng.Font.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml("#" & split_buffer1(3)))
         myrng.Font.Color = ColorTranslator.ToOle(ColorTranslator.FromHtml((split_buffer1(3))))
-        myrng.Font.Size = split_buffer1(4)
+        myrng.Font.Size = Val(split_buffer1(4))
         myrng.Font.Bold = split_buffer1(5)
         myrng.Font.Underline = split_buffer1(6)
         myrng.Font.Strikethrough = split_buffer1(7)

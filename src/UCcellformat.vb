@@ -119,7 +119,7 @@ Public Class UCcellformat
         ' bold, underline, strikeout, italic, borders, alignment. For example:
         ' "Header,White,Arial,Black,10,True,False,False,False,Bottom border,Center". The default
         ' fill is SystemColors.Window, whose Name "Window" is stored as "White".
-        mon = mn & IIf(txtview.BackColor.Name = "Window", "White", txtview.BackColor.Name) & "," & txtview.Font.Name & "," & txtview.ForeColor.Name & "," & txtview.Font.Size & "," & txtview.Font.Bold _
+        mon = mn & IIf(txtview.BackColor.Name = "Window", "White", txtview.BackColor.Name) & "," & txtview.Font.Name & "," & txtview.ForeColor.Name & "," & txtview.Font.Size.ToString(Globalization.CultureInfo.InvariantCulture) & "," & txtview.Font.Bold _
         & "," & txtview.Font.Underline & "," & txtview.Font.Strikeout & "," & txtview.Font.Italic & "," & txtborders.Text & "," & txtalign.Text
 
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\CKA")
@@ -172,9 +172,9 @@ Public Class UCcellformat
             txtview.ForeColor = ColorTranslator.FromHtml("#" & split_buffer(3))
             txtview.ForeColor = ColorTranslator.FromHtml(split_buffer(3))
         End If
-        ' The size was written by string concatenation and is read back with CSng, and both use
-        ' the current culture.
-        txtview.Font = New Font(split_buffer(2), CSng(split_buffer(4)), FontStyle.Regular)
+        ' The size is written with a period whatever the culture, so a comma never splits it, and
+        ' Val reads it back the same way.
+        txtview.Font = New Font(split_buffer(2), CSng(Val(split_buffer(4))), FontStyle.Regular)
 
         If split_buffer(5) Then
             txtview.Font = New Font(txtview.Font, txtview.Font.Style Or FontStyle.Bold)
@@ -242,7 +242,7 @@ Public Class UCcellformat
             Dim mon, pon, mn, pn As String
 
             mn = split_buffer(0) & ","
-            mon = mn & IIf(txtview.BackColor.Name = "Window", "White", txtview.BackColor.Name) & "," & txtview.Font.Name & "," & txtview.ForeColor.Name & "," & txtview.Font.Size & "," & txtview.Font.Bold _
+            mon = mn & IIf(txtview.BackColor.Name = "Window", "White", txtview.BackColor.Name) & "," & txtview.Font.Name & "," & txtview.ForeColor.Name & "," & txtview.Font.Size.ToString(Globalization.CultureInfo.InvariantCulture) & "," & txtview.Font.Bold _
             & "," & txtview.Font.Underline & "," & txtview.Font.Strikeout & "," & txtview.Font.Italic & "," & txtborders.Text & "," & txtalign.Text
 
             My.Computer.Registry.CurrentUser.CreateSubKey("Software\Symetra\Dose for Excel\Settings\CKA")

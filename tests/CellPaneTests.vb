@@ -598,16 +598,23 @@ Public Class CellPaneTests
         Dim name = "Styles" & Date.Now.Ticks
         NewSheet({"a"})
         Dim uc = Open(New UCcellformat)
-        Using d As New Dialogs()
-            uc.txtname.Text = name
-            uc.txtview.Font = New Drawing.Font(uc.txtview.Font.FontFamily, 10, Drawing.FontStyle.Bold Or Drawing.FontStyle.Italic Or Drawing.FontStyle.Underline)
-            uc.btnadd.PerformClick()
-            uc.ccellscolors.SelectedIndex = uc.ccellscolors.Items.Count - 1
-            uc.txtalign.Text = "Right"
-            uc.btnsave.PerformClick()
-            Assert.EndsWith(",10,True,True,False,True,No borders,Right", CStr(Microsoft.Win32.Registry.GetValue(key, name, Nothing)))
-            uc.btndelete.PerformClick()
-        End Using
+        ' A comma culture must not put a comma into a fractional size.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using d As New Dialogs()
+                uc.txtname.Text = name
+                uc.txtview.Font = New Drawing.Font(uc.txtview.Font.FontFamily, 10.5, Drawing.FontStyle.Bold Or Drawing.FontStyle.Italic Or Drawing.FontStyle.Underline)
+                uc.btnadd.PerformClick()
+                uc.ccellscolors.SelectedIndex = uc.ccellscolors.Items.Count - 1
+                uc.txtalign.Text = "Right"
+                uc.btnsave.PerformClick()
+                Assert.EndsWith(",10.5,True,True,False,True,No borders,Right", CStr(Microsoft.Win32.Registry.GetValue(key, name, Nothing)))
+                uc.btndelete.PerformClick()
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>

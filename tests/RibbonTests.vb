@@ -316,19 +316,23 @@ Public Class RibbonTests
         Dim ribbon = Globals.Ribbons.Ribbon1
         ' A preset button as UCcellformat adds it: the label is the whole record.
         Dim rc = ribbon.Factory.CreateRibbonButton()
-        rc.Label = "Title,Yellow,Arial,Red,14,True,True,False,True,All borders,Center"
+        rc.Label = "Title,Yellow,Arial,Red,14.5,True,True,False,True,All borders,Center"
         rc.Tag = "Title" : rc.Name = "Title"
         ribbon.Menu4.Items.Add(rc)
         AddHandler rc.Click, AddressOf ribbon.RibbonButton_Click
+        ' The size is stored with a period, which a comma culture reads the same.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Try
             ws.Range("A1:B2").Select()
             Click("Title")
         Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
             ribbon.Menu4.Items.Remove(rc)
         End Try
         Dim r = ws.Range("A1:B2")
         Assert.Equal(65535, CInt(r.Interior.Color))
-        Assert.Equal({"Arial", "255", "14", "True", "2", "False", "True"},
+        Assert.Equal({"Arial", "255", "14.5", "True", "2", "False", "True"},
                      {CStr(r.Font.Name), CStr(r.Font.Color), CStr(r.Font.Size), CStr(r.Font.Bold), CStr(r.Font.Underline), CStr(r.Font.Strikethrough), CStr(r.Font.Italic)})
         Assert.Equal(Excel.XlLineStyle.xlContinuous, CType(r.Borders(Excel.XlBordersIndex.xlInsideHorizontal).LineStyle, Excel.XlLineStyle))
         Assert.Equal(Excel.XlHAlign.xlHAlignCenter, CType(r.HorizontalAlignment, Excel.XlHAlign))
