@@ -299,6 +299,8 @@ Public Class UCcellformat
                     End If
                 End If
             Next
+            ' The deleted name is dropped, so Save has no stored format to write back.
+            split_buffer(0) = ""
 
         End If
     End Sub

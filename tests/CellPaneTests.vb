@@ -585,6 +585,9 @@ Public Class CellPaneTests
 
             uc.ccellscolors.SelectedItem = record
             uc.btndelete.PerformClick()
+            ' Save after a delete has no stored format to write back.
+            uc.txtname.Text = "Other"
+            uc.btnsave.PerformClick()
             Assert.Equal({"frmregister", "Are you sure you want to save?", "Are you sure you want to delete?"}, d.Seen)
             Assert.Null(Microsoft.Win32.Registry.GetValue(key, name, Nothing))
             Assert.Null(CellFormatButton(name))
