@@ -309,7 +309,7 @@ Public Class frmFavorites
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Cell Format", False)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Duplicates", False)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Count by Color", False)
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Sheets", False)
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Sheets group", False)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Export", False)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Files Lister", False)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Convert Hyperlinks...", False)
@@ -424,7 +424,9 @@ Public Class frmFavorites
         rootDose.Nodes.Add(nodeEditing)
 
         Dim nodeSheets As TreeNode = MakeNode("Sheets")
-        nodeSheets.Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Sheets", False), Boolean)
+        ' The group has a value of its own: "Sheets" is the Info group's Sheets item.
+        nodeSheets.Tag = "Sheets group"
+        nodeSheets.Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Sheets group", False), Boolean)
         AddTranslatedChildNode(nodeSheets.Nodes, "Export").Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Export", False), Boolean)
         AddTranslatedChildNode(nodeSheets.Nodes, "Files Lister").Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Files Lister", False), Boolean)
         AddTranslatedChildNode(nodeSheets.Nodes, "Delete Sheets").Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Delete Sheets", False), Boolean)
@@ -433,9 +435,6 @@ Public Class frmFavorites
 
         Dim nodeInfo As TreeNode = MakeNode("Info.")
         nodeInfo.Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Info.", False), Boolean)
-        ' This child uses the same value name, "Sheets", as the Sheets group node. Saving walks
-        ' the tree parent-first, so this child is written after the group, and its state is the
-        ' one stored under "Sheets".
         AddTranslatedChildNode(nodeInfo.Nodes, "Sheets").Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Sheets", False), Boolean)
         AddTranslatedChildNode(nodeInfo.Nodes, "Words").Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Words", False), Boolean)
         AddTranslatedChildNode(nodeInfo.Nodes, "Chars").Checked = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsFavorites", "Chars", False), Boolean)

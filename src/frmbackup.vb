@@ -233,7 +233,7 @@ Public Class frmbackup
 
         Globals.Ribbons.Ribbon1.Group4.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "View", True)
         Globals.Ribbons.Ribbon1.Group1.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Editing", True)
-        Globals.Ribbons.Ribbon1.Group10.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Sheets", True)
+        Globals.Ribbons.Ribbon1.Group10.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Sheets group", True)
         Globals.Ribbons.Ribbon1.Group9.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Info.", True)
 
         Globals.Ribbons.Ribbon1.Group5.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Formula", True)
@@ -618,7 +618,7 @@ Public Class frmbackup
 
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Duplicates", True)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Count by Color", True)
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Sheets", True)
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Sheets group", True)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Export", True)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Files Lister", True)
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Convert Hyperlinks...", True)
@@ -792,7 +792,9 @@ Public Class frmbackup
 
 
         Node = MakeNode("Sheets")
-        Node.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Sheets", True)
+        ' The group has a value of its own: "Sheets" is the Info group's Sheets item.
+        Node.Tag = "Sheets group"
+        Node.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Sheets group", True)
         subNode = AddTranslatedChildNode(Node.Nodes, "Export")
         subNode.Checked = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Export", True)
         subNode = AddTranslatedChildNode(Node.Nodes, "Files Lister")

@@ -61,8 +61,15 @@ Public Class SettingsTests
             Ribbon.Group8.Visible = True
             Host.Ribbons.Single().RaiseLoad()
             Assert.False(Ribbon.Group8.Visible)
+            ' The Sheets group hides apart from the Info group's Sheets item.
+            ShowAndAct(New frmbackup, Sub(f)
+                                          Node(f.TreeView1, "Sheets group").Checked = False
+                                          f.btnok.PerformClick()
+                                      End Sub)
+            Assert.False(Ribbon.Group10.Visible)
+            Assert.True(Ribbon.btncountsheets.Visible)
         Finally
-            For Each k In {"Comparison", "Compare Sheets", "Compare Lists"}
+            For Each k In {"Comparison", "Compare Sheets", "Compare Lists", "Sheets group", "Export", "Files Lister", "Delete Sheets", "Sort Sheets"}
                 Registry.SetValue(Settings & "DFEtabsNodes", k, True)
             Next
             frmbackup.show_hide_tabs()
@@ -181,6 +188,17 @@ Public Class SettingsTests
             Assert.Equal(Handlers(Ribbon.btnmerge), Handlers(merge))
         Next
         Assert.Equal(Handlers(Ribbon.btnFavorites), Handlers(CType(Ribbon.mnuFavorites.Items(0), RibbonButton)))
+        ' The Sheets group keeps its own check apart from the Info group's Sheets item.
+        ShowAndAct(New frmFavorites, Sub(f)
+                                         Node(f.TreeView1, "Sheets group").Checked = True
+                                         f.btnok.PerformClick()
+                                     End Sub)
+        ShowAndAct(New frmFavorites, Sub(f)
+                                         Assert.True(Node(f.TreeView1, "Sheets group").Checked)
+                                         Assert.False(Node(f.TreeView1, "Sheets").Checked)
+                                         Node(f.TreeView1, "DOSE").Checked = False
+                                         f.btnok.PerformClick()
+                                     End Sub)
     End Sub
 
     ' ---- Check for Update (btnCheckUpdate: frmUpdateCheck) ----
