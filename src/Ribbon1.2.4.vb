@@ -119,7 +119,7 @@ Partial Public Class Ribbon1
             If Not Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & Globals.ThisAddIn.Application.Version & "\Common\General", False) Is Nothing Then
                 ' An empty or missing ShownFileFmtPrompt falls back to the fixed binary-workbook
                 ' format name.
-                If Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Common\General", "ShownFileFmtPrompt", False) <> "" Then
+                If Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Common\General", "ShownFileFmtPrompt", "") <> "" Then
                     fileFormatPrompt = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" + Globals.ThisAddIn.Application.Version + "\Common\General", "ShownFileFmtPrompt", False))
                 Else
                     fileFormatPrompt = "Microsoft Office Excel 2007 Binary Workbook"
