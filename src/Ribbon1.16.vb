@@ -5,7 +5,7 @@ Imports Dose_for_Excel.mprocedures
 Partial Public Class Ribbon1
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
-    Private Sub btncountsheets_Click(sender As Object, e As RibbonControlEventArgs) Handles btncountsheets.Click
+    Private Sub btncountsheets_Click(sender As Object, e As RibbonControlEventArgs)
 
         ' Any failing statement is skipped and the next one runs, so an error never ends the
         ' handler early.
@@ -72,7 +72,7 @@ Partial Public Class Ribbon1
     ''' <summary>
     ''' Counts words in the non-blank selected cells of visible rows.
     ''' </summary>
-    Private Sub btncountwords_Click(sender As Object, e As RibbonControlEventArgs) Handles btncountwords.Click
+    Private Sub btncountwords_Click(sender As Object, e As RibbonControlEventArgs)
 
         On Error Resume Next
 
@@ -166,7 +166,7 @@ Partial Public Class Ribbon1
     ''' <summary>
     ''' Counts characters in the selected cells of visible rows, reusing the word-count flow.
     ''' </summary>
-    Private Sub btncountchars_Click(sender As Object, e As RibbonControlEventArgs) Handles btncountchars.Click
+    Private Sub btncountchars_Click(sender As Object, e As RibbonControlEventArgs)
 
         On Error Resume Next
 
