@@ -44,12 +44,13 @@ Partial Public Class Ribbon1
         Else
             Dim ws As Excel.Worksheet = Globals.ThisAddIn.Application.ActiveSheet
             ' The selection is turned into a Range through its address on the active sheet. The
-            ' filter field is the sheet column of the top-left cell, and the criterion is the
+            ' filter field is the top-left cell's column counted from the first column of its table
+            ' (the region that AutoFilter takes for one cell), and the criterion is the
             ' displayed Text, so a number must match as formatted, e.g. 1234.5 shown as 1,234.50.
             ' Text of a multi-cell selection with differing contents is Null.
             Dim rng As Excel.Range = ws.Range(Globals.ThisAddIn.Application.ActiveWindow.Selection.address)
             '  ________________________________________________________________________________________________
-            rng.AutoFilter(rng(1, 1).Column, rng.Text, Excel.XlAutoFilterOperator.xlFilterValues)
+            rng.AutoFilter(rng(1, 1).Column - rng.CurrentRegion.Column + 1, rng.Text, Excel.XlAutoFilterOperator.xlFilterValues)
             '  ________________________________________________________________________________________________
         End If
     End Sub
