@@ -140,7 +140,7 @@ Partial Public Class Ribbon1
                         If IsNumeric(Calc) Then
 
                             ' This line finds the first value in the list.
-                            If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, SearchOrder:=Microsoft.Office.Interop.Excel.XlSearchOrder.xlByRows, SearchDirection:=Microsoft.Office.Interop.Excel.XlSearchDirection.xlNext, LookIn:=Microsoft.Office.Interop.Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=lastCell).Address = Calc.Address Then
+                            If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, SearchOrder:=Microsoft.Office.Interop.Excel.XlSearchOrder.xlByRows, SearchDirection:=Microsoft.Office.Interop.Excel.XlSearchDirection.xlNext, LookIn:=Microsoft.Office.Interop.Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=lastCell)?.Address = Calc.Address Then
 
                                 ' Only the first cell of each duplicate group gets a new index.
                                 ' Later cells in the group copy its color, which is already set
@@ -195,7 +195,7 @@ Partial Public Class Ribbon1
 
                             ' This line finds the value of the first cell 
                             ' just like the line of code above it. 
-                            If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, SearchOrder:=Microsoft.Office.Interop.Excel.XlSearchOrder.xlByRows, SearchDirection:=Microsoft.Office.Interop.Excel.XlSearchDirection.xlNext, LookIn:=Microsoft.Office.Interop.Excel.XlFindLookIn.xlValues, MatchCase:=False, After:=lastCell).Address = Calc.Address Then
+                            If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Calc, LookAt:=Microsoft.Office.Interop.Excel.XlLookAt.xlWhole, SearchOrder:=Microsoft.Office.Interop.Excel.XlSearchOrder.xlByRows, SearchDirection:=Microsoft.Office.Interop.Excel.XlSearchDirection.xlNext, LookIn:=Microsoft.Office.Interop.Excel.XlFindLookIn.xlValues, MatchCase:=False, After:=lastCell)?.Address = Calc.Address Then
 
                                 ' This Find sets LookIn and SearchOrder itself, so the settings
                                 ' from the last Find are not reused.

@@ -69,7 +69,7 @@ Partial Public Class Ribbon1
         ' at 3. Indexes 3–56 give at most 54 duplicate groups.
         i = 3
         ' At least two non-blank cells are needed for any value to repeat.
-        If Globals.ThisAddIn.Application.WorksheetFunction.CountA(Rng) > 1 Then
+        If Rng IsNot Nothing AndAlso Globals.ThisAddIn.Application.WorksheetFunction.CountA(Rng) > 1 Then
             wnd.Show()
             wnd.ProgressBar1.Maximum = Globals.ThisAddIn.Application.Selection.cells.count
             For Each Rm As Object In Globals.ThisAddIn.Application.Selection.cells
@@ -84,8 +84,8 @@ Partial Public Class Ribbon1
                         ' If the first match of this value is this cell, it is the first
                         ' occurrence and starts a new group with the next colour. For Each visits
                         ' cells in row order, so the first occurrence is coloured before its
-                        ' repeats.
-                        If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Address = Rm.Address Then
+                        ' repeats. A value that Find cannot match takes no new colour.
+                        If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1)?.Address = Rm.Address Then
                             If i > 56 Then
                                 Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
                                 If readValue2 = "english" Or readValue2 = "" Then
@@ -114,7 +114,7 @@ Partial Public Class Ribbon1
                     Else
                         ' Find keeps LookIn and SearchOrder from its previous use, so the options
                         ' are given here explicitly.
-                        If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1).Address = Rm.Address Then
+                        If Globals.ThisAddIn.Application.Selection.cells.Find(What:=Rm, LookAt:=Excel.XlLookAt.xlWhole, SearchOrder:=Excel.XlSearchOrder.xlByRows, SearchDirection:=Excel.XlSearchDirection.xlNext, LookIn:=Excel.XlFindLookIn.xlValues, MatchCase:=False, SearchFormat:=False, After:=Rng1)?.Address = Rm.Address Then
                             If i > 56 Then
                                 Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
                                 If readValue2 = "english" Or readValue2 = "" Then
