@@ -69,6 +69,8 @@ End If
     Excel.Range)
 
   rng.Select()
+  ' Only the first column is split, so only it is cleared afterwards.
+  rng = rng.Columns(1)
 
  Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
 
@@ -193,6 +195,8 @@ End If
     Excel.Range)
 
   rng.Select()
+  ' Only the first column is split, so only it is cleared afterwards.
+  rng = rng.Columns(1)
 
  Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
 
@@ -307,6 +311,8 @@ End If
     Excel.Range)
 
   rng.Select()
+  ' Only the first column is split, so only it is cleared afterwards.
+  rng = rng.Columns(1)
 
  Globals.ThisAddIn.Application.Calculation = Excel.XlCalculation.xlCalculationManual
 

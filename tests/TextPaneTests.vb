@@ -388,7 +388,8 @@ Public Class TextPaneTests
     <Fact>
     Public Sub SplitAtTheRightMostDelimiterMakesTwoPieces()
         Dim ws = NewSheet({"a,b,c", "x"})
-        ws.Range("A1").Select()
+        ' Only the first column of the selection is split, and only it is cleared.
+        ws.Range("A1:B1").Select()
         Dim uc = Open(New UCsplit)
         uc.rsplitby.Checked = True
         uc.cdelimiter.SelectedIndex = 1
