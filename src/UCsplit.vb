@@ -598,10 +598,10 @@ End Sub
 ''' <summary>
 ''' NumberOfGroups is used as the length of each piece, not as a count of pieces, and the last piece
 ''' holds whatever is left. Example: "abcdefg" with 3 gives "abc", "def", "g". Returns Nothing, not
-''' an empty array, when NumberOfGroups is 1 or less or the text is empty.
+''' an empty array, when NumberOfGroups is less than 1 or the text is empty.
 ''' </summary>
 Public Function SplitStringBySize1(StringToSplit As String, NumberOfGroups As Integer) As String()
-    If NumberOfGroups > 1 AndAlso StringToSplit.Length > 0 Then
+    If NumberOfGroups > 0 AndAlso StringToSplit.Length > 0 Then
         Dim sList As New List(Of String)
         Dim itemLength As Integer = (StringToSplit.Length / NumberOfGroups)
         Dim remainingChars As Integer = (StringToSplit.Length Mod NumberOfGroups)

@@ -401,6 +401,20 @@ Public Class TextPaneTests
     End Sub
 
     <Fact>
+    Public Sub SplitEveryCharacterWritesOneCharacterAColumn()
+        Dim ws = NewSheet({"abc"})
+        ws.Range("A1").Select()
+        Dim uc = Open(New UCsplit)
+        uc.rSplitByChars.Checked = True
+        uc.rRepeatdly.Checked = True
+        uc.txtNumberChars.Text = "1"
+        uc.chkclearcontents.Checked = True
+        uc.chkbackupsheet.Checked = False
+        uc.btnsplit.PerformClick()
+        Assert.Equal(New Object() {Nothing, "a", "b", "c"}, Col(ws, "A1:D1"))
+    End Sub
+
+    <Fact>
     Public Sub SplitFirstAndLastWordsOnABlankSelectionGivesItsMessage()
         Dim ws = NewSheet({"red green blue"})
         ws.Range("B2").Select()
