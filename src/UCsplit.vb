@@ -162,8 +162,9 @@ If rng(f, 1).text IsNot Nothing Then
 End If
     UpdateLabel5(f, rng.Rows.Count, Label5progress, Label5progress1)
     Next f
-If chkclearcontents.Checked Then
-' Range.Clear removes formatting as well as values from the source cells.
+If chkclearcontents.Checked And Not out Then
+' Range.Clear removes formatting as well as values from the source cells. After Esc the
+' source stays, since its later rows were never split.
 rng.Clear()
 End If
                   Array.Clear(words, 0, words.Length)
@@ -279,7 +280,7 @@ If rng(f, 1).text IsNot Nothing Then
 End If
     UpdateLabel5(f, rng.Rows.Count, Label5progress, Label5progress1)
     Next f
-If chkclearcontents.Checked Then
+If chkclearcontents.Checked And Not out Then
 rng.Clear()
 End If
                   Array.Clear(words, 0, words.Length)
@@ -346,7 +347,7 @@ End If
 UpdateLabel5(f, rng.Rows.Count, Label5progress, Label5progress1)
 Next f
 
-If chkclearcontents.Checked Then
+If chkclearcontents.Checked And Not out Then
 rng.Clear()
 End If
                   Array.Clear(words, 0, words.Length)
