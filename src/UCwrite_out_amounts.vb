@@ -415,11 +415,14 @@ Finish:
     End Function
 
     ''' <summary>
-    ''' Empty cells and text come back unchanged, and numbers are replaced by their wording. Text
-    ''' that also reads as a date is left as is.
+    ''' Empty cells, text and errors come back unchanged, and numbers are replaced by their
+    ''' wording. Text that also reads as a date is left as is.
     ''' </summary>
     Private Function oneCell(ByVal cellValue As Object)
         On Error Resume Next
+        ' Excel hands an error value (#N/A and the like) over as an Integer code. It is written back
+        ' as the same error, as text is, and not worded as a number.
+        If TypeOf cellValue Is Integer Then Return New Runtime.InteropServices.ErrorWrapper(cellValue)
         ' This test is also true for "", so blank cells stay blank.
         If CStr(cellValue) = Nothing Then
             oneCell = cellValue

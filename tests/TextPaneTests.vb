@@ -479,16 +479,17 @@ Public Class TextPaneTests
 
     <Fact>
     Public Sub WriteAmountsSpellsOutTheNumbersOfTheSourceColumn()
-        Dim ws = NewSheet({1234.05}, {"abc"}, {7.0}, {-5.25})
-        ws.Range("A1:A4").Select()
+        Dim ws = NewSheet({1234.05}, {"abc"}, {7.0}, {-5.25}, {"=1/0"})
+        ws.Range("A1:A5").Select()
         Dim uc = Open(New UCwrite_out_amounts)
-        uc.txtSourceRange.Text = ws.Range("A1:A4").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
+        uc.txtSourceRange.Text = ws.Range("A1:A5").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
         uc.txtResultRange.Text = ws.Range("B1").Address(0, 0, Excel.XlReferenceStyle.xlA1, True)
         uc.txtdollar.Text = "Dollar"
         uc.txtcent.Text = "Cent"
         uc.chkbackupsheet.Checked = False
         uc.btnwrite.PerformClick()
         Assert.Equal(New Object() {"One Thousand Two Hundred Thirty Four Dollars and Five Cents", "abc", "Seven Dollars and No Cents", "Minus Five Dollars and Twenty Five Cents"}, Col(ws, "B1:B4"))
+        Assert.Equal("#DIV/0!", ws.Range("B5").Text)
     End Sub
 
     <Fact>

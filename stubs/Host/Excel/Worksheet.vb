@@ -182,6 +182,8 @@ Namespace Microsoft.Office.Interop.Excel
                     If d.F.NumberFormat = "General" Then d.W().NumberFormat = If(CDate(v).TimeOfDay.Ticks = 0, "m/d/yyyy", If(CDate(v).Date = Date.MinValue.Date OrElse CDate(v).ToOADate() < 1, "h:mm:ss", "m/d/yyyy h:mm"))
                 Case TypeOf v Is Boolean
                     d.Value = v
+                Case TypeOf v Is ErrorWrapper
+                    d.Value = CellError.FromCode(DirectCast(v, ErrorWrapper).ErrorCode)
                 Case TypeOf v Is Byte, TypeOf v Is Short, TypeOf v Is Integer, TypeOf v Is Long, TypeOf v Is Single, TypeOf v Is Double, TypeOf v Is Decimal,
                      TypeOf v Is SByte, TypeOf v Is UShort, TypeOf v Is UInteger, TypeOf v Is ULong
                     d.Value = CDbl(v)
