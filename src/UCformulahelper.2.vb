@@ -66,9 +66,9 @@ Partial Public Class UCformulahelper
         ' Load.
         Dim re As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Symetra\Dose for Excel\Settings\DDF", True)
         If Not re Is Nothing Then
-            ' An empty saved search is treated as a reset: every field is cleared and the argument
-            ' fields are hidden.
-            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "txtsearch", True) = "" Then
+            ' With no saved search (never remembered, or removed by Reset) every field is cleared
+            ' and the argument fields are hidden. A saved empty search restores the rest.
+            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name & "txtsearch", Nothing) Is Nothing Then
                 txtsearch.Text = ""
                 txtarg1.Text = ""
                 txtarg2.Text = ""

@@ -75,8 +75,9 @@ Public Class UCfunctions
 
         If key IsNot Nothing Then
 
-            ' An empty saved search value clears and hides the inputs instead of restoring them.
-            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + "txtsearch", True) = "" Then
+            ' With no saved search value (never remembered, or removed by Reset) the inputs are
+            ' cleared and hidden. A saved empty search restores the rest.
+            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DDF", Me.Name + "txtsearch", Nothing) Is Nothing Then
                 txtsearch.Text = ""
                 txtarg1.Text = ""
                 txtarg2.Text = ""

@@ -337,6 +337,11 @@ Public Class ToolPaneTests
         Assert.Equal(20.0, CDbl(ws.Range("A1").Value))
         Assert.Equal("x", ws.Range("A2").Value)
         Assert.Equal(35.0, CDbl(ws.Range("A3").Value))
+        ' Remember my settings with an empty search brings the function and its argument back.
+        uc.RememberMySettingsToolStripMenuItem.PerformClick()
+        Dim again = Open(New UCfunctions)
+        Assert.Equal({"multiplication numbers", "10"}, {CStr(again.ListBox1.SelectedItem), again.txtarg1.Text})
+        again.ResetToolStripMenuItem.PerformClick()
     End Sub
 
     <Fact>
@@ -370,6 +375,11 @@ Public Class ToolPaneTests
         uc.btngenerate.PerformClick()
         Assert.Equal("=COUNTIF(A1:A3,"">""&""4"")", ws.Range("B1").Formula)
         Assert.Equal(2.0, CDbl(ws.Range("B1").Value))
+        ' Remember my settings with an empty search brings the recipe and its arguments back.
+        uc.RememberMySettingsToolStripMenuItem.PerformClick()
+        Dim again = Open(New UCformulahelper)
+        Assert.Equal({"count cells greater than", "4"}, {CStr(again.ListBox1.SelectedItem), again.txtarg2.Text})
+        again.ResetToolStripMenuItem.PerformClick()
     End Sub
 
     <Fact>
