@@ -268,7 +268,8 @@ Public Class frmbackup
 
 
         ' Each Editing menu is set from its own value here. The Select, Insert, Format, Delete,
-        ' Text and Links menus can still be hidden later once all of their buttons are off.
+        ' Text and Links menus are set again below from their buttons: shown while one of them is
+        ' on, hidden once all are off.
         Globals.Ribbons.Ribbon1.mnuselect.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Select", True)
         If Globals.Ribbons.Ribbon1.mnuselect.Visible = True Then Globals.Ribbons.Ribbon1.Group1.Visible = True
         Globals.Ribbons.Ribbon1.mnuinsert.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Insert", True)
@@ -411,16 +412,17 @@ Public Class frmbackup
         If Globals.Ribbons.Ribbon1.btncountchars.Visible = True Then Globals.Ribbons.Ribbon1.Group9.Visible = True
 
 
-        ' Each submenu is hidden only when every button listed for it is hidden. This runs after
-        ' all button values have been read, so it sees their final state.
-        If Globals.Ribbons.Ribbon1.btnInsertTitleRows.Visible = False And Globals.Ribbons.Ribbon1.btninsertempty.Visible = False And Globals.Ribbons.Ribbon1.btnrandomgenerator.Visible = False And Globals.Ribbons.Ribbon1.btncalendarshow.Visible = False And Globals.Ribbons.Ribbon1.btnFillBlankCells.Visible = False And Globals.Ribbons.Ribbon1.btnInsertCheckBoxes.Visible = False And Globals.Ribbons.Ribbon1.btnInsertOptionButtons.Visible = False Then Globals.Ribbons.Ribbon1.mnuinsert.Visible = False
-        If Globals.Ribbons.Ribbon1.btnShadeRowColumn.Visible = False And Globals.Ribbons.Ribbon1.btncountbycolor.Visible = False And Globals.Ribbons.Ribbon1.btncolorduplicates.Visible = False And Globals.Ribbons.Ribbon1.Menu4.Visible = False Then Globals.Ribbons.Ribbon1.mnuformat.Visible = False
-        If Globals.Ribbons.Ribbon1.btndeleterows.Visible = False And Globals.Ribbons.Ribbon1.btncolumns.Visible = False And Globals.Ribbons.Ribbon1.btndeleteillustrations.Visible = False And Globals.Ribbons.Ribbon1.btnRemoveallMacro.Visible = False Then Globals.Ribbons.Ribbon1.mnudelete.Visible = False
+        ' Each submenu shows exactly when one of its buttons shows, whatever its own value, as the
+        ' Select menu does. This runs after all button values have been read, so it sees their final
+        ' state.
+        Globals.Ribbons.Ribbon1.mnuinsert.Visible = Not (Globals.Ribbons.Ribbon1.btnInsertTitleRows.Visible = False And Globals.Ribbons.Ribbon1.btninsertempty.Visible = False And Globals.Ribbons.Ribbon1.btnrandomgenerator.Visible = False And Globals.Ribbons.Ribbon1.btncalendarshow.Visible = False And Globals.Ribbons.Ribbon1.btnFillBlankCells.Visible = False And Globals.Ribbons.Ribbon1.btnInsertCheckBoxes.Visible = False And Globals.Ribbons.Ribbon1.btnInsertOptionButtons.Visible = False And Globals.Ribbons.Ribbon1.btnBarcode.Visible = False)
+        Globals.Ribbons.Ribbon1.mnuformat.Visible = Not (Globals.Ribbons.Ribbon1.btnShadeRowColumn.Visible = False And Globals.Ribbons.Ribbon1.btncountbycolor.Visible = False And Globals.Ribbons.Ribbon1.btncolorduplicates.Visible = False And Globals.Ribbons.Ribbon1.Menu4.Visible = False)
+        Globals.Ribbons.Ribbon1.mnudelete.Visible = Not (Globals.Ribbons.Ribbon1.btndeleterows.Visible = False And Globals.Ribbons.Ribbon1.btncolumns.Visible = False And Globals.Ribbons.Ribbon1.btndeleteillustrations.Visible = False And Globals.Ribbons.Ribbon1.btnRemoveallMacro.Visible = False)
 
-        If Globals.Ribbons.Ribbon1.btnfillbeforeafter.Visible = False And Globals.Ribbons.Ribbon1.btnremovespaces.Visible = False And Globals.Ribbons.Ribbon1.btnremovebyposition.Visible = False And Globals.Ribbons.Ribbon1.btncharsnumbers.Visible = False And Globals.Ribbons.Ribbon1.btnchangecase.Visible = False And Globals.Ribbons.Ribbon1.btnreversetextorder.Visible = False And Globals.Ribbons.Ribbon1.btnsplit.Visible = False And Globals.Ribbons.Ribbon1.btnExtractText.Visible = False Then Globals.Ribbons.Ribbon1.mnutext.Visible = False
+        Globals.Ribbons.Ribbon1.mnutext.Visible = Not (Globals.Ribbons.Ribbon1.btnfillbeforeafter.Visible = False And Globals.Ribbons.Ribbon1.btnremovespaces.Visible = False And Globals.Ribbons.Ribbon1.btnremovebyposition.Visible = False And Globals.Ribbons.Ribbon1.btncharsnumbers.Visible = False And Globals.Ribbons.Ribbon1.btnchangecase.Visible = False And Globals.Ribbons.Ribbon1.btnreversetextorder.Visible = False And Globals.Ribbons.Ribbon1.btnsplit.Visible = False And Globals.Ribbons.Ribbon1.btnExtractText.Visible = False And Globals.Ribbons.Ribbon1.btnmerge.Visible = False And Globals.Ribbons.Ribbon1.btnwriteoutamounts.Visible = False)
 
 
-        If Globals.Ribbons.Ribbon1.btnConvertHyperlinks.Visible = False And Globals.Ribbons.Ribbon1.btnsheetsname.Visible = False Then Globals.Ribbons.Ribbon1.mnuLinks.Visible = False
+        Globals.Ribbons.Ribbon1.mnuLinks.Visible = Not (Globals.Ribbons.Ribbon1.btnConvertHyperlinks.Visible = False And Globals.Ribbons.Ribbon1.btnsheetsname.Visible = False)
 
         ' Backup and Languages set only their own item and force no group.
         Globals.Ribbons.Ribbon1.btnbackup.Visible = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Symetra\Dose for Excel\Settings\DFEtabsNodes", "Backup", True)
