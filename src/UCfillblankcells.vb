@@ -486,6 +486,8 @@ Public Class UCfillblankcells
 
                 For Rw = 1 To numRows
                     Dim v As Object = CellObj(vals, Rw, C, total)
+                    ' An error cell comes as an Integer code; it is no number, so like text it ends the series.
+                    If TypeOf v Is Integer Then v = "#ERR"
 
                     ' An anchor is taken only from a number or date whose next cell is blank, and
                     ' only while positive = 0. It stays set until the gap is closed or the line
@@ -591,6 +593,8 @@ continue15:
 
                 For C = 1 To numCols
                     Dim v As Object = CellObj(vals, Rw, C, total)
+                    ' An error cell comes as an Integer code; it is no number, so like text it ends the series.
+                    If TypeOf v Is Integer Then v = "#ERR"
 
                     If (IsNumeric(v) Or IsDate(v)) AndAlso n2 Is Nothing AndAlso positive = 0 Then
                         If C + 1 <= numCols Then

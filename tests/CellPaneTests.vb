@@ -264,8 +264,8 @@ Public Class CellPaneTests
 
     <Fact>
     Public Sub FillBlankCellsWithLinearValuesFillsTheSeries()
-        Dim ws = NewSheet({2, 2}, {Nothing}, {Nothing, 0}, {8}, {Nothing, 10})
-        ws.Range("A1:B5").Select()
+        Dim ws = NewSheet({2, 2, 10}, {Nothing}, {Nothing, 0, "=1/0"}, {8}, {Nothing, 10})
+        ws.Range("A1:C5").Select()
         Dim uc = Open(New UCfillblankcells)
         uc.rLinearValues.Checked = True
         uc.rToptoBottom.Checked = True
@@ -274,6 +274,8 @@ Public Class CellPaneTests
         Assert.Equal(New Object() {2.0, 4.0, 6.0, 8.0, 9.0}, Col(ws, "A1:A5"))
         ' A 0 is a value: it ends one gap and starts the next.
         Assert.Equal(New Object() {2.0, 1.0, 0.0, 5.0, 10.0}, Col(ws, "B1:B5"))
+        ' An error cell is no number: it neither closes nor starts a series.
+        Assert.Equal(New Object() {10.0, Nothing, -2146826281, Nothing, Nothing}, Col(ws, "C1:C5"))
     End Sub
 
     <Fact>
