@@ -162,6 +162,8 @@ Partial Public Class Ribbon1
             End If
         End If
         Globals.ThisAddIn.Application.Calculation = calcMode
+        ' Esc (ScanKeyboard) switches events off as well; they go back on here.
+        Globals.ThisAddIn.Application.EnableEvents = True
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
         wnd.Hide()
         ' The progress bar is reset so the next run starts at zero.
