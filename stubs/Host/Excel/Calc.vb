@@ -327,7 +327,7 @@ Namespace Microsoft.Office.Interop.Excel
                     End If
                 End If
                 If ch = "#"c Then
-                    For Each e In {CellError.Null, CellError.Div0, CellError.Value, CellError.Ref, CellError.Name, CellError.Num, CellError.NA}
+                    For Each e In CellError.All
                         If Eat(e.Text) Then Return e
                     Next
                 End If

@@ -192,11 +192,13 @@ Namespace Microsoft.Office.Interop.Excel
         Public Shared ReadOnly Name As New CellError("#NAME?", -2146826259)
         Public Shared ReadOnly Num As New CellError("#NUM!", -2146826252)
         Public Shared ReadOnly NA As New CellError("#N/A", -2146826246)
+        ' After the errors themselves: shared fields are set in the order they are written.
+        Public Shared ReadOnly All As CellError() = {Null, Div0, Value, Ref, Name, Num, NA}
         Public Shared Function FromCode(c As Integer) As CellError
-            Return {Null, Div0, Value, Ref, Name, Num, NA}.FirstOrDefault(Function(e) e.Code = c)
+            Return All.FirstOrDefault(Function(e) e.Code = c)
         End Function
         Public Shared Function FromText(t As String) As CellError
-            For Each e In {Null, Div0, Value, Ref, Name, Num, NA}
+            For Each e In All
                 If String.Equals(e.Text, t, StringComparison.OrdinalIgnoreCase) Then Return e
             Next
             Return Nothing
