@@ -51,28 +51,25 @@ Public Class SettingsTests
     <Fact>
     Public Sub SettingsTreeHidesRibbonGroupsAndTheRibbonLoadHidesThemAgain()
         Try
-            ShowAndAct(New frmbackup, Sub(f)
-                                          Node(f.TreeView1, "Comparison").Checked = False
-                                          f.btnok.PerformClick()
-                                      End Sub)
-            Assert.False(Ribbon.Group8.Visible)
-            Assert.False(Ribbon.btnlistscompare.Visible)
-            Assert.True(Ribbon.Group7.Visible)
-            Ribbon.Group8.Visible = True
-            Host.Ribbons.Single().RaiseLoad()
-            Assert.False(Ribbon.Group8.Visible)
             ' The Sheets group hides apart from the Info group's Sheets item, and a menu shows while
             ' one of its buttons is ticked, even with its own node unticked.
             ShowAndAct(New frmbackup, Sub(f)
+                                          Node(f.TreeView1, "Comparison").Checked = False
                                           Node(f.TreeView1, "Sheets group").Checked = False
                                           Node(f.TreeView1, "Insert").Checked = False
                                           Node(f.TreeView1, "Insert Barcode").Checked = True
                                           f.btnok.PerformClick()
                                       End Sub)
+            Assert.False(Ribbon.Group8.Visible)
+            Assert.False(Ribbon.btnlistscompare.Visible)
+            Assert.True(Ribbon.Group7.Visible)
             Assert.False(Ribbon.Group10.Visible)
             Assert.True(Ribbon.btncountsheets.Visible)
             Assert.True(Ribbon.mnuinsert.Visible)
             Assert.False(Ribbon.btninsertempty.Visible)
+            Ribbon.Group8.Visible = True
+            Host.Ribbons.Single().RaiseLoad()
+            Assert.False(Ribbon.Group8.Visible)
         Finally
             For Each k In {"Comparison", "Compare Sheets", "Compare Lists", "Sheets group", "Export", "Files Lister", "Delete Sheets", "Sort Sheets",
                            "Insert", "Insert Title Rows...", "Insert Blank Rows and Columns", "Insert Random Data", "Date Picker", "Fill Blank Cells...",
